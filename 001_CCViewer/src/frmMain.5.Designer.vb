@@ -1,0 +1,65 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents mnuSepaFilter As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuFilterByTags As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents contextPicHeadshot As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cmnuMakePrimaryHeadshot As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuDownloadHeadshot As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuRemoveEpisode As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuShowLoanDue As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuLockEvents As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuEditCommonNameCast As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuEditCommonNameCrew As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents sepContextProfile1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmnuSortByCollectionNumber As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuSortByCollectionNumberAscending As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuSortByCollectionNumberDescending As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents sepContextProfile2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmnuSortByProductionYear As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuSortByProductionYearAscending As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuSortByProductionYearDescending As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuSortByReleaseDate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuSortByReleaseDateAscending As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuSortByReleaseDateDescending As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuSortByPurchaseDate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuSortByPurchaseDateAscending As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuSortByPurchaseDateDescending As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuSortByLastWatchedDate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuSortByLastWatchedDateAscending As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuSortByLastWatchedDateDescending As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DescriptionADataGridViewTextBoxColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DualLayeredADataGridViewCheckBoxColumn As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents DiscIDADataGridViewTextBoxColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DescriptionBDataGridViewTextBoxColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DualLayeredBDataGridViewCheckBoxColumn As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents DiscIDBDataGridViewTextBoxColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents LocationDataGridViewTextBoxColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents SlotDataGridViewTextBoxColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents LabelADataGridViewTextBoxColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents LabelBDataGridViewTextBoxColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DualSidedDataGridViewCheckBoxColumn As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents FlipperDataGridViewCheckBoxColumn As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents ClsCCVDiscsBindingSource As System.Windows.Forms.BindingSource
+    Friend WithEvents ClsCCVEventsBindingSource As System.Windows.Forms.BindingSource
+    Friend WithEvents mnuEditCrosslinks As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuSearchHeadshots As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents splitPersonal As System.Windows.Forms.SplitContainer
+    Friend WithEvents gridEvents As System.Windows.Forms.DataGridView
+    Friend WithEvents TimestampDataGridViewTextBoxColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents UserName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents EventTypeDataGridViewTextBoxColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents CommentDataGridViewTextBoxColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents splitDiscs As System.Windows.Forms.SplitContainer
+    Friend WithEvents listInfoNames As System.Windows.Forms.ListView
+    Friend WithEvents clnInfoName As System.Windows.Forms.ColumnHeader
+    Friend WithEvents textInfoValue As System.Windows.Forms.TextBox
+    Friend WithEvents cmnuLocksEpisode As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents sepListEpisodes As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmnuLocksProfile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuLockCast As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuLockCrew As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFlagProfile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSelectRandomProfile As System.Windows.Forms.ToolStripMenuItem
+
+End Class
