@@ -952,7 +952,7 @@ Module Globals
         Return strText
     End Function
 
-    Public Function LoadReadBoolDatabaseSetting(InfoName As String, DefaultValue As Boolean) As Boolean
+    Public Function LoadReadBoolDatabaseSetting(InfoName As String, Optional DefaultValue As Boolean = False) As Boolean
         Dim value As String = mDB.ReadDbInfo(InfoName, "")
 
         If value = "" Then Return DefaultValue
@@ -977,10 +977,10 @@ Module Globals
         Dim templateApp As String
 
         ' Skins in the documents folder are listed first, then those in the application folder. A
-        ' folder counts only if it contains skin.html.
+        ' folder counts only if it contains Skin.html.
         If Directory.Exists(DocFolder & "Skins") = True Then
             For Each templateDoc In Directory.GetDirectories(DocFolder & "Skins")
-                If File.Exists(templateDoc & "\skin.html") = True Then
+                If File.Exists(templateDoc & "\Skin.html") = True Then
                     sInfo = Path.GetFileName(templateDoc)
                     ' Contains is case-sensitive, so names differing only in case are both listed.
                     ' A name present in both locations appears once.
@@ -991,7 +991,7 @@ Module Globals
 
         If Directory.Exists(AppFolder & "Skins") = True Then
             For Each templateApp In Directory.GetDirectories(AppFolder & "Skins")
-                If File.Exists(templateApp & "\skin.html") = True Then
+                If File.Exists(templateApp & "\Skin.html") = True Then
                     sInfo = Path.GetFileName(templateApp)
                     If SkinList.Contains(sInfo) = False Then SkinList.Add(sInfo)
                 End If

@@ -10,7 +10,7 @@ Imports System.Runtime.InteropServices
 
 Partial Public Class clsSkinHandler
 
-    Private Function GetDPOriginalTitle(ByVal TagString As String, ByVal Title As String, ByVal OriginalTitle As String, ByVal Desc As String, ByVal IsEpisode As Boolean) As String
+    Private Function GetDPOriginalTitle(ByVal TagString As String, ByVal Title As String, ByVal OriginalTitle As String, ByVal Desc As String, Optional ByVal IsEpisode As Boolean = False) As String
         On Error GoTo ErrorHandler
         Dim OriginalTitleString As String
         Dim UseTitleIfBlank As Boolean
@@ -92,7 +92,7 @@ ErrorHandler:
         Return CustomTitleString
     End Function
 
-    Private Function GetDPImage(ByVal TagString As String, ByVal ProfileID As String, ByVal OfflineHTML As Boolean, ByVal BoxsetImages As Boolean) As String
+    Private Function GetDPImage(ByVal TagString As String, ByVal ProfileID As String, ByVal OfflineHTML As Boolean, Optional ByVal BoxsetImages As Boolean = False) As String
         On Error GoTo ErrorHandler
         Dim Face As String
         Dim DefaultHeight As String
@@ -460,7 +460,7 @@ ErrorHandler:
         Return NameString
     End Function
 
-    Private Function GetDPCrew(ByVal Category As String, ByVal TagString As String, ByRef CCVCrew As clsCCVCredits, UseProfilerCategories As Boolean, ByVal IsEpisode As Boolean, OfflineHTML As Boolean) As String
+    Private Function GetDPCrew(ByVal Category As String, ByVal TagString As String, ByRef CCVCrew As clsCCVCredits, Optional UseProfilerCategories As Boolean = False, Optional ByVal IsEpisode As Boolean = False, Optional OfflineHTML As Boolean = False) As String
         On Error GoTo ErrorHandler
         Dim CrewSeperator As String
         Dim ColorNames As Boolean
@@ -591,7 +591,7 @@ ErrorHandler:
         Return CrewString
     End Function
 
-    Private Function GetDPSimpleTable(ByVal TagString As String, ByRef SimpleColl) As String
+    Private Function GetDPSimpleTable(ByVal TagString As String, ByRef SimpleColl As Object) As String
         Dim SimpleSeparator As String
         Dim Entry As String
         Dim SimpleString As String

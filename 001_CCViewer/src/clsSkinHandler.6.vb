@@ -387,7 +387,7 @@ ErrHandler:
     '*              Flag controlling whether to pass actual award or just award list.
     '* RETURNS:     String containing filled tag
     '**************************************************
-    Private Function GetCCVAwards(ByVal TagString As String, ByRef CCVAwards As clsCCVAwards, IsEpisode As Boolean, Offlinehtml As Boolean) As String
+    Private Function GetCCVAwards(ByVal TagString As String, ByRef CCVAwards As clsCCVAwards, Optional IsEpisode As Boolean = False, Optional Offlinehtml As Boolean = False) As String
         On Error GoTo ErrHandler
         Dim Index As Integer
         Dim CCVAward As clsCCVAward

@@ -28,9 +28,6 @@ Partial Public Class clsSkinHandler
 
         If Profile Is Nothing Then Return False
 
-        ' For .db3 databases the tag lookups below run inside one transaction, committed after the
-        ' page is built.
-        If mDB.Type = ".db3" Then mDB.ExecuteSQL("begin")
         mSkinName = SkinName
 
         ' Returns before navigating while a previous page is still loading.
@@ -61,6 +58,9 @@ Partial Public Class clsSkinHandler
         ' Image paths point at whichever folder the template was found in. With a passed
         ' SkinTemplate this is always the DocFolder path.
         newpage = Replace(newpage, "$DPIMAGES.", PathToURL(skin & "Images/"))
+        ' For .db3 databases the tag lookups below run inside one transaction, committed after the
+        ' page is built.
+        If mDB.Type = ".db3" Then mDB.ExecuteSQL("begin")
         newpage = CreateSkinHTML(newpage, Profile, GoBackTo, False)
 
 

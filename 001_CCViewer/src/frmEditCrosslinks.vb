@@ -88,7 +88,7 @@ Public Class frmEditCrosslinks
         'Write data to database
 
         'Delete all entries, then write new
-        mDB.ExecuteSQL("DELETE * FROM Alias")
+        mDB.ExecuteSQL("DELETE FROM Alias")
 
         Dim item As ListViewItem
         Dim Person As clsPerson

@@ -214,7 +214,7 @@ Public Class frmHTMLExport
         If comboDefaultSkin.Text = "" Then Exit Sub
 
         ' load skin.html
-        If IO.File.Exists(DocFolder & "Skins\" & comboDefaultSkin.Text & "\skin.html") Then
+        If IO.File.Exists(DocFolder & "Skins\" & comboDefaultSkin.Text & "\Skin.html") Then
             strSkinFolder = DocFolder & "Skins\" & comboDefaultSkin.Text & "\"
         Else
             strSkinFolder = AppFolder & "Skins\" & comboDefaultSkin.Text & "\"
@@ -249,7 +249,7 @@ Public Class frmHTMLExport
         If mSkinTemplates.ContainsKey(SkinType) Then Exit Sub
 
         ' load skin.html
-        If IO.File.Exists(DocFolder & "Skins\" & SkinName & "\skin.html") Then
+        If IO.File.Exists(DocFolder & "Skins\" & SkinName & "\Skin.html") Then
             strSkinFolder = DocFolder & "Skins\" & SkinName & "\"
         Else
             strSkinFolder = AppFolder & "Skins\" & SkinName & "\"

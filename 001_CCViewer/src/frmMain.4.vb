@@ -5,7 +5,6 @@ Imports CCViewerUI
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Public Declare Function LockWindowUpdate Lib "user32" (ByVal hwndLock As Integer) As Integer
 
     Private Function InitProfileListItem(ByRef lView As ListView, ByRef CCVProfile As clsCCVProfile, ByVal ParentSortTitle As String, ByVal Indent As Integer, ByRef Group As ListViewGroup) As ListViewItem
         Return InitProfileListItem(lView, CCVProfile, ParentSortTitle, Indent, Group, True)

@@ -69,6 +69,7 @@ Partial Public Class frmMain
             End If
             AddHandler lListView.SizeChanged, AddressOf ColListTV_SizeChanged
             AddHandler lListView.ItemSelectionChanged, AddressOf TVShowSelected
+            AddHandler lListView.DoubleClick, AddressOf EditTVShow
         End If
 
         AddHandler lListView.MouseEnter, AddressOf ColList_MouseEnter
@@ -324,7 +325,7 @@ Partial Public Class frmMain
         ' boxset children. One column at 98% of the client width gives 392 for a width of 400.
         listAppearances.Columns.Clear()
         listAppearances.Items.Clear()
-        listAppearances.Columns.Add(GetString("Boxset Childs"), 0.98 * listAppearances.ClientSize.Width)
+        listAppearances.Columns.Add(GetString("Boxset Childs"), CInt(0.98 * listAppearances.ClientSize.Width))
         For Each CCVProfileChild As clsCCVProfile In CCVProfile.BoxsetChilds
             Dim litem As ListViewItem = listAppearances.Items.Add(GetTitle(CCVProfileChild))
             litem.Tag = CCVProfileChild
@@ -342,7 +343,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub EpisodeSelected(ByVal sender As ListView, ByVal e As System.Windows.Forms.ListViewItemSelectionChangedEventArgs)
+    Private Sub EpisodeSelected(ByVal sender As ListView, ByVal e As System.Windows.Forms.ListViewItemSelectionChangedEventArgs) Handles listEpisodes.ItemSelectionChanged
 
         If sender.FocusedItem Is Nothing Then Return
         If e.IsSelected = True Then
@@ -355,7 +356,7 @@ Partial Public Class frmMain
 
             listAppearances.Columns.Clear()
             listAppearances.Items.Clear()
-            listAppearances.Columns.Add(GetString("Included in profile"), 0.98 * listAppearances.ClientSize.Width)
+            listAppearances.Columns.Add(GetString("Included in profile"), CInt(0.98 * listAppearances.ClientSize.Width))
             For Each lProfileID As String In CCVEpisode.Parents
                 lProfile = mDB.GetProfiles.ItemByID(lProfileID)
                 ' Parent IDs missing from the database still get a row, built from the bare ID.

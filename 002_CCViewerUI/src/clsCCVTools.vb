@@ -18,6 +18,9 @@ Public Class clsCCVTools
         Movie
         Editor
         Person
+        EditNominees
+        Year
+        frmMainEpisode
     End Enum
 
     Public Sub DisplayAwards(ByVal Awards As clsCCVAwards, ByVal Mode As AwardMode, ByRef treeAwards As TreeView)

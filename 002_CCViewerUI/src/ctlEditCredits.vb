@@ -361,8 +361,8 @@ Public Class ctlEditCredits
 		listCredits.View = View.Details
 		listCredits.GridLines = True
 		frmcredits.Size = New Size(300, 300)
-		listCredits.Columns.Add(mDB.GetString("Name"), listCredits.ClientSize.Width / 2)
-		listCredits.Columns.Add(mDB.GetString("Role"), listCredits.ClientSize.Width / 2)
+		listCredits.Columns.Add(mDB.GetString("Name"), CInt(listCredits.ClientSize.Width / 2))
+		listCredits.Columns.Add(mDB.GetString("Role"), CInt(listCredits.ClientSize.Width / 2))
 
 		For Each row As DataRow In tbl.Rows
 			Dim item As ListViewItem = listCredits.Items.Add(row.Item("Name").ToString)
