@@ -302,8 +302,9 @@ Partial Public Class frmMain
                 mDB.TranslateForm(Me, True)
             End If
             mDB.ImportTranslation(MyDialog.FileName)
-            ' Only the menu check is set here; mDB.UseTranslation is left as it was.
+            ' The imported table is put in use, as the checked menu says.
             mnuUseTranslation.Checked = True
+            mDB.UseTranslation = True
             mDB.TranslateForm(Me, False)
             MsgBox(GetString("Finished"))
         End If

@@ -379,7 +379,7 @@ Partial Public Class frmMain
         If frmEditProfiles.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Try
                 mDB.SaveDataSet(temp2, DataSet, "Currencies")
-                mDB.RereadRetailers()
+                mDB.RereadCurrencies()
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
             End Try

@@ -381,10 +381,10 @@ Partial Public Class frmMain
 
         Dim objTmpObject As Object = mLastSelectedProfileOrEpisode
 
-        ' The grid is bound through a binding source whose own DataSource is the events
-        ' collection.
-        Dim objTmpCCVEvents As CCViewerDb.clsCCVEvents = gridEvents.DataSource.DataSource
-        Dim objTmpCCVEvent As clsCCVEvent = gridEvents.CurrentRow.DataBoundItem
+        ' The grid shows a translated copy (ShowEvents), so the event is taken from the item's own
+        ' events at the same row.
+        Dim objTmpCCVEvents As CCViewerDb.clsCCVEvents = objTmpObject.Events
+        Dim objTmpCCVEvent As clsCCVEvent = objTmpCCVEvents(gridEvents.CurrentRow.Index)
 
         ' The loan is checked before the event is removed from the collection below.
         If objTmpCCVEvent.EventType = "Borrowed" Then
@@ -397,7 +397,7 @@ Partial Public Class frmMain
             End If
         End If
 
-        objTmpCCVEvents.Remove(gridEvents.CurrentRow.DataBoundItem)
+        objTmpCCVEvents.Remove(objTmpCCVEvent)
 
         objTmpObject.Events = objTmpCCVEvents
 

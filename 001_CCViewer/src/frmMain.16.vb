@@ -408,6 +408,8 @@ Partial Public Class frmMain
     SelectItem.EnsureVisible()
     SelectItem.Focused = True
     SelectItem.Selected = True
+    ' Selecting a profile row only runs the macro hook; it is shown as a click shows it.
+    If TabPage.Name <> "TV_Shows" And TabPage.Name <> "FilteredTV" Then Me.ProfileClicked(ColListControl, EventArgs.Empty)
 
     ' For TV shows a random episode is also selected from listEpisodes.
     If TabPage.Name = "TV_Shows" Then

@@ -220,6 +220,10 @@ Partial Public Class frmMain
     ''' unset, so unset entries sort together.
     ''' </summary>
     Private Sub SortCollectionBy(ByVal lView As ListView, ByVal SortCategory As String, ByVal SortOrder As SortOrder)
+        ' Leaving column 2 lists nested boxset children as plain rows; that is done first, so the
+        ' children get the sort key too.
+        Dim lSorter As ListViewColumnSorter = lView.ListViewItemSorter
+        If lSorter.SortColumn <> 1 Then ReboxsetListForSort(lView, False) : lSorter.SortColumn = 1
         For Each lItem As ListViewItem In lView.Items
             Dim CCVProfile As clsCCVProfile = lItem.Tag
 

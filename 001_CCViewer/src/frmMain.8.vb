@@ -641,9 +641,8 @@ Partial Public Class frmMain
         Select Case lNeedleArray(0)
             Case "Nominee"
                 Dim lNomineeName As String = lText
-                ' Keeps the text up to two characters before the first "(", so "Abc  (x)" with two
-                ' spaces gives "Abc". A "(" at position 0 or 1 gives a negative length and throws.
-                If lNomineeName.Contains("(") Then lNomineeName = lNomineeName.Substring(0, lNomineeName.IndexOf("(") - 2)
+                ' Keeps the text before the first "(", so "Abc (x)" gives "Abc".
+                If lNomineeName.Contains("(") Then lNomineeName = lNomineeName.Substring(0, lNomineeName.IndexOf("(")).TrimEnd
                 ' 0 is passed as the birth year, as in the person lookup when the birth-year
                 ' option is off.
                 mTools.DisplayAwards(mDB.FindAwardsForPerson(lNomineeName, 0), clsCCVTools.AwardMode.Person, treeAwards)

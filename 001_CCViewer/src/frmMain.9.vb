@@ -150,21 +150,21 @@ Partial Public Class frmMain
                 ' underscores, e.g. "Flag_United States.png" becomes "flag_united_states".
                 ' Dictionary.Add throws on a duplicate key, so two files that differ only by
                 ' extension stop the load.
-                mDicImagesFromDisc.Add(sFile.ToLower.Replace(" ", "_"), Image.FromFile(sFlagPath))
+                mDicImagesFromDisc.Add(sFile.ToLower.Replace(" ", "_"), Image.FromFile(sFlagPath.Replace("\", "/")))
             Next
         End If
 
         If Directory.Exists(AppFolder & "images\ratings") Then
             For Each sRatingPath In Directory.GetFiles(AppFolder & "images\ratings", "rating_*.*")
                 sFile = Path.GetFileNameWithoutExtension(sRatingPath)
-                mDicImagesFromDisc.Add(sFile.ToLower.Replace(" ", "_"), Image.FromFile(sRatingPath))
+                mDicImagesFromDisc.Add(sFile.ToLower.Replace(" ", "_"), Image.FromFile(sRatingPath.Replace("\", "/")))
             Next
         End If
 
         If Directory.Exists(AppFolder & "images\regions") Then
             For Each sRegionPath In Directory.GetFiles(AppFolder & "images\regions", "region_*.*")
                 sFile = Path.GetFileNameWithoutExtension(sRegionPath)
-                mDicImagesFromDisc.Add(sFile.ToLower.Replace(" ", "_"), Image.FromFile(sRegionPath))
+                mDicImagesFromDisc.Add(sFile.ToLower.Replace(" ", "_"), Image.FromFile(sRegionPath.Replace("\", "/")))
             Next
         End If
 

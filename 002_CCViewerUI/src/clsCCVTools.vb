@@ -18,9 +18,10 @@ Public Class clsCCVTools
         Movie
         Editor
         Person
-        EditNominees
-        Year
-        frmMainEpisode
+        ' The editor's, the year drill-down's and the profile/episode trees are laid out as these.
+        EditNominees = Editor
+        Year = Category
+        frmMainEpisode = Movie
     End Enum
 
     Public Sub DisplayAwards(ByVal Awards As clsCCVAwards, ByVal Mode As AwardMode, ByRef treeAwards As TreeView)

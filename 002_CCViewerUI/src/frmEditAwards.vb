@@ -387,7 +387,7 @@ Public Class frmEditAwards
         Else
             Dim Year As String
             Year = mCCVTools.InputText(mDB.GetString("Enter new year:"), mDB.GetString("Enter Year"), "", Me)
-            If (Year.ToString = "") Then Exit Sub
+            If (Year Is Nothing OrElse Year = "") Then Exit Sub
             If (Not IsNumeric(Year)) Then Exit Sub
             ' The text is compared with 3000 numerically, which matches the upper bound of
             ' numMovieYear.
@@ -823,7 +823,7 @@ Public Class frmEditAwards
         saveFileDialog1.Filter = mDB.GetString("Compressed Awards XML File") & "|*.7z|" &
         mDB.GetString("Awards XML File") & "|*.xml|" &
         mDB.GetString("Awards Text File") & "|*.txt|" &
-        mDB.GetString("Zipped Awards XML File") & "|.zip"
+        mDB.GetString("Zipped Awards XML File") & "|*.zip"
         If (saveFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK) Then
 
             mDB.ExportAwards(saveFileDialog1.FileName, AwardName)

@@ -22,7 +22,9 @@ Partial Public Class clsCCVDB
     Private Sub ProgressStart(ByVal Count As Integer)
         mProgressMax = Count
         mProgressDone = 0
-        RaiseEventMaxValueSet(Count)
+        ' Nothing to do still ends the progress window: one step announced and reported.
+        RaiseEventMaxValueSet(Math.Max(Count, 1))
+        If Count = 0 Then RaiseEventItemProcessed("")
     End Sub
 
     Private Sub ProgressItem(ByVal ItemName As String)

@@ -294,7 +294,7 @@ Partial Public Class clsCCVDB
                   strID, String.Join("/", lstMedia.ToArray), clsCCVArchive.NodeText(Node, "Title"), clsCCVArchive.NodeText(Node, "OriginalTitle"),
                   clsCCVArchive.NodeText(Node, "SortTitle"), clsCCVArchive.NodeText(Node, "OriginalSortTitle"), clsCCVArchive.NodeText(Node, "CustomTitle"),
                   clsCCVArchive.NodeText(Node, "CustomSortTitle"), clsCCVArchive.NodeText(Node, "DistTrait"), clsCCVArchive.NodeText(Node, "CollectionNumber"),
-                  clsCCVArchive.NodeText(Node, "CollectionType"), clsCCVArchive.NodeText(Node, "UPC"), NullDate(clsCCVArchive.NodeText(Node, "ProfileTimestamp")),
+                  clsCCVArchive.NodeText(Node, "CollectionType").Replace("Wish List", "WishList"), clsCCVArchive.NodeText(Node, "UPC"), NullDate(clsCCVArchive.NodeText(Node, "ProfileTimestamp")),
                   clsCCVArchive.NodeText(Node, "Rating"), clsCCVArchive.NodeText(Node, "RatingSystem"), clsCCVArchive.NodeText(Node, "RatingDetails"),
                   clsCCVArchive.ParseInt(clsCCVArchive.NodeText(Node, "ProductionYear")), NullDate(clsCCVArchive.NodeText(Node, "Released")),
                   clsCCVArchive.ParseInt(clsCCVArchive.NodeText(Node, "RunningTime")), clsCCVArchive.NodeText(Node, "CaseType"),

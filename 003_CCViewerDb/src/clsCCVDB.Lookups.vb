@@ -112,11 +112,11 @@ Partial Public Class clsCCVDB
         End Get
     End Property
 
-    ''' <summary>
-    ''' Reads retailers and currencies again (both are edited in the same kind of grid).
-    ''' </summary>
     Public Sub RereadRetailers()
         mRetailers = Nothing
+    End Sub
+
+    Public Sub RereadCurrencies()
         mCurrencies = Nothing
     End Sub
 

@@ -221,6 +221,8 @@ Partial Public Class clsCCVDB
         Dim oCommand As DbCommand = mConnection.CreateCommand()
         ' right is a keyword of SQLite (RIGHT JOIN), so Access' right() is called under another name.
         If IsSQLite Then SQL = Text.RegularExpressions.Regex.Replace(SQL, "\bright\s*\(", "AccessRight(", Text.RegularExpressions.RegexOptions.IgnoreCase)
+        ' Access' single-character wildcard ? in a LIKE pattern (NOT LIKE '?Div%' skips divider rows) is _ in SQLite.
+        If IsSQLite Then SQL = Text.RegularExpressions.Regex.Replace(SQL, "\bLIKE\s+'[^']*'", Function(m) m.Value.Replace("?"c, "_"c), Text.RegularExpressions.RegexOptions.IgnoreCase)
         oCommand.CommandText = SQL
         oCommand.Transaction = mTransaction
         If Values IsNot Nothing Then
@@ -319,7 +321,8 @@ Partial Public Class clsCCVDB
     End Sub
 
     Private Function GetFolderSetting(ByVal InfoName As String, ByVal DefaultFolder As String) As String
-        Return ReadDbInfo(InfoName, Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\CCViewer3\" & DefaultFolder)
+        ' The default uses the system's separator: image loads (GDI+) take no "\" path on Linux.
+        Return ReadDbInfo(InfoName, (Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\CCViewer3\" & DefaultFolder).Replace("\"c, IO.Path.DirectorySeparatorChar))
     End Function
 
     ''' <summary>

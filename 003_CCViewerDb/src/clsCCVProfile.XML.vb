@@ -36,7 +36,8 @@ Partial Public Class clsCCVProfile
         w.WriteElementString("CollectionNumber", CollectionNumber)
         w.WriteStartElement("CollectionType")
         w.WriteAttributeString("IsPartOfOwnedCollection", XmlBool(CollectionType = "Owned"))
-        w.WriteString(CollectionType)
+        ' DVD Profiler writes the program's "WishList" as "Wish List".
+        w.WriteString(CollectionType.Replace("WishList", "Wish List"))
         w.WriteEndElement()
         w.WriteElementString("Title", Title)
         w.WriteElementString("DistTrait", Edition)

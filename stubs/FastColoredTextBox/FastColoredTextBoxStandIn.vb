@@ -127,18 +127,27 @@ Namespace FastColoredTextBoxNS
             If intStart > 0 Then intStart = strText.LastIndexOf(ChrW(10), intStart - 1) + 1
             Dim intLineEnd As Integer = If(intEndNew < strText.Length, strText.IndexOf(ChrW(10), intEndNew), -1)
             If intLineEnd < 0 Then intLineEnd = strText.Length
+            ' The changed lines start unstyled (typed text would otherwise take on the colour of the
+            ' word before it); the handler then styles its matches again.
+            ColourText(intStart, intLineEnd - intStart, Nothing)
             RaiseEvent TextChanged(Me, New TextChangedEventArgs(New Range(Me, intStart, intLineEnd - intStart)))
         End Sub
 
+        ''' <summary>Colours a stretch with the style, or with the box's own colour and font when oStyle is Nothing.</summary>
         Friend Sub ColourText(ByVal intStart As Integer, ByVal intLength As Integer, ByVal oStyle As TextStyle)
             Dim intSelStart As Integer = SelectionStart
             Dim intSelLength As Integer = SelectionLength
             mStyling = True
             Try
                 [Select](intStart, intLength)
-                Dim oSolid As SolidBrush = TryCast(oStyle.ForeBrush, SolidBrush)
-                If oSolid IsNot Nothing Then MyBase.SelectionColor = oSolid.Color
-                If oStyle.FontStyle <> FontStyle.Regular Then SelectionFont = New Font(Font, oStyle.FontStyle)
+                If oStyle Is Nothing Then
+                    MyBase.SelectionColor = ForeColor
+                    SelectionFont = Font
+                Else
+                    Dim oSolid As SolidBrush = TryCast(oStyle.ForeBrush, SolidBrush)
+                    If oSolid IsNot Nothing Then MyBase.SelectionColor = oSolid.Color
+                    If oStyle.FontStyle <> FontStyle.Regular Then SelectionFont = New Font(Font, oStyle.FontStyle)
+                End If
                 [Select](intSelStart, intSelLength)
             Finally
                 mStyling = False

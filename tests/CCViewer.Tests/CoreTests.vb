@@ -28,7 +28,7 @@ Public Class CoreTests
         Assert.Equal("", mDB.DatabasePath)
         mDB.Open(Path.Combine(mFolder, "core.db3"))
         Assert.Equal("21", mDB.ReadDbInfo("LoanDue"))
-        Assert.EndsWith("\", mDB.CoverPath)
+        Assert.EndsWith(Path.DirectorySeparatorChar, mDB.CoverPath)
     End Sub
 
     <Fact>

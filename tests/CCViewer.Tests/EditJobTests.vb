@@ -1,0 +1,633 @@
+Imports System.Drawing
+Imports System.Reflection
+
+''' <summary>
+''' Editing jobs of the main window (profiles, episodes, series, cast and crew, tags, review,
+''' events), run through frmMain's own handlers on a small database; each result is read back
+''' from the database afterwards. Dialogs the handlers show are answered from a timer.
+''' </summary>
+Public Class EditJobTests
+    Implements IDisposable
+
+    Private ReadOnly mFolder As String = Path.Combine(Path.GetTempPath(), "ccvedit_" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly mPath As String = Path.Combine(mFolder, "edit.db3")
+    Private ReadOnly mDB As New clsCCVDB
+    Private ReadOnly mGlobals As Type = GetType(CCViewer.frmMain).Assembly.GetType("CCViewer.Globals")
+    Private mFrm As CCViewer.frmMain
+    Private mProfileID As String
+    Private mSeriesID As String
+
+    Public Sub New()
+        Directory.CreateDirectory(mFolder)
+        mDB.CreateDatabase(mPath)
+        Dim oProfile As New clsCCVProfile With {.Title = "Alien", .SortTitle = "Alien", .ProductionYear = 1979}
+        oProfile.Cast.AddCredit(New clsCCVCredit("Sigourney Weaver", "Ripley"))
+        mDB.SaveToDB(oProfile)
+        mProfileID = oProfile.ProfileID
+        Dim oShow As New clsCCVTVShow With {.Title = "Space Show", .SortTitle = "Space Show"}
+        mDB.SaveToDB(oShow)
+        mSeriesID = oShow.SeriesID
+        Dim oEpisode As New clsCCVEpisode With {.SeriesID = mSeriesID, .Title = "Pilot", .Season = "Season 1", .EpisodeNumber = 1, .AirDate = New Date(2001, 3, 5)}
+        oEpisode.Cast.AddCredit(New clsCCVCredit("Ann Actor", "Captain"))
+        oEpisode.Crew.AddCredit(New clsCCVCredit("Dan Director", "Director"))
+        oEpisode.Genres.Add("Drama")
+        mDB.SaveToDB(oEpisode)
+        mDB.WriteDbInfo("ShowOverview", "0")
+        mDB.Close()
+        mDB.Open(mPath)
+        mGlobals.GetField("mDB").SetValue(Nothing, mDB)
+        mGlobals.GetField("AppFolder").SetValue(Nothing, Path.GetDirectoryName(New Uri(GetType(CCViewer.frmMain).Assembly.CodeBase).LocalPath) & "\")
+        mFrm = New CCViewer.frmMain
+        Dim hError As New Threading.ThreadExceptionEventHandler(Sub(sender, e) GetType(CCViewer.frmMain).GetField("mFormInitializing", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(mFrm, False))
+        AddHandler Application.ThreadException, hError
+        mFrm.Show()
+        Dim tabs As TabControl = FindControl(Of TabControl)("tabColList")
+        Dim swWait As Stopwatch = Stopwatch.StartNew()
+        While Not tabs.TabPages.ContainsKey("TV_Shows") AndAlso swWait.Elapsed.TotalSeconds < 60
+            Application.DoEvents()
+        End While
+        RemoveHandler Application.ThreadException, hError
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        mGlobals.GetField("intLoanPeriod").SetValue(Nothing, 0)
+        If Not mFrm.IsDisposed Then mFrm.Close()
+        If mDB.IsDBOpen Then mDB.Close()
+        Directory.Delete(mFolder, True)
+    End Sub
+
+#Region "Helpers"
+    Private Function FindControl(Of T As Control)(ByVal Name As String, Optional ByVal Parent As Control = Nothing) As T
+        Return CType(If(Parent, mFrm).Controls.Find(Name, True)(0), T)
+    End Function
+
+    ''' <summary>Calls a private member of frmMain (a handler or helper) with the given arguments.</summary>
+    Private Function CallMain(ByVal Name As String, ByVal ParamArray Args() As Object) As Object
+        Dim oMethod As MethodInfo = GetType(CCViewer.frmMain).GetMethods(BindingFlags.NonPublic Or BindingFlags.Instance).First(
+            Function(m) m.Name = Name AndAlso m.GetParameters.Length = Args.Length AndAlso
+                        m.GetParameters.Select(Function(p, i) Args(i) Is Nothing OrElse p.ParameterType.GetElementType() IsNot Nothing AndAlso p.ParameterType.GetElementType().IsInstanceOfType(Args(i)) OrElse p.ParameterType.IsInstanceOfType(Args(i))).All(Function(b) b))
+        Return oMethod.Invoke(mFrm, Args)
+    End Function
+
+    Private Sub Click(ByVal Handler As String)
+        CallMain(Handler, Nothing, EventArgs.Empty)
+    End Sub
+
+    ''' <summary>Runs Act on each dialog (a form other than frmMain) as soon as it is shown, in order.</summary>
+    Private Sub AnswerDialogs(ByVal ParamArray Acts() As Action(Of Form))
+        Dim intNext As Integer = 0
+        Dim oSeen As New List(Of Form)
+        Dim tmr As New Timer With {.Interval = 150}
+        AddHandler tmr.Tick, Sub()
+                                 Dim oDialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f IsNot mFrm AndAlso f.Visible AndAlso f.Modal AndAlso Not oSeen.Contains(f))
+                                 If oDialog Is Nothing Then Exit Sub
+                                 oSeen.Add(oDialog)
+                                 Dim act As Action(Of Form) = Acts(intNext)
+                                 intNext += 1
+                                 If intNext = Acts.Length Then tmr.Stop()
+                                 act(oDialog)
+                             End Sub
+        tmr.Start()
+    End Sub
+
+    ''' <summary>Answers a message box with Yes (or the given result).</summary>
+    Private Shared Function Answer(Optional ByVal Result As DialogResult = DialogResult.Yes) As Action(Of Form)
+        Return Sub(f) f.DialogResult = Result
+    End Function
+
+    Private Shared Function Press(ByVal ButtonName As String) As Action(Of Form)
+        Return Sub(f) CType(f.Controls.Find(ButtonName, True)(0), Button).PerformClick()
+    End Function
+
+    ''' <summary>Types Text into an input dialog (frmInputCombo) and presses OK.</summary>
+    Private Shared Function TypeIn(ByVal Text As String) As Action(Of Form)
+        Return Sub(f)
+                   CType(f.Controls.Find("comboInput", True)(0), ComboBox).Text = Text
+                   Press("btOK")(f)
+               End Sub
+    End Function
+
+    Private Function FindMenuItem(ByVal Name As String) As ToolStripMenuItem
+        Return CType(GetType(CCViewer.frmMain).GetField("_" & Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(mFrm), ToolStripMenuItem)
+    End Function
+
+    ''' <summary>Focuses the first episode in the episode list (the series must be shown).</summary>
+    Private Function FocusEpisode() As clsCCVEpisode
+        Dim oList As ListView = FindControl(Of ListView)("listEpisodes")
+        oList.FocusedItem = oList.Items(0)
+        oList.Items(0).Selected = True
+        Application.DoEvents()
+        Return oList.Items(0).Tag
+    End Function
+
+    Private Function SelectTab(ByVal Name As String) As ListView
+        Dim tabs As TabControl = FindControl(Of TabControl)("tabColList")
+        tabs.SelectedTab = tabs.TabPages(Name)
+        Return CType(tabs.SelectedTab.Controls(0), ListView)
+    End Function
+
+    ''' <summary>Focuses the profile in the All tab and shows it, as a click on it does.</summary>
+    Private Function ShowProfile(ByVal ID As String) As clsCCVProfile
+        Dim oList As ListView = SelectTab("All")
+        Dim oItem As ListViewItem = oList.Items.Cast(Of ListViewItem)().First(Function(i) TypeOf i.Tag Is clsCCVProfile AndAlso i.Tag.ProfileID = ID)
+        oList.FocusedItem = oItem
+        oItem.Selected = True
+        CallMain("ProfileClicked", oList, EventArgs.Empty)
+        Return oItem.Tag
+    End Function
+
+    ''' <summary>Shows the series in the TV tab and selects its first episode.</summary>
+    Private Function ShowSeries() As clsCCVTVShow
+        Dim oList As ListView = SelectTab("TV_Shows")
+        Dim oItem As ListViewItem = oList.Items.Cast(Of ListViewItem)().First(Function(i) i.Tag.SeriesID = mSeriesID)
+        oList.FocusedItem = oItem
+        oItem.Selected = True
+        CallMain("LoadTVShow", CType(oItem.Tag, clsCCVTVShow))
+        Application.DoEvents()
+        Return oItem.Tag
+    End Function
+
+    ''' <summary>The database as a new session sees it.</summary>
+    Private Function Reopened() As clsCCVDB
+        mDB.Close()
+        mDB.Open(mPath)
+        Return mDB
+    End Function
+
+    Private Function Count(ByVal SQL As String, ByVal ParamArray Values() As Object) As Integer
+        Return CInt(mDB.OpenRecordSet(SQL, Values).Rows.Count)
+    End Function
+#End Region
+
+    <Fact>
+    Public Sub AddWatchedEventIsInEvents()
+        ShowProfile(mProfileID)
+        AnswerDialogs(Sub(f)
+                          CType(f.Controls.Find("textComment", True)(0), TextBox).Text = "first time"
+                          Press("btOK")(f)
+                      End Sub)
+        Click("cmnuAddEvent_Click")
+
+        Reopened()
+        Dim dt As DataTable = mDB.OpenRecordSet("SELECT EventType, Comment FROM Events WHERE ProfileID = ?", mProfileID)
+        Assert.Equal(1, dt.Rows.Count)
+        Assert.Equal("Watched", dt.Rows(0)("EventType"))
+        Assert.Equal("first time", dt.Rows(0)("Comment"))
+    End Sub
+
+    <Fact>
+    Public Sub AddBorrowedEventSetsLoanDue()
+        mGlobals.GetField("intLoanPeriod").SetValue(Nothing, 14)
+        mDB.AddUser("Bob", "", "")
+        ShowProfile(mProfileID)
+        AnswerDialogs(Sub(f)
+                          CType(f.Controls.Find("comboEventType", True)(0), ComboBox).SelectedIndex = 1
+                          CType(f.Controls.Find("dateTimestamp", True)(0), DateTimePicker).Value = New Date(2024, 3, 1, 20, 0, 0)
+                          CType(f.Controls.Find("listUsers", True)(0), CheckedListBox).SetItemChecked(0, True)
+                          Press("btOK")(f)
+                      End Sub)
+        Click("cmnuAddEvent_Click")
+
+        Reopened()
+        Dim dt As DataTable = mDB.OpenRecordSet("SELECT UserID, LoanedDue FROM LoanInfo WHERE ProfileID = ?", mProfileID)
+        Assert.Equal("Bob", dt.Rows(0)("UserID"))
+        Assert.Equal(New Date(2024, 3, 15, 20, 0, 0), CDate(dt.Rows(0)("LoanedDue")))
+        Assert.Equal("Borrowed", mDB.OpenRecordSet("SELECT EventType FROM Events WHERE ProfileID = ?", mProfileID).Rows(0)("EventType"))
+    End Sub
+
+    <Fact>
+    Public Sub RemoveEventDeletesIt()
+        Dim oProfile As clsCCVProfile = mDB.GetProfiles.ItemByID(mProfileID)
+        oProfile.Events.AddEvent(New clsCCVEvent With {.EventType = "Borrowed", .Timestamp = New Date(2020, 1, 1)})
+        oProfile.Events.AddEvent(New clsCCVEvent With {.EventType = "Watched", .Timestamp = New Date(2020, 2, 1)})
+        oProfile.LoanInfo.LoanDue = New Date(2020, 1, 15)
+        mDB.SaveToDB(oProfile)
+        ShowProfile(mProfileID)
+        Dim grid As DataGridView = FindControl(Of DataGridView)("gridEvents")
+        grid.CurrentCell = grid.Rows(0).Cells(0)
+        AnswerDialogs(Answer())
+        Click("cmnuRemoveEvent_Click")
+
+        Reopened()
+        Dim dt As DataTable = mDB.OpenRecordSet("SELECT EventType FROM Events WHERE ProfileID = ?", mProfileID)
+        Assert.Equal(1, dt.Rows.Count)
+        Assert.Equal("Watched", dt.Rows(0)("EventType"))
+        ' Removing the Borrowed event ends the loan.
+        Assert.Equal(0, Count("SELECT ProfileID FROM LoanInfo WHERE ProfileID = ?", mProfileID))
+    End Sub
+
+    <Fact>
+    Public Sub AddProfileSavesTheNewProfile()
+        SelectTab("All")
+        AnswerDialogs(Sub(f)
+                          CType(f.Controls.Find("textTitle", True)(0), TextBox).Text = "Brazil"
+                          Press("btOK")(f)
+                      End Sub)
+        Click("cmnuAddProfile_Click")
+
+        Reopened()
+        Assert.Equal(1, Count("SELECT ProfileID FROM Profiles WHERE Title = ?", "Brazil"))
+    End Sub
+
+    <Fact>
+    Public Sub RemoveProfileDeletesItsRows()
+        ShowProfile(mProfileID)
+        AnswerDialogs(Answer())
+        Click("cmnuRemoveProfile_Click")
+
+        Reopened()
+        Assert.Equal(0, Count("SELECT ProfileID FROM Profiles WHERE ProfileID = ?", mProfileID))
+        Assert.Equal(0, Count("SELECT ProfileID FROM CastCrew WHERE ProfileID = ?", mProfileID))
+    End Sub
+
+    <Fact>
+    Public Sub QuickEditCollectionNumberByCaption()
+        ShowProfile(mProfileID)
+        AnswerDialogs(TypeIn("42"))
+        CallMain("QuickEditLabel", New Label With {.Tag = "Collection Number"}, EventArgs.Empty)
+
+        Reopened()
+        Assert.Equal("42", New clsCCVProfile(mProfileID).CollectionNumber)
+    End Sub
+
+    <Fact>
+    Public Sub EditIMDbLinkAndNamedLinkAreStored()
+        ShowProfile(mProfileID)
+        AnswerDialogs(TypeIn("tt0078748"))
+        Click("cmnuEditIMDbLink_Click")
+        Clipboard.Clear()
+        AnswerDialogs(TypeIn("Homepage"), TypeIn("http://alien.example/"))
+        Click("cmnuEditLink_Click")
+
+        Reopened()
+        Dim oInfos As clsCCVInfos = New clsCCVProfile(mProfileID).AdditionalInfos
+        Assert.Equal("tt0078748", oInfos.InfoValueByName("IMDb", ""))
+        Assert.Equal("http://alien.example/", oInfos.InfoValueByName("Homepage", ""))
+    End Sub
+
+    <Fact>
+    Public Sub LockItemOfTheLocksMenuIsStored()
+        ShowProfile(mProfileID)
+        Dim oItem As New ToolStripMenuItem("Title") With {.Tag = "Title"}
+        CallMain("LockItem_Clicked", oItem, EventArgs.Empty)
+
+        Reopened()
+        Assert.True(New clsCCVProfile(mProfileID).Locks.Contains("Title"))
+    End Sub
+
+    <Fact>
+    Public Sub PasteCoverImageWritesTheFrontCover()
+        mDB.CoverPath = Path.Combine(mFolder, "covers") & "/"
+        Directory.CreateDirectory(mDB.CoverPath)
+        Dim oProfile As clsCCVProfile = ShowProfile(mProfileID)
+        ' A scan file copied in a file manager (Mono's clipboard here holds no bitmaps, only text and file lists).
+        Dim strFile As String = Path.Combine(mFolder, "scan.jpg")
+        Call New Bitmap(20, 30).Save(strFile, Imaging.ImageFormat.Jpeg)
+        Dim colFiles As New Specialized.StringCollection
+        colFiles.Add(strFile)
+        Clipboard.SetFileDropList(colFiles)
+        Dim oItem As ToolStripMenuItem = FindMenuItem("cmnuPasteCoverImage")
+        Dim oMenu As ContextMenuStrip = CType(oItem.Owner, ContextMenuStrip)
+        ' As a right click on the front cover opens the menu (Mono's Show(Control, Point) leaves SourceControl empty).
+        Dim oPic As PictureBox = FindControl(Of PictureBox)("picFrontCover")
+        GetType(ContextMenuStrip).GetMethod("SetSourceControl", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oMenu, {oPic})
+        CallMain("cmnuPasteCoverImage_Click", oItem, EventArgs.Empty)
+
+        Assert.True(File.Exists(oProfile.GetFrontCoverPath()))
+        Assert.Equal(30, Image.FromFile(oProfile.GetFrontCoverPath()).Height)
+    End Sub
+
+    <Fact>
+    Public Sub FlaggedProfilesGetCollectionTypeAndLock()
+        Dim oList As ListView = SelectTab("All")
+        oList.CheckBoxes = True
+        oList.Items.Cast(Of ListViewItem)().First(Function(i) TypeOf i.Tag Is clsCCVProfile).Checked = True
+        AnswerDialogs(Sub(f)
+                          CType(f.Controls.Find("comboInput", True)(0), ComboBox).SelectedItem = "Title"
+                          Press("btOK")(f)
+                      End Sub)
+        Click("mnuEditFlaggedLocks_Click")
+        AnswerDialogs(TypeIn("Owned"))
+        Click("mnuEditFlaggedCollectionType_Click")
+
+        Reopened()
+        Dim oProfile As New clsCCVProfile(mProfileID)
+        Assert.Equal("Owned", oProfile.CollectionType)
+        Assert.True(oProfile.Locks.Contains("Title"))
+    End Sub
+
+    <Fact>
+    Public Sub RemoveFlaggedProfiles()
+        Dim oList As ListView = SelectTab("All")
+        oList.CheckBoxes = True
+        oList.Items.Cast(Of ListViewItem)().First(Function(i) TypeOf i.Tag Is clsCCVProfile).Checked = True
+        AnswerDialogs(Answer())
+        Click("mnuRemoveFlaggedProfiles_Click")
+
+        Reopened()
+        Assert.Equal(0, Count("SELECT ProfileID FROM Profiles"))
+    End Sub
+
+    <Fact>
+    Public Sub ReviewBarClickSetsTheRating()
+        ShowProfile(mProfileID)
+        Dim oBar As Control = FindControl(Of Control)("revFilm")
+        CallMain("revFilm_MouseClick", oBar, New MouseEventArgs(MouseButtons.Left, 1, CInt(oBar.Width * 0.7), 2, 0))
+
+        Reopened()
+        Assert.Equal(7, New clsCCVProfile(mProfileID).Review.Film)
+    End Sub
+
+    <Fact>
+    Public Sub TickedTagIsStored()
+        ShowProfile(mProfileID)
+        AnswerDialogs(TypeIn("Genre"))
+        Click("cmnuAddTag_Click")
+        Dim oTree As TreeView = FindControl(Of TreeView)("treeTags")
+        oTree.SelectedNode = oTree.Nodes("Genre")
+        AnswerDialogs(TypeIn("Horror"))
+        Click("cmnuAddChildTag_Click")
+        Dim oNode As TreeNode = oTree.Nodes("Genre").Nodes("Genre/Horror")
+        oNode.Checked = True
+        CallMain("treeTags_AfterCheck", oTree, New TreeViewEventArgs(oNode, TreeViewAction.ByMouse))
+
+        Reopened()
+        Dim oTags As clsCCVTags = New clsCCVProfile(mProfileID).Tags
+        Assert.True(oTags.Contains("Genre"))
+        Assert.True(oTags.Contains("Genre/Horror"))
+    End Sub
+
+    <Fact>
+    Public Sub LockEventsIsStored()
+        ShowProfile(mProfileID)
+        Click("cmnuLockEvents_Click")
+
+        Reopened()
+        Assert.True(New clsCCVProfile(mProfileID).Locks.Contains("Events"))
+    End Sub
+
+    <Fact>
+    Public Sub ShowLoanDueListsTheOverdueTitle()
+        Dim oProfile As clsCCVProfile = mDB.GetProfiles.ItemByID(mProfileID)
+        oProfile.Events.AddEvent(New clsCCVEvent With {.EventType = "Borrowed", .Timestamp = Now.AddDays(-20), .User = New clsCCVUser("Bob")})
+        oProfile.LoanInfo.LoanDue = Now.AddDays(-6)
+        mDB.SaveToDB(oProfile)
+        Dim oList As ListView = Nothing
+        AnswerDialogs(Sub(f)
+                          oList = CType(f.Controls(0), ListView)
+                          f.Close()
+                      End Sub)
+        Click("mnuShowLoanDue_Click")
+
+        Assert.Equal("Alien", oList.Items(0).Text)
+        Assert.Equal("Bob", oList.Items(0).SubItems(2).Text)
+        Assert.Equal("6", oList.Items(0).SubItems(3).Text.Trim)
+    End Sub
+
+    <Fact>
+    Public Sub EditEpisodeSavesTheTitle()
+        ShowSeries()
+        Dim oEpisode As clsCCVEpisode = FocusEpisode()
+        AnswerDialogs(Sub(f)
+                          CType(f.Controls.Find("textTitle", True)(0), TextBox).Text = "Pilot, Part 1"
+                          Press("btOK")(f)
+                      End Sub)
+        Click("cmnuEditEpisode_Click")
+
+        Reopened()
+        Assert.Equal("Pilot, Part 1", New clsCCVEpisode(oEpisode.EpisodeID).Title)
+    End Sub
+
+    <Fact>
+    Public Sub AddEpisodeCopiesThePreviousOne()
+        ShowSeries()
+        FocusEpisode()
+        AnswerDialogs(Press("btOK"))
+        Click("cmnuAddEpisode_Click")
+
+        Reopened()
+        Dim oShow As clsCCVTVShow = mDB.GetTVShows.ItemByID(mSeriesID)
+        Assert.Equal(2, oShow.Episodes.Count)
+        Dim oNew As clsCCVEpisode = oShow.Episodes.First(Function(ep) ep.EpisodeNumber = 2)
+        Assert.Equal("Season 1", oNew.Season)
+        Assert.Equal(New Date(2001, 3, 12), oNew.AirDate)
+        Assert.Equal("Ann Actor", oNew.Cast(0).FullName)
+        Assert.Equal("Dan Director", oNew.Crew(0).FullName)
+        Assert.Contains("Drama", oNew.Genres)
+    End Sub
+
+    <Fact>
+    Public Sub RemoveEpisodeDeletesIt()
+        ShowSeries()
+        Dim oEpisode As clsCCVEpisode = FocusEpisode()
+        AnswerDialogs(Answer())
+        Click("cmnuRemoveEpisode_Click")
+
+        Reopened()
+        Assert.Equal(0, Count("SELECT EpisodeID FROM Episodes WHERE EpisodeID = ?", oEpisode.EpisodeID))
+        Assert.Equal(0, Count("SELECT EpisodeID FROM TVCastCrew WHERE EpisodeID = ?", oEpisode.EpisodeID))
+    End Sub
+
+    <Fact>
+    Public Sub EpisodeLinkAndLockAreStored()
+        ShowSeries()
+        Dim oEpisode As clsCCVEpisode = FocusEpisode()
+        AnswerDialogs(TypeIn("tt0000001"))
+        Click("cmnuEditIMDbLinkEpisode_Click")
+        CallMain("LockItem_Clicked", New ToolStripMenuItem("Title") With {.Tag = "Title"}, EventArgs.Empty)
+
+        Reopened()
+        Dim oLoaded As New clsCCVEpisode(oEpisode.EpisodeID)
+        Assert.Equal("tt0000001", oLoaded.AdditionalInfos.InfoValueByName("IMDb", ""))
+        Assert.True(oLoaded.Locks.Contains("Title"))
+    End Sub
+
+    <Fact>
+    Public Sub CopySeasonCastAndEpisodeList()
+        ShowSeries()
+        FocusEpisode()
+        Click("cmnuCopyClipboardSeasonCast_Click")
+        Dim strCast As String = Clipboard.GetText
+        Click("cmnuCopyClipboardEpisodeList_Click")
+        Dim strList As String = Clipboard.GetText
+
+        Assert.Contains("Ann Actor", strCast)
+        Assert.Contains("1. Pilot", strCast)
+        Assert.StartsWith("Season 1" & vbCrLf & "1. Pilot" & vbCrLf, strList)
+    End Sub
+
+    <Fact>
+    Public Sub EditAddAndRemoveTVSeries()
+        ShowSeries()
+        AnswerDialogs(Sub(f)
+                          CType(f.Controls.Find("textTitle", True)(0), TextBox).Text = "Space Show II"
+                          Press("btOK")(f)
+                      End Sub)
+        Click("cmnuEditTVShow_Click")
+        AnswerDialogs(Sub(f)
+                          CType(f.Controls.Find("textTitle", True)(0), TextBox).Text = "Other Show"
+                          Press("btOK")(f)
+                      End Sub)
+        Click("cmnuAddTVShow_Click")
+        Assert.Equal("Space Show II", Reopened().OpenRecordSet("SELECT Title FROM TVSeries WHERE SeriesID = ?", mSeriesID).Rows(0)(0))
+        Assert.Equal(1, Count("SELECT SeriesID FROM TVSeries WHERE Title = ?", "Other Show"))
+
+        ShowSeries()
+        AnswerDialogs(Answer())
+        Click("cmnuRemoveTVSeries_Click")
+        Reopened()
+        Assert.Equal(0, Count("SELECT SeriesID FROM TVSeries WHERE SeriesID = ?", mSeriesID))
+        Assert.Equal(0, Count("SELECT EpisodeID FROM Episodes WHERE SeriesID = ?", mSeriesID))
+    End Sub
+
+    <Fact>
+    Public Sub CopiedCastPastesOverAnotherProfile()
+        ShowSeries()
+        FocusEpisode()
+        Click("cmnuCopyCastToClipboard_Click")
+        ShowProfile(mProfileID)
+        AnswerDialogs(Answer())
+        Click("mnuPasteCastFromClipboard_Click")
+        AnswerDialogs(Answer())
+        Click("cmnuPastAppendCast_Click")
+
+        Reopened()
+        Dim oCast As clsCCVCredits = New clsCCVProfile(mProfileID).Cast
+        Assert.Equal(2, oCast.Count)
+        Assert.Equal("Ann Actor", oCast(0).FullName)
+        Assert.Equal("Captain", oCast(1).Role)
+    End Sub
+
+    <Fact>
+    Public Sub CommonNameIsStoredAsAlias()
+        ShowProfile(mProfileID)
+        Dim oList As ListView = FindControl(Of ListView)("listCast")
+        oList.FocusedItem = oList.Items(0)
+        AnswerDialogs(TypeIn("Susan Weaver"))
+        Click("cmnuEditCommonNameCast_Click")
+
+        Reopened()
+        Assert.Equal("Susan Weaver", mDB.GetCommonName("Sigourney Weaver", 0))
+    End Sub
+
+    <Fact>
+    Public Sub CrosslinksEditorRewritesAliases()
+        mDB.ExecuteSQL("INSERT INTO Alias (AliasName, CommonName, BirthYear) VALUES (?, ?, ?)", "Siggy", "Sigourney Weaver", 1949)
+        AnswerDialogs(Sub(f)
+                          Dim oList As ListView = CType(f.Controls.Find("listCommonNames", True)(0), ListView)
+                          oList.FocusedItem = oList.Items(0)
+                          oList.Items(0).Selected = True
+                          AnswerDialogs(TypeIn("S. Weaver"))
+                          Press("btAddAlias")(f)
+                          Press("btOK")(f)
+                      End Sub)
+        Click("mnuEditCrosslinks_Click")
+
+        Reopened()
+        Assert.Equal(2, Count("SELECT AliasName FROM Alias WHERE CommonName = ? AND BirthYear = ?", "Sigourney Weaver", 1949))
+        Assert.Equal("Sigourney Weaver", mDB.GetCommonName("S. Weaver", 1949))
+    End Sub
+
+    <Fact>
+    Public Sub PersonClickListsAppearances()
+        ShowProfile(mProfileID)
+        Dim oList As ListView = FindControl(Of ListView)("listCast")
+        oList.FocusedItem = oList.Items(0)
+        CallMain("listCast_MouseUp", oList, New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
+
+        Dim oAppearances As ListView = FindControl(Of ListView)("listAppearances")
+        Assert.Contains("Alien", oAppearances.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
+    End Sub
+
+    <Fact>
+    Public Sub EditCastAddsAndMovesCredits()
+        ShowProfile(mProfileID)
+        AnswerDialogs(Sub(f)
+                          Dim grid As DataGridView = CType(f.Controls.Find("gridCredits", True)(0), DataGridView)
+                          grid.CurrentCell = grid.Rows(0).Cells(0)
+                          Press("btAdd")(f)
+                          ' The add opens the name cell's editor: type into it.
+                          grid.EditingControl.Text = "Tom Skerritt"
+                          grid.EndEdit()
+                          grid.CurrentRow.Cells(1).Value = "Dallas"
+                          Press("btMoveUp")(f)
+                          Press("btOK")(f)
+                      End Sub)
+        Click("cmnuEditCast_Click")
+
+        Reopened()
+        Dim oCast As clsCCVCredits = New clsCCVProfile(mProfileID).Cast
+        Assert.Equal({"Tom Skerritt", "Sigourney Weaver"}, oCast.Select(Function(c) c.FullName).ToArray)
+        Assert.Equal("Dallas", oCast(0).Role)
+    End Sub
+
+    <Fact>
+    Public Sub EditAdditionalInfoAddsAnInfo()
+        ShowProfile(mProfileID)
+        AnswerDialogs(Sub(f)
+                          AnswerDialogs(TypeIn("Shelf"))
+                          Press("btAddInfo")(f)
+                          CType(f.Controls.Find("textValue", True)(0), TextBox).Text = "B3"
+                          Press("btOK")(f)
+                      End Sub)
+        Click("cmnuEditAdditionalInfo_Click")
+
+        Reopened()
+        Assert.Equal("B3", New clsCCVProfile(mProfileID).AdditionalInfos.InfoValueByName("Shelf", ""))
+    End Sub
+
+    <Fact>
+    Public Sub AssignEpisodeToProfile()
+        ShowProfile(mProfileID)
+        AnswerDialogs(Sub(f)
+                          Dim oShows As ListView = CType(f.Controls.Find("listTVShows", True)(0), ListView)
+                          oShows.FocusedItem = oShows.Items(0)
+                          oShows.Items(0).Selected = True
+                          Dim oAvailable As ListView = CType(f.Controls.Find("listAvailableEpisodes", True)(0), ListView)
+                          oAvailable.Items(0).Selected = True
+                          Press("btAssign")(f)
+                          Press("btOK")(f)
+                      End Sub)
+        Click("cmnuAssignEpisodes_Click")
+
+        Reopened()
+        Assert.Equal(1, Count("SELECT EpisodeID FROM Profile2Episodes WHERE ProfileID = ?", mProfileID))
+    End Sub
+
+    <Fact>
+    Public Sub CrewMappingEditorStoresANewRole()
+        AnswerDialogs(Sub(f)
+                          Dim tFrm As Type = f.GetType()
+                          AnswerDialogs(TypeIn("Stunts"))
+                          tFrm.GetMethod("cmnuAddCategory_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {Nothing, EventArgs.Empty})
+                          Dim oTree As TreeView = CType(f.Controls.Find("treeCrewMap", True)(0), TreeView)
+                          oTree.SelectedNode = oTree.Nodes("Stunts")
+                          AnswerDialogs(TypeIn("Stunt Double"))
+                          tFrm.GetMethod("cmnuAddCrewRole_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {Nothing, EventArgs.Empty})
+                          AnswerDialogs(Answer())
+                          f.Close()
+                      End Sub)
+        Click("mnuEditCrewMapping_Click")
+
+        Reopened()
+        Assert.Contains("Stunt Double=Stunts", mDB.ReadDbInfo("CrewMapping").Split("|"c))
+        Assert.Equal("Stunts", mDB.CrewMapping("Stunt Double"))
+    End Sub
+
+    <Fact>
+    Public Sub RemoveTagRemovesItEverywhere()
+        ShowProfile(mProfileID)
+        AnswerDialogs(TypeIn("Old"))
+        Click("cmnuAddTag_Click")
+        Dim oTree As TreeView = FindControl(Of TreeView)("treeTags")
+        oTree.Nodes("Old").Checked = True
+        CallMain("treeTags_AfterCheck", oTree, New TreeViewEventArgs(oTree.Nodes("Old"), TreeViewAction.ByMouse))
+        Assert.Equal(1, Count("SELECT ProfileID FROM Tags WHERE ProfileID = ?", mProfileID))
+        oTree.SelectedNode = oTree.Nodes("Old")
+        AnswerDialogs(Answer())
+        Click("cmnuRemoveTag_Click")
+
+        Reopened()
+        Assert.Equal(0, Count("SELECT ProfileID FROM Tags WHERE ProfileID = ?", mProfileID))
+    End Sub
+End Class

@@ -1,0 +1,181 @@
+Imports System.Drawing
+Imports System.Reflection
+
+''' <summary>
+''' Report jobs: the SQL query window, charts, the offline HTML export and the cover strips, run
+''' through the program's forms and handlers on the DVD Profiler sample import.
+''' </summary>
+Public Class ReportJobTests
+    Implements IDisposable
+
+    Private Const cFlags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+    Private ReadOnly mFolder As String = Path.Combine(Path.GetTempPath(), "ccvreport_" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly mPath As String = Path.Combine(mFolder, "report.db3")
+    Private ReadOnly mDB As New clsCCVDB
+    Private ReadOnly mGlobals As Type = GetType(CCViewer.frmMain).Assembly.GetType("CCViewer.Globals")
+    Private ReadOnly mOldDocFolder As String
+
+    Public Sub New()
+        For Each strFolder As String In {"Covers", "Headshots", "Docs/Charts", "Docs/Scripts", "Docs/Skins", "Export"}
+            Directory.CreateDirectory(Path.Combine(mFolder, strFolder))
+        Next
+        mDB.CreateDatabase(mPath)
+        mDB.CoverPath = Path.Combine(mFolder, "Covers") & "/"
+        mDB.HeadshotFolderPath = Path.Combine(mFolder, "Headshots")
+        mDB.ImportProfiler3XML(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "Data", "profiler-sample.xml"))
+        Using bmp As New Bitmap(400, 130), bmp2 As New Bitmap(260, 130)
+            bmp.Save(Path.Combine(mFolder, "Covers", "0001f.jpg"), Imaging.ImageFormat.Jpeg)
+            bmp.Save(Path.Combine(mFolder, "Covers", "0002f.jpg"), Imaging.ImageFormat.Jpeg)
+            bmp2.Save(Path.Combine(mFolder, "Covers", "0003f.jpg"), Imaging.ImageFormat.Jpeg)
+            bmp2.Save(Path.Combine(mFolder, "Headshots", "John Q. Public(1950).jpg"), Imaging.ImageFormat.Jpeg)
+        End Using
+        mGlobals.GetField("mDB").SetValue(Nothing, mDB)
+        mGlobals.GetField("AppFolder").SetValue(Nothing, Path.GetDirectoryName(New Uri(GetType(CCViewer.frmMain).Assembly.CodeBase).LocalPath) & "\")
+        mOldDocFolder = CStr(mGlobals.GetField("DocFolder").GetValue(Nothing))
+        mGlobals.GetField("DocFolder").SetValue(Nothing, Path.Combine(mFolder, "Docs") & "\")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        mGlobals.GetField("DocFolder").SetValue(Nothing, mOldDocFolder)
+        If mDB.IsDBOpen Then mDB.Close()
+        Directory.Delete(mFolder, True)
+    End Sub
+
+    Private Shared Function Find(Of T As Control)(ByVal frm As Form, ByVal Name As String) As T
+        Return CType(frm.Controls.Find(Name, True)(0), T)
+    End Function
+
+    Private Shared Sub Invoke(ByVal Target As Object, ByVal Method As String, ByVal ParamArray Args() As Object)
+        Target.GetType().GetMethod(Method, cFlags).Invoke(Target, Args)
+    End Sub
+
+    <Fact>
+    Public Sub SqlQueryWindowRunsAnUpdateAndListsTheResultRows()
+        Using frm As New CCViewer.frmSQLQueries With {.SQLQueries = mDB.GetSQLQueries}
+            frm.Show()
+            Dim textSQL As RichTextBox = Find(Of RichTextBox)(frm, "textSQL")
+            textSQL.Text = "update Profiles set Notes = 'seen' where ProfileID = '0003'"
+            Invoke(frm, "SendQuery")
+            textSQL.Text = "SELECT ProfileID, Title, Notes FROM Profiles ORDER BY ProfileID"
+            Invoke(frm, "SendQuery")
+
+            Dim listResult As ListView = Find(Of ListView)(frm, "listQueryResult")
+            Assert.Equal("", Find(Of Label)(frm, "labelError").Text)
+            Assert.Equal({"ProfileID", "Title", "Notes"}, listResult.Columns.Cast(Of ColumnHeader).Select(Function(c) c.Text).ToArray)
+            Assert.Equal({"0001", "0002", "0003"}, listResult.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray)
+            Assert.Equal("Other Film", listResult.Items(2).SubItems(1).Text)
+            Assert.Equal("seen", listResult.Items(2).SubItems(2).Text)
+            ' A result with a ProfileID column may be saved as a filter.
+            Assert.True(Find(Of CheckBox)(frm, "chkIsFilter").Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ChartOfASavedQueryBindsTheQueryRowsAsPoints()
+        mDB.SaveToDB(New clsCCVSQLQuery With {.Name = "Per case", .Statement = "SELECT ColType, COUNT(*) AS N FROM Profiles GROUP BY ColType ORDER BY ColType"})
+        Using frm As New CCViewer.frmStatistics
+            frm.Show()
+            Application.DoEvents()
+            Dim listQueries As ListView = Find(Of ListView)(frm, "listSQLQueries")
+            listQueries.Items(0).Selected = True
+            Find(Of ComboBox)(frm, "comboSourceX").SelectedItem = "ColType"
+            Find(Of ComboBox)(frm, "comboSourceY").SelectedItem = "N"
+
+            Dim chart As DataVisualization.Charting.Chart = Find(Of DataVisualization.Charting.Chart)(frm, "chart")
+            Dim oSeries As DataVisualization.Charting.Series = chart.Series(0)
+            Assert.Equal("ColType", oSeries.XValueMember)
+            Assert.Equal("N", oSeries.YValueMembers)
+            Dim lstPoints As List(Of String) = CType(chart.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) r(oSeries.XValueMember).ToString & "=" & r(oSeries.YValueMembers).ToString).ToList
+            Assert.Equal({"Owned=2", "WishList=1"}, lstPoints.ToArray)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ChartFileShipsAndItsImageIsSaved()
+        Using frm As New CCViewer.frmStatistics
+            frm.Show()
+            Application.DoEvents()
+            Dim treeCharts As TreeView = Find(Of TreeView)(frm, "treeCharts")
+            Dim oNode As TreeNode = treeCharts.Nodes(0).Nodes(0)
+            Assert.Equal("Profiles per Media Type", oNode.Text)
+            Invoke(frm, "treeCharts_NodeMouseClick", treeCharts, New TreeNodeMouseClickEventArgs(oNode, MouseButtons.Left, 1, 0, 0))
+
+            Dim chart As DataVisualization.Charting.Chart = Find(Of DataVisualization.Charting.Chart)(frm, "chart")
+            Assert.Equal("Profiles per Media Type", chart.Titles(0).Text)
+            Assert.Equal(3, CType(chart.DataSource, DataTable).Rows.Count)
+            Dim strImage As String = Path.Combine(mFolder, "chart.png")
+            chart.SaveImage(strImage, Imaging.ImageFormat.Png)
+            Using img As Image = Image.FromFile(strImage)
+                Assert.Equal(chart.Width, img.Width)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HtmlExportWritesIndexListAndProfilePagesWithCast()
+        Dim strExport As String = Path.Combine(mFolder, "Export")
+        mDB.WriteDbInfo("HTML_ExportPath", strExport)
+        mDB.WriteDbInfo("HTML_Skin", "Plain")
+        Using frm As New CCViewer.frmHTMLExport With {.CCVDB = mDB}
+            frm.Show()
+            Invoke(frm, "btStart_Click", Nothing, EventArgs.Empty)
+            For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) TypeOf f Is CCViewerUI.frmProgress).ToList
+                frmOpen.Dispose()
+            Next
+        End Using
+
+        Assert.True(File.Exists(Path.Combine(strExport, "index.html")))
+        Assert.Contains("Sample Part One", File.ReadAllText(Path.Combine(strExport, "list.html")))
+        Dim strPage As String = File.ReadAllText(Path.Combine(strExport, "Profiles", "0002.html"))
+        Assert.Contains("<title>Sample Part One</title>", strPage)
+        Assert.Contains("John Q. Public</a> as Hero", strPage)
+        Assert.Contains("../Headshots/John%20Q.%20Public(1950).jpg", strPage)
+        Assert.True(File.Exists(Path.Combine(strExport, "Headshots", "John Q. Public(1950).jpg")))
+        Assert.True(File.Exists(Path.Combine(strExport, "Covers", "0002f.jpg")))
+        Assert.Equal(3, File.ReadAllText(Path.Combine(strExport, "Checks.xml")).Split({"<Check "}, StringSplitOptions.None).Length - 1)
+        ' Crosslinks list people, not the cast dividers ([DivGroup] "Main Cast").
+        Assert.Contains("'john_q._public':[""0002""]", File.ReadAllText(Path.Combine(strExport, "crosslink", "people-jo.js")))
+        Assert.DoesNotContain("main_cast", File.ReadAllText(Path.Combine(strExport, "crosslink", "people-ma.js")))
+    End Sub
+
+    <Fact>
+    Public Sub LastWatchedStripPutsTheWatchedCoversSideBySide()
+        mDB.ExecuteSQL("INSERT INTO Events (ProfileID, UserID, EventType, EventTimeStamp, Comment) VALUES (?, ?, ?, ?, ?)", "0003", "", "Watched", New Date(2011, 1, 1), "")
+        Dim strStrip As String = Path.Combine(mFolder, "strip.png")
+        Dim frm As New CCViewer.frmMain
+        ' The save dialog is answered from a timer: the file name box gets the path, then Save.
+        Dim tmrAnswer As New Timer With {.Interval = 300}
+        AddHandler tmrAnswer.Tick,
+            Sub()
+                For Each frmDialog As Form In Application.OpenForms
+                    Dim lstControls As New List(Of Control)
+                    Dim stack As New Stack(Of Control)(frmDialog.Controls.Cast(Of Control))
+                    While stack.Count > 0
+                        Dim c As Control = stack.Pop()
+                        lstControls.Add(c)
+                        For Each child As Control In c.Controls
+                            stack.Push(child)
+                        Next
+                    End While
+                    Dim btSave As Button = lstControls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Save")
+                    Dim comboName As ComboBox = lstControls.OfType(Of ComboBox).FirstOrDefault(Function(b) b.Text = "lastwatched.jpg")
+                    If btSave IsNot Nothing AndAlso comboName IsNot Nothing Then
+                        tmrAnswer.Stop()
+                        comboName.Text = strStrip
+                        btSave.PerformClick()
+                        Exit For
+                    End If
+                Next
+            End Sub
+        tmrAnswer.Start()
+        Invoke(frm, "mnuCreateLastWatchedPic_Click", Nothing, EventArgs.Empty)
+        tmrAnswer.Dispose()
+        frm.Dispose()
+
+        ' Covers 400x130 (0001) and 260x130 (0003) at height 65 are 200 and 130 wide, 2 pixels apart.
+        Using img As Image = Image.FromFile(strStrip)
+            Assert.Equal(332, img.Width)
+            Assert.True(img.Height > 65)
+        End Using
+    End Sub
+End Class

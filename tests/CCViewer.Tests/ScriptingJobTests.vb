@@ -1,0 +1,174 @@
+Imports System.Net
+Imports System.Reflection
+Imports CCViewerUI
+
+''' <summary>
+''' Scripting and macros, a copying online update, the About box and the exit, through the program's
+''' forms. The program's Documents folder (Globals.DocFolder) is pointed at a temporary folder.
+''' Like the program, they need MONO_IOMAP=all.
+''' </summary>
+Public Class ScriptingJobTests
+    Implements IDisposable
+
+    Private ReadOnly mFolder As String = Path.Combine(Path.GetTempPath(), "ccvscript_" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly mGlobals As Type = GetType(CCViewer.frmMain).Assembly.GetType("CCViewer.Globals")
+    Private ReadOnly mOldDocFolder As Object = mGlobals.GetField("DocFolder").GetValue(Nothing)
+    Private ReadOnly mOldDB As Object = mGlobals.GetField("mDB").GetValue(Nothing)
+    Private ReadOnly mDB As New clsCCVDB
+
+    Public Sub New()
+        Directory.CreateDirectory(Path.Combine(mFolder, "Scripts"))
+        mDB.CreateDatabase(Path.Combine(mFolder, "scripting.db3"))
+        ' Mono's WebBrowser has no engine (no Document), so the Overview tab is hidden as View > Tabs does.
+        mDB.WriteDbInfo("ShowOverview", "0")
+        mGlobals.GetField("mDB").SetValue(Nothing, mDB)
+        mGlobals.GetField("DocFolder").SetValue(Nothing, mFolder & "\")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        mGlobals.GetField("DocFolder").SetValue(Nothing, mOldDocFolder)
+        mGlobals.GetField("mDB").SetValue(Nothing, mOldDB)
+        mDB.Close()
+        Directory.Delete(mFolder, True)
+    End Sub
+
+    Private Shared Function FindControl(Of T As Control)(frm As Form, Name As String) As T
+        Return CType(frm.Controls.Find(Name, True)(0), T)
+    End Function
+
+    ''' <summary>Runs Job while a timer hands the first shown form of type TDialog on this thread (other than Skip) to Answer.</summary>
+    Private Shared Sub WithDialog(Of TDialog As Form)(Answer As Action(Of TDialog), Job As Action, Optional Skip As Form = Nothing)
+        Dim oTimer As New Timer With {.Interval = 100}
+        AddHandler oTimer.Tick, Sub()
+                                    Dim oDialog As TDialog = Application.OpenForms.OfType(Of TDialog)().FirstOrDefault(Function(f) Not f.InvokeRequired AndAlso f.Visible AndAlso f IsNot Skip)
+                                    If oDialog Is Nothing Then Exit Sub
+                                    oTimer.Stop()
+                                    Answer(oDialog)
+                                End Sub
+        oTimer.Start()
+        Job()
+        oTimer.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ScriptSavedAsIsListedAndOpenedAgain()
+        Dim strScript As String = "rem counts the profiles" & vbLf & "MsgBox CCVDB.GetProfiles().Count"
+        Dim frm As New CCViewer.frmScripting
+        frm.Show()
+        Dim textScript As RichTextBox = FindControl(Of RichTextBox)(frm, "textScript")
+        textScript.Text = strScript
+        WithDialog(Of frmInputCombo)(Sub(dlg)
+                                          dlg.InputText = "Count/Profiles"
+                                          FindControl(Of Button)(dlg, "btOK").PerformClick()
+                                      End Sub,
+                                      Sub() FindControl(Of Button)(frm, "btSaveScriptAs").PerformClick())
+        frm.Close()
+
+        ' The name loses the character a file name can't hold.
+        Assert.Equal(strScript, File.ReadAllText(Path.Combine(mFolder, "Scripts", "CountProfiles.ccv-s")))
+        frm = New CCViewer.frmScripting
+        frm.Show()
+        Dim comboScripts As ComboBox = FindControl(Of ComboBox)(frm, "comboScripts")
+        Assert.Equal(2, comboScripts.Items.Count)
+        comboScripts.SelectedItem = "CountProfiles"
+        textScript = FindControl(Of RichTextBox)(frm, "textScript")
+        Assert.Equal(strScript, textScript.Text)
+        ' The highlighting marks the CCVDB object only.
+        textScript.Select(textScript.Text.IndexOf("CCVDB"), 5)
+        Assert.Equal(Drawing.Color.Blue.ToArgb(), textScript.SelectionColor.ToArgb())
+        textScript.Select(textScript.Text.IndexOf("GetProfiles"), 11)
+        Assert.Equal(textScript.ForeColor.ToArgb(), textScript.SelectionColor.ToArgb())
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RunScriptClearsTheResultsAndReportsTheEngineError()
+        mDB.FilteredProfileIDs.Add("1")
+        Dim strTitle As String = Nothing
+        Dim frm As New CCViewer.frmScripting
+        frm.Show()
+        ' No VBScript engine here: the run ends in the program's "Scripting Error" message.
+        WithDialog(Of Form)(Sub(dlg)
+                                 strTitle = dlg.Text
+                                 dlg.Close()
+                             End Sub,
+                             Sub() FindControl(Of Button)(frm, "btRunScript").PerformClick(), frm)
+        frm.Close()
+
+        Assert.Equal("Scripting Error", strTitle)
+        Assert.Empty(mDB.FilteredProfileIDs)
+    End Sub
+
+    <Fact>
+    Public Sub ScriptUpdateCopiesTheScriptIntoTheScriptsFolder()
+        Dim oServer As New UpdateServer.clsUpdateServer(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "www"), 0)
+        Dim oOldProxy As IWebProxy = WebRequest.DefaultWebProxy
+        Dim oTools As New clsCCVTools With {.CCVDB = mDB}
+        ' The update copies to Documents\CCViewer3\Scripts, the folder the program makes at start.
+        Dim strScripts As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\CCViewer3\Scripts\"
+        Dim strTarget As String = strScripts & "Count Profiles.ccv-s"
+        Dim bExisted As Boolean = File.Exists(strTarget)
+        Directory.CreateDirectory(strScripts)
+        Directory.CreateDirectory(Path.GetTempPath() & "CCViewer3\")
+        oServer.Start()
+        WebRequest.DefaultWebProxy = New WebProxy(oServer.ProxyAddress)
+        Try
+            WithDialog(Of frmSelection)(Sub(dlg) FindControl(Of Button)(dlg, "btOK").PerformClick(),
+                                        Sub() oTools.DownloadCCVData("Script"))
+
+            Assert.True(File.Exists(strTarget))
+            Assert.Contains("CCVDB", File.ReadAllText(strTarget))
+            Assert.Equal("20240601", mDB.ReadDbInfo("LastScriptUpdate"))
+        Finally
+            WebRequest.DefaultWebProxy = oOldProxy
+            oServer.Stop()
+            For Each oProgress As Form In Application.OpenForms.OfType(Of frmProgress)().ToList()
+                oProgress.Dispose()
+            Next
+            If Not bExisted AndAlso File.Exists(strTarget) Then File.Delete(strTarget)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub StartCopiesTheMacrosAndExitSavesTheState()
+        Dim oProfile As New clsCCVProfile With {.Title = "Alien", .SortTitle = "Alien"}
+        mDB.SaveToDB(oProfile)
+        mGlobals.GetField("AppFolder").SetValue(Nothing, Path.GetDirectoryName(New Uri(GetType(CCViewer.frmMain).Assembly.CodeBase).LocalPath) & "\")
+        Dim frm As New CCViewer.frmMain
+        Dim exForm As Exception = Nothing
+        Dim hError As New Threading.ThreadExceptionEventHandler(
+            Sub(sender, e)
+                exForm = e.Exception
+                GetType(CCViewer.frmMain).GetField("mFormInitializing", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, False)
+            End Sub)
+        AddHandler Application.ThreadException, hError
+        frm.Show()
+        Dim tabs As TabControl = FindControl(Of TabControl)(frm, "tabColList")
+        Dim swWait As Stopwatch = Stopwatch.StartNew()
+        While Not tabs.TabPages.ContainsKey("TV_Shows") AndAlso swWait.Elapsed.TotalSeconds < 60
+            Application.DoEvents()
+        End While
+        ' The bundled event macros are copied to Documents\CCViewer3\Macros and loaded from there.
+        Assert.True(File.Exists(Path.Combine(mFolder, "Macros", "Events.ccv-m")))
+
+        ' Exit runs OnShutDown, saves the layout into the database and closes it.
+        frm.Close()
+        RemoveHandler Application.ThreadException, hError
+        Assert.Null(exForm)
+        Assert.False(mDB.IsDBOpen)
+        mDB.Open(Path.Combine(mFolder, "scripting.db3"))
+        Assert.Equal("All", mDB.ReadDbInfo("LastColTab"))
+    End Sub
+
+    <Fact>
+    Public Sub AboutBoxShowsTitleVersionAndCopyright()
+        Dim frm As New CCViewer.frmSplash
+        frm.Show()
+        Dim oVersion As Version = GetType(CCViewer.frmSplash).Assembly.GetName().Version
+
+        Assert.Equal("CCViewer", FindControl(Of Label)(frm, "ApplicationTitle").Text)
+        Assert.Contains(oVersion.Major & "." & oVersion.Minor & "." & oVersion.Revision, FindControl(Of Label)(frm, "Version").Text)
+        Assert.Equal("Copyright © 2024 the CCViewer authors", FindControl(Of Label)(frm, "Copyright").Text)
+        frm.Close()
+    End Sub
+End Class
