@@ -196,6 +196,7 @@ Public Class frmManageHeadshots
                     Dim intLength2 As Integer = objFileInfo2.Length
                     If (intLength1 = intLength2) Then
                         System.IO.File.Delete(IO.Path.Combine(mDB.HeadshotFolderPath, objPersonHeadshot.Value.PicNames(j)))
+                        listFiles.Items.Remove(IO.Path.GetFileNameWithoutExtension(objPersonHeadshot.Value.PicNames(j)))
                         objPersonHeadshot.Value.PicNames.RemoveAt(j)
                         intCounterDeleted += 1
                     End If

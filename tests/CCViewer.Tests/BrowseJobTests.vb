@@ -1,5 +1,4 @@
 Imports System.Drawing
-Imports System.Reflection
 
 ''' <summary>
 ''' Browsing jobs of the main window (show a profile, series or episode, sort, go to, random,
@@ -7,19 +6,14 @@ Imports System.Reflection
 ''' Profiler sample import plus a small TV series. Dialogs are answered from a timer.
 ''' </summary>
 Public Class BrowseJobTests
-    Implements IDisposable
+    Inherits MainFormFixture
 
-    Private ReadOnly mFolder As String = Path.Combine(Path.GetTempPath(), "ccvbrowse_" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly mPath As String = Path.Combine(mFolder, "browse.db3")
-    Private ReadOnly mDB As New clsCCVDB
-    Private ReadOnly mGlobals As Type = GetType(CCViewer.frmMain).Assembly.GetType("CCViewer.Globals")
-    Private mFrm As CCViewer.frmMain
     Private mSeriesID As String
 
     Public Sub New()
+        MyBase.New("ccvbrowse_", "browse.db3")
         Directory.CreateDirectory(Path.Combine(mFolder, "Covers"))
         Directory.CreateDirectory(Path.Combine(mFolder, "Headshots"))
-        mDB.CreateDatabase(mPath)
         mDB.CoverPath = Path.Combine(mFolder, "Covers") & "/"
         mDB.HeadshotFolderPath = Path.Combine(mFolder, "Headshots")
         mDB.ImportProfiler3XML(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "Data", "profiler-sample.xml"))
@@ -47,23 +41,7 @@ Public Class BrowseJobTests
         mDB.WriteDbInfo("ShowOverview", "0")
         mDB.Close()
         mDB.Open(mPath)
-        mGlobals.GetField("mDB").SetValue(Nothing, mDB)
-        mGlobals.GetField("AppFolder").SetValue(Nothing, Path.GetDirectoryName(New Uri(GetType(CCViewer.frmMain).Assembly.CodeBase).LocalPath) & "\")
-        mFrm = New CCViewer.frmMain
-        Dim hError As New Threading.ThreadExceptionEventHandler(Sub(sender, e) GetType(CCViewer.frmMain).GetField("mFormInitializing", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(mFrm, False))
-        AddHandler Application.ThreadException, hError
-        mFrm.Show()
-        Dim swWait As Stopwatch = Stopwatch.StartNew()
-        While Not Tabs.TabPages.ContainsKey("TV_Shows") AndAlso swWait.Elapsed.TotalSeconds < 60
-            Application.DoEvents()
-        End While
-        RemoveHandler Application.ThreadException, hError
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        If Not mFrm.IsDisposed Then mFrm.Close()
-        If mDB.IsDBOpen Then mDB.Close()
-        Directory.Delete(mFolder, True)
+        ShowMainForm()
     End Sub
 
 #Region "Helpers"
@@ -73,28 +51,14 @@ Public Class BrowseJobTests
         End Get
     End Property
 
-    Private Function Find(Of T As Control)(ByVal Name As String) As T
-        Return CType(mFrm.Controls.Find(Name, True)(0), T)
-    End Function
-
     ''' <summary>A designer field of frmMain (also for tab pages and menu items not in Controls).</summary>
     Private Function Field(Of T)(ByVal Name As String) As T
-        Return CType(GetType(CCViewer.frmMain).GetField("_" & Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(mFrm), T)
+        Return CType(GetType(CCViewer.frmMain).GetField("_" & Name, cFlags).GetValue(mFrm), T)
     End Function
-
-    Private Function CallMain(ByVal Name As String, ByVal ParamArray Args() As Object) As Object
-        Dim oMethod As MethodInfo = GetType(CCViewer.frmMain).GetMethods(BindingFlags.NonPublic Or BindingFlags.Instance).First(
-            Function(m) m.Name = Name AndAlso m.GetParameters.Length = Args.Length)
-        Return oMethod.Invoke(mFrm, Args)
-    End Function
-
-    Private Sub Click(ByVal Handler As String)
-        CallMain(Handler, Nothing, EventArgs.Empty)
-    End Sub
 
     ''' <summary>What the detail panes show now (a profile, an episode).</summary>
     Private Function Shown() As Object
-        Return GetType(CCViewer.frmMain).GetField("mLastSelectedProfileOrEpisode", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(mFrm)
+        Return GetType(CCViewer.frmMain).GetField("mLastSelectedProfileOrEpisode", cFlags).GetValue(mFrm)
     End Function
 
     Private Function SelectTab(ByVal Name As String) As ListView
@@ -114,18 +78,6 @@ Public Class BrowseJobTests
         CallMain("ProfileClicked", List, EventArgs.Empty)
     End Sub
 
-    ''' <summary>Runs Act on the next modal dialog as soon as it is shown.</summary>
-    Private Sub AnswerDialog(ByVal Act As Action(Of Form))
-        Dim tmr As New Timer With {.Interval = 150}
-        AddHandler tmr.Tick, Sub()
-                                 Dim oDialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f IsNot mFrm AndAlso f.Visible AndAlso f.Modal)
-                                 If oDialog Is Nothing Then Exit Sub
-                                 tmr.Stop()
-                                 Act(oDialog)
-                             End Sub
-        tmr.Start()
-    End Sub
-
     ''' <summary>Ticks the tag nodes in frmFilter and presses OK.</summary>
     Private Shared Function TickTags(ByVal ParamArray Tags() As String) As Action(Of Form)
         Return Sub(f)
@@ -133,15 +85,7 @@ Public Class BrowseJobTests
                    For Each strTag As String In Tags
                        tv.Nodes.Find(strTag, True)(0).Checked = True
                    Next
-                   CType(f.Controls.Find("btOK", True)(0), Button).PerformClick()
-               End Sub
-    End Function
-
-    ''' <summary>Picks Text in an input dialog (frmInputCombo) and presses OK.</summary>
-    Private Shared Function TypeIn(ByVal Text As String) As Action(Of Form)
-        Return Sub(f)
-                   CType(f.Controls.Find("comboInput", True)(0), ComboBox).Text = Text
-                   CType(f.Controls.Find("btOK", True)(0), Button).PerformClick()
+                   Press("btOK")(f)
                End Sub
     End Function
 #End Region
@@ -237,10 +181,10 @@ Public Class BrowseJobTests
 
     <Fact>
     Public Sub GotoProfileFindsTitleAndUPC()
-        AnswerDialog(TypeIn("Sample Box"))
+        AnswerDialogs(TypeIn("Sample Box"))
         Click("mnuGotoProfile_Click")
         Assert.Equal("0001", Shown().ProfileID)
-        AnswerDialog(TypeIn("678903"))
+        AnswerDialogs(TypeIn("678903"))
         Click("mnuGotoProfile_Click")
         Assert.Equal("0003", Shown().ProfileID)
     End Sub
@@ -248,7 +192,7 @@ Public Class BrowseJobTests
     <Fact>
     Public Sub RandomProfileIsShown()
         Dim listAll As ListView = SelectTab("All")
-        GetType(CCViewer.frmMain).GetField("mLastSelectedProfileOrEpisode", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(mFrm, Nothing)
+        GetType(CCViewer.frmMain).GetField("mLastSelectedProfileOrEpisode", cFlags).SetValue(mFrm, Nothing)
         Click("mnuSelectRandomProfile_Click")
         Assert.NotNull(Shown())
         Assert.Same(listAll.FocusedItem.Tag, Shown())
@@ -266,7 +210,7 @@ Public Class BrowseJobTests
 
     <Fact>
     Public Sub FilterByTagsListsTheTaggedProfiles()
-        AnswerDialog(TickTags("Genre/Drama"))
+        AnswerDialogs(TickTags("Genre/Drama"))
         Click("mnuFilterByTags_Click")
         Assert.Equal({"Sample Part One"}, Titles("Filtered").ToArray)
         Assert.Equal("Filtered", Tabs.SelectedTab.Name)
@@ -274,7 +218,7 @@ Public Class BrowseJobTests
 
     <Fact>
     Public Sub FilterEpisodesByTagsListsTheSeriesWithTheTaggedEpisode()
-        AnswerDialog(TickTags("Best"))
+        AnswerDialogs(TickTags("Best"))
         Click("mnuFilterEpisodes_Click")
         Dim listTV As ListView = CType(Tabs.TabPages("FilteredTV").Controls(0), ListView)
         Dim oShow As clsCCVTVShow = Assert.Single(listTV.Items.Cast(Of ListViewItem)).Tag
@@ -284,7 +228,7 @@ Public Class BrowseJobTests
     <Fact>
     Public Sub SavedFilterAsksForItsVariableAndRemoveDropsTheTabs()
         Dim mnuFilter As ToolStripItem = Field(Of ToolStripMenuItem)("mnuFilterProfiles").DropDownItems.Cast(Of ToolStripItem).First(Function(i) i.Text = "By year")
-        AnswerDialog(TypeIn("1999"))
+        AnswerDialogs(TypeIn("1999"))
         mnuFilter.PerformClick()
         Assert.Equal({"Other Film"}, Titles("Filtered").ToArray)
 
@@ -321,7 +265,7 @@ Public Class BrowseJobTests
         CallMain("AddChildProfilesToList", listAll.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Sample Box"))
         ClickRow(listAll, "Sample Part One")
         Dim szShown As Size
-        AnswerDialog(Sub(f)
+        AnswerDialogs(Sub(f)
                          szShown = CType(f.Controls(0), PictureBox).Image.Size
                          f.Close()
                      End Sub)

@@ -2,19 +2,10 @@
 ''' The database core: creating, settings, SQL, grid editing, translation and events.
 ''' </summary>
 Public Class CoreTests
-    Implements IDisposable
-
-    Private ReadOnly mFolder As String = Path.Combine(Path.GetTempPath(), "ccvtest_" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly mDB As New clsCCVDB
+    Inherits MainFormFixture
 
     Public Sub New()
-        Directory.CreateDirectory(mFolder)
-        mDB.CreateDatabase(Path.Combine(mFolder, "core.db3"))
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        mDB.Close()
-        Directory.Delete(mFolder, True)
+        MyBase.New("ccvtest_", "core.db3")
     End Sub
 
     <Fact>

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.IO.Compression
 
 ''' <summary>
@@ -7,23 +6,15 @@ Imports System.IO.Compression
 ''' through the program's own handlers on files made here. Dialogs are answered from a timer.
 ''' </summary>
 Public Class DataJobTests
-    Implements IDisposable
+    Inherits MainFormFixture
 
-    Private ReadOnly mFolder As String = Path.Combine(Path.GetTempPath(), "ccvdata_" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly mPath As String = Path.Combine(mFolder, "data.db3")
-    Private ReadOnly mDB As New clsCCVDB
-    Private ReadOnly mGlobals As Type = GetType(CCViewer.frmMain).Assembly.GetType("CCViewer.Globals")
-    Private ReadOnly mTimers As New List(Of Timer)
     Private ReadOnly mErrors As New List(Of String)
-    Private ReadOnly mUnexpected As New List(Of String)
-    Private mFrm As CCViewer.frmMain
     Private mProfileID As String
     Private mSeriesID As String
     Private mEpisodeID As String
 
     Public Sub New()
-        Directory.CreateDirectory(mFolder)
-        mDB.CreateDatabase(mPath)
+        MyBase.New("ccvdata_", "data.db3")
         Dim oProfile As New clsCCVProfile With {.Title = "Alien", .SortTitle = "Alien", .ProductionYear = 1979}
         mDB.SaveToDB(oProfile)
         mProfileID = oProfile.ProfileID
@@ -38,63 +29,19 @@ Public Class DataJobTests
         mDB.Close()
         mDB.Open(mPath)
         AddHandler mDB.EVT_ERROR, Sub(sender, e) mErrors.Add(e.Message)
-        mGlobals.GetField("mDB").SetValue(Nothing, mDB)
-        mGlobals.GetField("AppFolder").SetValue(Nothing, Path.GetDirectoryName(New Uri(GetType(CCViewer.frmMain).Assembly.CodeBase).LocalPath) & "\")
-        mFrm = New CCViewer.frmMain
-        Dim hError As New Threading.ThreadExceptionEventHandler(Sub(sender, e) GetType(CCViewer.frmMain).GetField("mFormInitializing", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(mFrm, False))
-        AddHandler Application.ThreadException, hError
-        mFrm.Show()
-        Dim tabs As TabControl = FindControl(Of TabControl)("tabColList")
-        Dim swWait As Stopwatch = Stopwatch.StartNew()
-        While Not tabs.TabPages.ContainsKey("TV_Shows") AndAlso swWait.Elapsed.TotalSeconds < 60
-            Application.DoEvents()
-        End While
-        RemoveHandler Application.ThreadException, hError
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        For Each oForm As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot mFrm).ToList()
-            oForm.Dispose()
-        Next
-        If Not mFrm.IsDisposed Then mFrm.Close()
-        If mDB.IsDBOpen Then mDB.Close()
-        Directory.Delete(mFolder, True)
+        ShowMainForm()
     End Sub
 
 #Region "Helpers"
-    ''' <summary>Calls a private handler of frmMain (or of Target) as its click does.</summary>
-    Private Sub Click(ByVal Handler As String, Optional ByVal Target As Object = Nothing)
-        Target = If(Target, mFrm)
-        Target.GetType.GetMethod(Handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, {Nothing, EventArgs.Empty})
+    ''' <summary>Calls a private handler of frmMain (or of Target) as its click does; no dialog may be left unanswered.</summary>
+    Protected Overrides Sub Click(ByVal Handler As String, Optional ByVal Target As Object = Nothing)
+        MyBase.Click(Handler, Target)
         Application.DoEvents()
         For Each tmr As Timer In mTimers
             tmr.Dispose()
         Next
         mTimers.Clear()
         Assert.True(mUnexpected.Count = 0, String.Join("; ", mUnexpected))
-    End Sub
-
-    ''' <summary>Runs Act on each modal dialog as soon as it is shown, in order; a dialog shown again counts again.</summary>
-    Private Sub AnswerDialogs(ByVal ParamArray Acts() As Action(Of Form))
-        Dim intNext As Integer = 0
-        Dim oSeen As New List(Of Form)
-        Dim tmr As New Timer With {.Interval = 150}
-        mTimers.Add(tmr)
-        AddHandler tmr.Tick, Sub()
-                                 Dim oDialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f IsNot mFrm AndAlso f.Visible AndAlso f.Modal AndAlso Not oSeen.Contains(f))
-                                 If oDialog Is Nothing Then Exit Sub
-                                 oSeen.Add(oDialog)
-                                 AddHandler oDialog.VisibleChanged, Sub() If Not oDialog.Visible Then oSeen.Remove(oDialog)
-                                 intNext += 1
-                                 If intNext > Acts.Length Then
-                                     ' A dialog the test did not expect: noted and closed, so the job cannot hang.
-                                     mUnexpected.Add(oDialog.GetType.Name & ": " & oDialog.Text)
-                                     oDialog.DialogResult = DialogResult.Cancel
-                                 Else
-                                     Acts(intNext - 1)(oDialog)
-                                 End If
-                             End Sub
-        tmr.Start()
     End Sub
 
     ''' <summary>Types the file name(s) into the file dialog and presses Open/Save.</summary>
@@ -104,14 +51,6 @@ Public Class DataJobTests
                    oName.Text = If(Files.Length = 1, Files(0), String.Join(" ", Files.Select(Function(s) """" & s & """")))
                    f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
                End Sub
-    End Function
-
-    Private Shared Function Answer(Optional ByVal Result As DialogResult = DialogResult.OK) As Action(Of Form)
-        Return Sub(f) f.DialogResult = Result
-    End Function
-
-    Private Shared Function Press(ByVal ButtonName As String) As Action(Of Form)
-        Return Sub(f) CType(f.Controls.Find(ButtonName, True)(0), Button).PerformClick()
     End Function
 
     ''' <summary>Enters the text in an input dialog (frmInputCombo) and presses OK.</summary>
@@ -136,11 +75,7 @@ Public Class DataJobTests
     End Function
 
     Private Function MenuItem(ByVal Name As String) As ToolStripMenuItem
-        Return CType(mFrm.GetType.GetProperty(Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(mFrm), ToolStripMenuItem)
-    End Function
-
-    Private Function FindControl(Of T As Control)(ByVal Name As String, Optional ByVal Parent As Control = Nothing) As T
-        Return CType(If(Parent, mFrm).Controls.Find(Name, True)(0), T)
+        Return CType(mFrm.GetType.GetProperty(Name, cFlags).GetValue(mFrm), ToolStripMenuItem)
     End Function
 
     Private Function NewFile(ByVal Name As String, ByVal Text As String) As String
@@ -175,17 +110,17 @@ Public Class DataJobTests
     End Function
 
     Private Sub ClickNode(ByVal Tree As TreeView, ByVal Node As TreeNode)
-        mFrm.GetType.GetMethod("treeAwards_NodeMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(mFrm, {Tree, New TreeNodeMouseClickEventArgs(Node, MouseButtons.Left, 1, 0, 0)})
+        CallMain("treeAwards_NodeMouseClick", Tree, New TreeNodeMouseClickEventArgs(Node, MouseButtons.Left, 1, 0, 0))
     End Sub
 
     Private Function ShowProfile(ByVal ID As String) As clsCCVProfile
-        Dim tabs As TabControl = FindControl(Of TabControl)("tabColList")
+        Dim tabs As TabControl = Find(Of TabControl)("tabColList")
         tabs.SelectedTab = tabs.TabPages("All")
         Dim oList As ListView = CType(tabs.SelectedTab.Controls(0), ListView)
         Dim oItem As ListViewItem = oList.Items.Cast(Of ListViewItem)().First(Function(i) TypeOf i.Tag Is clsCCVProfile AndAlso i.Tag.ProfileID = ID)
         oList.FocusedItem = oItem
         oItem.Selected = True
-        mFrm.GetType.GetMethod("ProfileClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(mFrm, {oList, EventArgs.Empty})
+        CallMain("ProfileClicked", oList, EventArgs.Empty)
         Return oItem.Tag
     End Function
 #End Region
@@ -244,7 +179,7 @@ Public Class DataJobTests
     Public Sub SearchAndDrillDownThroughTheAwardsTree()
         AddAward("Oscar", 1980, "Best Effects", "Alien", "H. R. Giger (Designer)")
         AddAward("Oscar", 1980, "Best Picture", "Kramer vs. Kramer", "Stanley Jaffe")
-        Dim tree As TreeView = FindControl(Of TreeView)("treeAwards")
+        Dim tree As TreeView = Find(Of TreeView)("treeAwards")
         AnswerDialogs(Enter("H. R. Giger"))
         Click("mnuSearchPersonAwards_Click")
         ' Person: award > Won > category (year) > film
@@ -271,7 +206,7 @@ Public Class DataJobTests
     Public Sub ProfileShowsItsAwards()
         AddAward("Oscar", 1980, "Best Effects", "Alien", "H. R. Giger")
         ShowProfile(mProfileID)
-        Dim tree As TreeView = FindControl(Of TreeView)("treeAwards")
+        Dim tree As TreeView = Find(Of TreeView)("treeAwards")
         Assert.Equal("Oscar", tree.Nodes(0).Text)
         Assert.Contains(AllNodes(tree), Function(n) n.Text = "H. R. Giger" AndAlso n.Tag = "Nominee")
     End Sub
@@ -284,7 +219,7 @@ Public Class DataJobTests
     <Fact>
     Public Sub AwardsEditorBuildsAnEntryAndSavesIt()
         Dim frm As CCViewerUI.frmEditAwards = OpenAwardsEditor()
-        Dim tree As TreeView = FindControl(Of TreeView)("treeAwards", frm)
+        Dim tree As TreeView = Find(Of TreeView)("treeAwards", frm)
         AnswerDialogs(Enter("Hugo"))
         Click("btAddAward_Click", frm)
         AnswerDialogs(Enter("1987"))
@@ -293,7 +228,7 @@ Public Class DataJobTests
         Click("btAddCategory_Click", frm)
         AnswerDialogs(Enter("Aliens"))
         Click("btAddMovieTitle_Click", frm)
-        FindControl(Of NumericUpDown)("numMovieYear", frm).Value = 1986
+        Find(Of NumericUpDown)("numMovieYear", frm).Value = 1986
         AnswerDialogs(Enter("Theme"))
         Click("btAddSongTitle_Click", frm)
         AnswerDialogs(Enter("James Cameron, Gale Anne Hurd"))
@@ -320,9 +255,9 @@ Public Class DataJobTests
         AddAward("Oscar", 1981, "Best Picture", "Ordinary People", "Ronald L. Schwary")
         AddAward("Saturn", 1980, "Best Film", "Alien", "Ridley Scott")
         Dim frm As CCViewerUI.frmEditAwards = OpenAwardsEditor()
-        Dim tree As TreeView = FindControl(Of TreeView)("treeAwards", frm)
-        FindControl(Of ComboBox)("comboAwards", frm).SelectedItem = "Oscar"
-        FindControl(Of ComboBox)("comboYear", frm).SelectedItem = "1980"
+        Dim tree As TreeView = Find(Of TreeView)("treeAwards", frm)
+        Find(Of ComboBox)("comboAwards", frm).SelectedItem = "Oscar"
+        Find(Of ComboBox)("comboYear", frm).SelectedItem = "1980"
         Assert.Equal({"Best Effects", "Best Picture"}, tree.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).OrderBy(Function(s) s).ToArray)
         tree.SelectedNode = tree.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Best Picture")
         AnswerDialogs(Answer(DialogResult.Yes))
@@ -334,12 +269,12 @@ Public Class DataJobTests
         Assert.Equal({"Best Effects"}, mDB.FindAwardsByYear("Oscar", "1980").Cast(Of clsCCVAward).Select(Function(a) a.Category).ToArray)
 
         frm = OpenAwardsEditor()
-        FindControl(Of ComboBox)("comboAwards", frm).SelectedItem = "Oscar"
-        FindControl(Of ComboBox)("comboYear", frm).SelectedItem = "1981"
+        Find(Of ComboBox)("comboAwards", frm).SelectedItem = "Oscar"
+        Find(Of ComboBox)("comboYear", frm).SelectedItem = "1981"
         AnswerDialogs(Answer(DialogResult.Yes))
         Click("btRemoveYear_Click", frm)
         Assert.Equal(0, Count("SELECT * FROM Awards WHERE Award = 'Oscar' AND [Year] = 1981"))
-        FindControl(Of ComboBox)("comboAwards", frm).SelectedItem = "Saturn"
+        Find(Of ComboBox)("comboAwards", frm).SelectedItem = "Saturn"
         AnswerDialogs(Answer(DialogResult.Yes))
         Click("btRemoveAward_Click", frm)
         Assert.Equal(0, Count("SELECT * FROM Awards WHERE Award = 'Saturn'"))
@@ -353,7 +288,7 @@ Public Class DataJobTests
         Dim frm As CCViewerUI.frmEditAwards = OpenAwardsEditor()
         AnswerDialogs(Answer(DialogResult.Cancel))
         Click("btAddYear_Click", frm)
-        Assert.Equal({"1980"}, FindControl(Of ComboBox)("comboYear", frm).Items.Cast(Of String).ToArray)
+        Assert.Equal({"1980"}, Find(Of ComboBox)("comboYear", frm).Items.Cast(Of String).ToArray)
         frm.Close()
     End Sub
 
@@ -362,7 +297,7 @@ Public Class DataJobTests
         AddAward("Oscar", 1980, "Best Effects", "Alien", "H. R. Giger")
         AddAward("Saturn", 1980, "Best Film", "Alien", "Ridley Scott")
         Dim frm As CCViewerUI.frmEditAwards = OpenAwardsEditor()
-        FindControl(Of ComboBox)("comboAwards", frm).SelectedItem = "Oscar"
+        Find(Of ComboBox)("comboAwards", frm).SelectedItem = "Oscar"
         Dim strFile As String = Path.Combine(mFolder, "Oscar.zip")
         AnswerDialogs(ChooseFile(strFile))
         Click("btSaveToFile_Click", frm)
@@ -427,7 +362,7 @@ Public Class DataJobTests
         AnswerDialogs(ChooseFile(strFile))
         Click("mnuImportTVCollection_Click")
 
-        Dim tabs As TabControl = FindControl(Of TabControl)("tabColList")
+        Dim tabs As TabControl = Find(Of TabControl)("tabColList")
         Assert.Contains(CType(tabs.TabPages("TV_Shows").Controls(0), ListView).Items.Cast(Of ListViewItem), Function(i) i.Text.Contains("Space Show"))
         Assert.Equal(1, Count("SELECT * FROM Events WHERE ProfileID = ?", mEpisodeID))
     End Sub
@@ -442,7 +377,7 @@ Public Class DataJobTests
 
     <Fact>
     Public Sub ExportOneSeriesFromTheTVListLeavesPersonalDataOut()
-        Dim tabs As TabControl = FindControl(Of TabControl)("tabColList")
+        Dim tabs As TabControl = Find(Of TabControl)("tabColList")
         tabs.SelectedTab = tabs.TabPages("TV_Shows")
         Dim oList As ListView = CType(tabs.SelectedTab.Controls(0), ListView)
         oList.FocusedItem = oList.Items(0)
@@ -509,7 +444,7 @@ Public Class DataJobTests
         AnswerDialogs(ChooseFile(strFile))
         Click("mnuImportMyMovies_Click")
 
-        Dim tabs As TabControl = FindControl(Of TabControl)("tabColList")
+        Dim tabs As TabControl = Find(Of TabControl)("tabColList")
         Assert.Contains(CType(tabs.TabPages("All").Controls(0), ListView).Items.Cast(Of ListViewItem), Function(i) i.Text = "Heat")
         Dim oHeat As New clsCCVProfile("Key_MM5")
         Assert.Equal(1995, oHeat.ProductionYear)
@@ -658,7 +593,7 @@ Public Class DataJobTests
         Click("mnuSettings_Click")
 
         ShowProfile(mProfileID)
-        Dim strTexts As String() = FindControl(Of Control)("panelGeneralInfo").Controls.Cast(Of Control).Select(Function(c) c.Text).ToArray
+        Dim strTexts As String() = Find(Of Control)("panelGeneralInfo").Controls.Cast(Of Control).Select(Function(c) c.Text).ToArray
         Assert.True(strTexts.Contains(String.Format("E{0:0.00} (Euro)", 6.0)), String.Join("|", strTexts))
     End Sub
 #End Region
@@ -745,7 +680,7 @@ Public Class DataJobTests
         Assert.Equal("EUR", mGlobals.GetField("strDisplayCurrency").GetValue(Nothing))
         Assert.Equal(mDB.ReadDbInfo("FontName"), mGlobals.GetField("strFontName").GetValue(Nothing))
         Assert.True(CBool(mGlobals.GetField("bLastNameFirst").GetValue(Nothing)))
-        Dim tabs As TabControl = FindControl(Of TabControl)("tabColList")
+        Dim tabs As TabControl = Find(Of TabControl)("tabColList")
         Assert.False(tabs.TabPages.ContainsKey("WishList"))
         Assert.True(tabs.TabPages.ContainsKey("Ordered"))
     End Sub

@@ -1,4 +1,3 @@
-Imports System.Reflection
 
 ''' <summary>
 ''' Database jobs of the main window (open, create, backup, compact, birth years) and the collection
@@ -6,84 +5,18 @@ Imports System.Reflection
 ''' answered from a timer.
 ''' </summary>
 Public Class DatabaseJobTests
-    Implements IDisposable
-
-    Private ReadOnly mFolder As String = Path.Combine(Path.GetTempPath(), "ccvdbjobs_" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly mPath As String = Path.Combine(mFolder, "jobs.db3")
-    Private ReadOnly mDB As New clsCCVDB
-    Private ReadOnly mGlobals As Type = GetType(CCViewer.frmMain).Assembly.GetType("CCViewer.Globals")
-    Private mFrm As CCViewer.frmMain
-    Private ReadOnly mTimers As New List(Of Timer)
+    Inherits MainFormFixture
 
     Public Sub New()
-        Directory.CreateDirectory(mFolder)
+        MyBase.New("ccvdbjobs_", "jobs.db3")
         ' Mono's file dialogs fall back to the desktop folder when the folder they remember (an
         ' earlier test's) is gone, and stop with a message when that is missing too.
         Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
-        mDB.CreateDatabase(mPath)
         mDB.WriteDbInfo("ShowOverview", "0")
-        mGlobals.GetField("mDB").SetValue(Nothing, mDB)
-        mGlobals.GetField("AppFolder").SetValue(Nothing, Path.GetDirectoryName(New Uri(GetType(CCViewer.frmMain).Assembly.CodeBase).LocalPath) & "\")
-        mFrm = New CCViewer.frmMain
-        Dim hError As New Threading.ThreadExceptionEventHandler(Sub(sender, e) GetType(CCViewer.frmMain).GetField("mFormInitializing", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(mFrm, False))
-        AddHandler Application.ThreadException, hError
-        mFrm.Show()
-        Dim tabs As TabControl = CType(mFrm.Controls.Find("tabColList", True)(0), TabControl)
-        Dim swWait As Stopwatch = Stopwatch.StartNew()
-        While Not tabs.TabPages.ContainsKey("TV_Shows") AndAlso swWait.Elapsed.TotalSeconds < 60
-            Application.DoEvents()
-        End While
-        RemoveHandler Application.ThreadException, hError
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        For Each tmr As Timer In mTimers
-            tmr.Dispose()
-        Next
-        For Each oForm As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot mFrm).ToList()
-            oForm.Dispose()
-        Next
-        If Not mFrm.IsDisposed Then mFrm.Close()
-        If mDB.IsDBOpen Then mDB.Close()
-        Directory.Delete(mFolder, True)
+        ShowMainForm()
     End Sub
 
 #Region "Helpers"
-    Private Sub Click(ByVal Handler As String)
-        GetType(CCViewer.frmMain).GetMethod(Handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(mFrm, {Nothing, EventArgs.Empty})
-    End Sub
-
-    ''' <summary>Runs Act on each modal dialog as soon as it is shown, in order.</summary>
-    Private Sub AnswerDialogs(ByVal ParamArray Acts() As Action(Of Form))
-        Dim intNext As Integer = 0
-        Dim oSeen As New List(Of Form)
-        Dim tmr As New Timer With {.Interval = 150}
-        AddHandler tmr.Tick, Sub()
-                                 Dim lstOpen As List(Of Form) = Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot mFrm AndAlso f.Visible AndAlso f.Modal AndAlso Not oSeen.Contains(f)).ToList()
-                                 ' Mono's file dialog complains when the folder it remembers (an earlier test's) is gone.
-                                 Dim oMissing As Form = lstOpen.FirstOrDefault(Function(f) MessageText(f).Contains("does not exist"))
-                                 If oMissing IsNot Nothing Then
-                                     oSeen.Add(oMissing)
-                                     ButtonAnswer("OK")(oMissing)
-                                     Exit Sub
-                                 End If
-                                 Dim oDialog As Form = lstOpen.LastOrDefault()
-                                 If oDialog Is Nothing OrElse intNext = Acts.Length Then Exit Sub
-                                 oSeen.Add(oDialog)
-                                 intNext += 1
-                                 Acts(intNext - 1)(oDialog)
-                             End Sub
-        mTimers.Add(tmr)
-        tmr.Start()
-    End Sub
-
-    ''' <summary>The text of a message box, else "".</summary>
-    Private Shared Function MessageText(ByVal Dialog As Form) As String
-        Dim fiText As FieldInfo = Dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-        If fiText Is Nothing Then Return ""
-        Return CStr(fiText.GetValue(Dialog))
-    End Function
-
     ''' <summary>Types the file name into a file dialog and presses Open/Save.</summary>
     Private Function FileAnswer(ByVal FileName As String) As Action(Of Form)
         Return Sub(f As Form)
@@ -97,20 +30,10 @@ Public Class DatabaseJobTests
                End Sub
     End Function
 
-    ''' <summary>Presses the button of that text (else btOK); a message box's text goes to Messages.</summary>
-    Private Function ButtonAnswer(ByVal Text As String, Optional ByVal Messages As List(Of String) = Nothing) As Action(Of Form)
-        Return Sub(f As Form)
-                   If Messages IsNot Nothing Then Messages.Add(MessageText(f))
-                   Dim btn As Button = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text = Text)
-                   If btn Is Nothing Then btn = CType(f.Controls.Find("btOK", True)(0), Button)
-                   btn.PerformClick()
-               End Sub
-    End Function
-
     ''' <summary>The job's progress window has reached its end: OK is enabled and closes it.</summary>
     Private Sub AssertProgressCloses()
         Dim oProgress As CCViewerUI.frmProgress = Application.OpenForms.OfType(Of CCViewerUI.frmProgress)().Last()
-        Dim btOK As Button = CType(oProgress.Controls.Find("btOK", True)(0), Button)
+        Dim btOK As Button = Find(Of Button)("btOK", oProgress)
         Assert.True(btOK.Enabled)
         btOK.PerformClick()
         Application.DoEvents()
@@ -118,7 +41,7 @@ Public Class DatabaseJobTests
     End Sub
 
     Private Function ListTitles(ByVal TabName As String) As List(Of String)
-        Dim tabs As TabControl = CType(mFrm.Controls.Find("tabColList", True)(0), TabControl)
+        Dim tabs As TabControl = Find(Of TabControl)("tabColList")
         Return CType(tabs.TabPages(TabName).Controls(0), ListView).Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).OrderBy(Function(s) s).ToList()
     End Function
 
@@ -347,7 +270,7 @@ Public Class DatabaseJobTests
     <Fact>
     Public Sub ViewerExportWritesTheFlaggedProfile()
         ImportCollection(WriteCollection("collection.xml"))
-        Dim tabs As TabControl = CType(mFrm.Controls.Find("tabColList", True)(0), TabControl)
+        Dim tabs As TabControl = Find(Of TabControl)("tabColList")
         Dim listAll As ListView = CType(tabs.TabPages("All").Controls(0), ListView)
         listAll.FocusedItem = listAll.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "Single Film")
         Click("mnuFlagProfile_Click")

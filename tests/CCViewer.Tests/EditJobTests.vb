@@ -630,4 +630,214 @@ Public Class EditJobTests
         Reopened()
         Assert.Equal(0, Count("SELECT ProfileID FROM Tags WHERE ProfileID = ?", mProfileID))
     End Sub
+
+    ''' <summary>Fills the tabs of frmEditProfile beyond the title: personal, details, regions, discs, audio, infos, locks.</summary>
+    Private Sub FillEditProfileTabs(ByVal f As Form)
+        Dim tabs As TabControl = CType(f.Controls.Find("tabMain", True)(0), TabControl)
+        tabs.SelectedTab = tabs.TabPages("tabPersonal")
+        Application.DoEvents()
+        CType(f.Controls.Find("numPrice", True)(0), NumericUpDown).Value = 12.5D
+        CType(f.Controls.Find("datePurchase", True)(0), DateTimePicker).Value = New Date(2020, 5, 6)
+        CType(f.Controls.Find("numSRPValue", True)(0), NumericUpDown).Value = 19.99D
+        tabs.SelectedTab = tabs.TabPages("tabDetails")
+        CType(f.Controls.Find("comboGenres", True)(0), ComboBox).Text = "Horror"
+        Press("btAddGenre")(f)
+        CType(f.Controls.Find("comboFeatures", True)(0), ComboBox).Text = "Commentary"
+        Press("btAddFeature")(f)
+        CType(f.Controls.Find("comboSubtitle", True)(0), ComboBox).Text = "French"
+        Press("btAddSubtitle")(f)
+        Press("btAddStudio")(f)
+        CType(f.Controls.Find("comboStudioNames", True)(0), ComboBox).Text = "Fox"
+        CType(f.Controls.Find("listRegions", True)(0), CheckedListBox).SetItemChecked(2, True)
+        CType(f.Controls.Find("comboRatingSystem", True)(0), ComboBox).Text = "MPAA"
+        CType(f.Controls.Find("comboRating", True)(0), ComboBox).Text = "R"
+        ' Rows go in through the grids' binding sources (Mono's grid throws on a first row added under its new-row line).
+        tabs.SelectedTab = tabs.TabPages("tabDiscs")
+        CType(f.Controls.Find("gridDiscs", True)(0), DataGridView).AllowUserToAddRows = False
+        CType(f.GetType().GetField("_gridDiscsSource", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), BindingSource).Add(New clsCCVDisc With {.DescriptionA = "Main feature"})
+        tabs.SelectedTab = tabs.TabPages("tabAudioVideo")
+        CType(f.Controls.Find("gridAudio", True)(0), DataGridView).AllowUserToAddRows = False
+        CType(f.GetType().GetField("_gridAudioSource", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), BindingSource).Add(New clsCCVAudioTrack With {.Language = "English"})
+        CType(f.Controls.Find("chkWidescreen", True)(0), CheckBox).Checked = True
+        tabs.SelectedTab = tabs.TabPages("tabAdditionalInfos")
+        AnswerDialogs(TypeIn("Shelf"))
+        Press("btAddInfo")(f)
+        CType(f.Controls.Find("textValue", True)(0), TextBox).Text = "B3"
+        CType(f.Controls.Find("chkLockGenres", True)(0), CheckBox).Checked = True
+    End Sub
+
+    <Fact>
+    Public Sub EditProfileTabsAreSavedOnOK()
+        ShowProfile(mProfileID)
+        AnswerDialogs(Sub(f)
+                          FillEditProfileTabs(f)
+                          Press("btOK")(f)
+                      End Sub)
+        Click("cmnuEditProfile_Click")
+
+        Reopened()
+        Dim oProfile As New clsCCVProfile(mProfileID)
+        Assert.Equal(12.5, oProfile.PurchaseInfo.Price)
+        Assert.Equal(New Date(2020, 5, 6), oProfile.PurchaseInfo.PurchaseDate.Date)
+        Assert.Equal(19.99, oProfile.SRPInfo.SRPValue)
+        Assert.Contains("Horror", oProfile.Genres)
+        Assert.Contains("Commentary", oProfile.Features)
+        Assert.Contains("French", oProfile.Subtitles)
+        Assert.Equal("Fox", oProfile.Studios(0).Name)
+        Assert.Contains(2, oProfile.Regions)
+        Assert.Equal("R", oProfile.Rating.Rating)
+        Assert.Equal("Main feature", oProfile.Discs(0).DescriptionA)
+        Assert.Equal("English", oProfile.AudioTracks(0).Language)
+        Assert.True(oProfile.VideoFormat.Widescreen)
+        Assert.Equal("B3", oProfile.AdditionalInfos.InfoValueByName("Shelf", ""))
+        Assert.True(oProfile.Locks.Contains("Genres"))
+    End Sub
+
+    <Fact>
+    Public Sub EditProfileCancelDropsTheEdits()
+        Dim oShown As clsCCVProfile = ShowProfile(mProfileID)
+        AnswerDialogs(Sub(f)
+                          FillEditProfileTabs(f)
+                          Press("btCancel")(f)
+                      End Sub)
+        Click("cmnuEditProfile_Click")
+
+        ' Neither the database nor the profile the main window shows keep the edits.
+        Assert.Equal(0, oShown.Discs.Count)
+        Assert.Equal(0, oShown.AudioTracks.Count)
+        Reopened()
+        Dim oProfile As New clsCCVProfile(mProfileID)
+        Assert.Equal(0, oProfile.Genres.Count)
+        Assert.Equal(0, oProfile.Discs.Count)
+        Assert.Equal(0, oProfile.AudioTracks.Count)
+        Assert.Equal(0.0, oProfile.PurchaseInfo.Price)
+        Assert.False(oProfile.Locks.Contains("Genres"))
+    End Sub
+
+    <Fact>
+    Public Sub FindAppearancesListsTheTitles()
+        Assert.Equal(Keys.Control Or Keys.F, FindMenuItem("mnuFindAppearances").ShortcutKeys)
+        AnswerDialogs(TypeIn("Ann Actor"))
+        Click("mnuFindAppearances_Click")
+
+        Dim oAppearances As ListView = FindControl(Of ListView)("listAppearances")
+        Assert.Contains("Space Show", String.Join("|", oAppearances.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text)))
+    End Sub
+
+    <Fact>
+    Public Sub CopySeasonCrew()
+        ShowSeries()
+        FocusEpisode()
+        Clipboard.Clear()
+        Click("cmnuCopyClipboardSeasonCrew_Click")
+
+        Dim strCrew As String = Clipboard.GetText
+        Assert.Contains("Dan Director", strCrew)
+        Assert.Contains("1. Pilot", strCrew)
+        Assert.DoesNotContain("Ann Actor", strCrew)
+    End Sub
+
+    <Fact>
+    Public Sub LoanDueIsShownAtStartUp()
+        Dim oProfile As clsCCVProfile = mDB.GetProfiles.ItemByID(mProfileID)
+        oProfile.Events.AddEvent(New clsCCVEvent With {.EventType = "Borrowed", .Timestamp = Now.AddDays(-20), .User = New clsCCVUser("Bob")})
+        oProfile.LoanInfo.LoanDue = Now.AddDays(-6)
+        mDB.SaveToDB(oProfile)
+        mDB.WriteDbInfo("ShowLoanDueOnStartUp", "1")
+        Dim oList As ListView = Nothing
+        AnswerDialogs(Sub(f)
+                          oList = CType(f.Controls(0), ListView)
+                          f.Close()
+                      End Sub)
+        mFrm.ReloadDatabase()
+
+        Assert.Equal("Alien", oList.Items(0).Text)
+    End Sub
+
+    Private Shared Function ImageHeight(ByVal FilePath As String) As Integer
+        Using oImage As Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(FilePath)))
+            Return oImage.Height
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub HeadshotsBrowseMakePrimaryAndAddFromFile()
+        mDB.HeadshotFolderPath = Path.Combine(mFolder, "heads")
+        Directory.CreateDirectory(mDB.HeadshotFolderPath)
+        Dim strBase As String = Path.Combine(mDB.HeadshotFolderPath, "Sigourney Weaver.jpg")
+        Call New Bitmap(10, 10).Save(strBase, Imaging.ImageFormat.Jpeg)
+        Call New Bitmap(10, 20).Save(strBase.Replace(".jpg", "_1.jpg"), Imaging.ImageFormat.Jpeg)
+        ShowProfile(mProfileID)
+        Dim oList As ListView = FindControl(Of ListView)("listCast")
+        oList.FocusedItem = oList.Items(0)
+        CallMain("listCast_MouseUp", oList, New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
+        Dim oPic As PictureBox = FindControl(Of PictureBox)("picHeadshot")
+        Assert.Equal(strBase, oPic.ImageLocation)
+
+        ' A left click shows the alternate; Make primary swaps it with the base file.
+        CallMain("picHeadshot_MouseDown", oPic, New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
+        Assert.EndsWith("_1.jpg", oPic.ImageLocation)
+        Click("cmnuMakePrimaryHeadshot_Click")
+        Assert.Equal(20, ImageHeight(strBase))
+        Assert.Equal(10, ImageHeight(strBase.Replace(".jpg", "_1.jpg")))
+
+        ' Add from a file path: it becomes the next alternate.
+        Dim strFile As String = Path.Combine(mFolder, "new.jpg")
+        Call New Bitmap(10, 30).Save(strFile, Imaging.ImageFormat.Jpeg)
+        AnswerDialogs(TypeIn(strFile))
+        Click("cmnuDownloadHeadshot_Click")
+        Assert.Equal(strBase.Replace(".jpg", "_2.jpg"), oPic.ImageLocation)
+        Assert.Equal(30, ImageHeight(oPic.ImageLocation))
+    End Sub
+
+    <Fact>
+    Public Sub ManageHeadshotsRemovesDuplicatesAndFillsGaps()
+        mDB.HeadshotFolderPath = Path.Combine(mFolder, "heads")
+        Directory.CreateDirectory(mDB.HeadshotFolderPath)
+        Dim strBase As String = Path.Combine(mDB.HeadshotFolderPath, "Ann Actor.jpg")
+        Call New Bitmap(10, 10).Save(strBase, Imaging.ImageFormat.Jpeg)
+        File.Copy(strBase, strBase.Replace(".jpg", "_1.jpg"))
+        Call New Bitmap(10, 40).Save(strBase.Replace(".jpg", "_2.jpg"), Imaging.ImageFormat.Jpeg)
+        Dim intListed As Integer
+        AnswerDialogs(Sub(f)
+                          intListed = CType(f.Controls.Find("listFiles", True)(0), ListBox).Items.Count
+                          AnswerDialogs(Answer(DialogResult.OK))
+                          Press("btRemoveDuplicates")(f)
+                          f.Close()
+                      End Sub)
+        Click("mnuManageHeadshots_Click")
+
+        Assert.Equal(3, intListed)
+        Assert.Equal({"Ann Actor.jpg", "Ann Actor_1.jpg"}, Directory.GetFiles(mDB.HeadshotFolderPath).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray)
+        Assert.Equal(40, ImageHeight(strBase.Replace(".jpg", "_1.jpg")))
+    End Sub
+
+    <Fact>
+    Public Sub EditCreditsDividerAndSeriesCredits()
+        ShowSeries()
+        Dim oEpisode As clsCCVEpisode = FocusEpisode()
+        AnswerDialogs(Sub(f)
+                          Dim tabs As TabControl = CType(f.Controls.Find("tabMain", True)(0), TabControl)
+                          tabs.SelectedTab = tabs.TabPages("tabCast")
+                          Application.DoEvents()
+                          Dim oCtl As Control = f.Controls.Find("ctlEditCast", True)(0)
+                          Dim grid As DataGridView = CType(oCtl.Controls.Find("gridCredits", True)(0), DataGridView)
+                          grid.CurrentCell = grid.Rows(0).Cells(0)
+                          CType(oCtl.Controls.Find("comboDivider", True)(0), ComboBox).SelectedIndex = 1
+                          Press("btAddDivider")(oCtl.FindForm)
+                          grid.EditingControl.Text = "Bridge"
+                          grid.EndEdit()
+                          Press("btListSeriesCredits")(f)
+                          Dim oCredits As Form = Application.OpenForms.Cast(Of Form)().Last()
+                          CType(oCredits.Controls(0), ListView).Items(0).Selected = True
+                          oCredits.Close()
+                          Press("btOK")(f)
+                      End Sub)
+        Click("cmnuEditEpisode_Click")
+
+        Reopened()
+        Dim oCast As clsCCVCredits = New clsCCVEpisode(oEpisode.EpisodeID).Cast
+        Assert.Equal({"Ann Actor", "Bridge", "Ann Actor"}, oCast.Select(Function(c) c.FullName).ToArray)
+        Assert.Equal({"Captain", "[DivGroup]", "Captain"}, oCast.Select(Function(c) c.Role).ToArray)
+    End Sub
 End Class

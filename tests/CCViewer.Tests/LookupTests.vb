@@ -4,19 +4,10 @@ Imports System.Drawing
 ''' Currencies, aliases, awards, saved SQL queries, the chart table and picture strips.
 ''' </summary>
 Public Class LookupTests
-    Implements IDisposable
-
-    Private ReadOnly mFolder As String = Path.Combine(Path.GetTempPath(), "ccvlookup_" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly mDB As New clsCCVDB
+    Inherits MainFormFixture
 
     Public Sub New()
-        Directory.CreateDirectory(mFolder)
-        mDB.CreateDatabase(Path.Combine(mFolder, "lookups.db3"))
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        mDB.Close()
-        Directory.Delete(mFolder, True)
+        MyBase.New("ccvlookup_", "lookups.db3")
     End Sub
 
     <Fact>

@@ -6,19 +6,10 @@
 ''' The object model: profiles, episodes and series saved to and read back from a database.
 ''' </summary>
 Public Class ModelTests
-    Implements IDisposable
-
-    Private ReadOnly mFolder As String = Path.Combine(Path.GetTempPath(), "ccvmodel_" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly mDB As New clsCCVDB
+    Inherits MainFormFixture
 
     Public Sub New()
-        Directory.CreateDirectory(mFolder)
-        mDB.CreateDatabase(Path.Combine(mFolder, "model.db3"))
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        mDB.Close()
-        Directory.Delete(mFolder, True)
+        MyBase.New("ccvmodel_", "model.db3")
     End Sub
 
     Private Function SaveSampleProfile() As clsCCVProfile

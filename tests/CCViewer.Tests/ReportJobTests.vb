@@ -1,25 +1,17 @@
 Imports System.Drawing
-Imports System.Reflection
 
 ''' <summary>
 ''' Report jobs: the SQL query window, charts, the offline HTML export and the cover strips, run
 ''' through the program's forms and handlers on the DVD Profiler sample import.
 ''' </summary>
 Public Class ReportJobTests
-    Implements IDisposable
-
-    Private Const cFlags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
-    Private ReadOnly mFolder As String = Path.Combine(Path.GetTempPath(), "ccvreport_" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly mPath As String = Path.Combine(mFolder, "report.db3")
-    Private ReadOnly mDB As New clsCCVDB
-    Private ReadOnly mGlobals As Type = GetType(CCViewer.frmMain).Assembly.GetType("CCViewer.Globals")
-    Private ReadOnly mOldDocFolder As String
+    Inherits MainFormFixture
 
     Public Sub New()
+        MyBase.New("ccvreport_", "report.db3")
         For Each strFolder As String In {"Covers", "Headshots", "Docs/Charts", "Docs/Scripts", "Docs/Skins", "Export"}
             Directory.CreateDirectory(Path.Combine(mFolder, strFolder))
         Next
-        mDB.CreateDatabase(mPath)
         mDB.CoverPath = Path.Combine(mFolder, "Covers") & "/"
         mDB.HeadshotFolderPath = Path.Combine(mFolder, "Headshots")
         mDB.ImportProfiler3XML(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "Data", "profiler-sample.xml"))
@@ -29,44 +21,28 @@ Public Class ReportJobTests
             bmp2.Save(Path.Combine(mFolder, "Covers", "0003f.jpg"), Imaging.ImageFormat.Jpeg)
             bmp2.Save(Path.Combine(mFolder, "Headshots", "John Q. Public(1950).jpg"), Imaging.ImageFormat.Jpeg)
         End Using
-        mGlobals.GetField("mDB").SetValue(Nothing, mDB)
-        mGlobals.GetField("AppFolder").SetValue(Nothing, Path.GetDirectoryName(New Uri(GetType(CCViewer.frmMain).Assembly.CodeBase).LocalPath) & "\")
-        mOldDocFolder = CStr(mGlobals.GetField("DocFolder").GetValue(Nothing))
-        mGlobals.GetField("DocFolder").SetValue(Nothing, Path.Combine(mFolder, "Docs") & "\")
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        mGlobals.GetField("DocFolder").SetValue(Nothing, mOldDocFolder)
-        If mDB.IsDBOpen Then mDB.Close()
-        Directory.Delete(mFolder, True)
-    End Sub
-
-    Private Shared Function Find(Of T As Control)(ByVal frm As Form, ByVal Name As String) As T
-        Return CType(frm.Controls.Find(Name, True)(0), T)
-    End Function
-
-    Private Shared Sub Invoke(ByVal Target As Object, ByVal Method As String, ByVal ParamArray Args() As Object)
-        Target.GetType().GetMethod(Method, cFlags).Invoke(Target, Args)
+        UseDatabase()
+        UseDocFolder(Path.Combine(mFolder, "Docs") & "\")
     End Sub
 
     <Fact>
     Public Sub SqlQueryWindowRunsAnUpdateAndListsTheResultRows()
         Using frm As New CCViewer.frmSQLQueries With {.SQLQueries = mDB.GetSQLQueries}
             frm.Show()
-            Dim textSQL As RichTextBox = Find(Of RichTextBox)(frm, "textSQL")
+            Dim textSQL As RichTextBox = Find(Of RichTextBox)("textSQL", frm)
             textSQL.Text = "update Profiles set Notes = 'seen' where ProfileID = '0003'"
-            Invoke(frm, "SendQuery")
+            CallPrivate(frm, "SendQuery")
             textSQL.Text = "SELECT ProfileID, Title, Notes FROM Profiles ORDER BY ProfileID"
-            Invoke(frm, "SendQuery")
+            CallPrivate(frm, "SendQuery")
 
-            Dim listResult As ListView = Find(Of ListView)(frm, "listQueryResult")
-            Assert.Equal("", Find(Of Label)(frm, "labelError").Text)
+            Dim listResult As ListView = Find(Of ListView)("listQueryResult", frm)
+            Assert.Equal("", Find(Of Label)("labelError", frm).Text)
             Assert.Equal({"ProfileID", "Title", "Notes"}, listResult.Columns.Cast(Of ColumnHeader).Select(Function(c) c.Text).ToArray)
             Assert.Equal({"0001", "0002", "0003"}, listResult.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray)
             Assert.Equal("Other Film", listResult.Items(2).SubItems(1).Text)
             Assert.Equal("seen", listResult.Items(2).SubItems(2).Text)
             ' A result with a ProfileID column may be saved as a filter.
-            Assert.True(Find(Of CheckBox)(frm, "chkIsFilter").Enabled)
+            Assert.True(Find(Of CheckBox)("chkIsFilter", frm).Enabled)
         End Using
     End Sub
 
@@ -76,12 +52,12 @@ Public Class ReportJobTests
         Using frm As New CCViewer.frmStatistics
             frm.Show()
             Application.DoEvents()
-            Dim listQueries As ListView = Find(Of ListView)(frm, "listSQLQueries")
+            Dim listQueries As ListView = Find(Of ListView)("listSQLQueries", frm)
             listQueries.Items(0).Selected = True
-            Find(Of ComboBox)(frm, "comboSourceX").SelectedItem = "ColType"
-            Find(Of ComboBox)(frm, "comboSourceY").SelectedItem = "N"
+            Find(Of ComboBox)("comboSourceX", frm).SelectedItem = "ColType"
+            Find(Of ComboBox)("comboSourceY", frm).SelectedItem = "N"
 
-            Dim chart As DataVisualization.Charting.Chart = Find(Of DataVisualization.Charting.Chart)(frm, "chart")
+            Dim chart As DataVisualization.Charting.Chart = Find(Of DataVisualization.Charting.Chart)("chart", frm)
             Dim oSeries As DataVisualization.Charting.Series = chart.Series(0)
             Assert.Equal("ColType", oSeries.XValueMember)
             Assert.Equal("N", oSeries.YValueMembers)
@@ -95,12 +71,12 @@ Public Class ReportJobTests
         Using frm As New CCViewer.frmStatistics
             frm.Show()
             Application.DoEvents()
-            Dim treeCharts As TreeView = Find(Of TreeView)(frm, "treeCharts")
+            Dim treeCharts As TreeView = Find(Of TreeView)("treeCharts", frm)
             Dim oNode As TreeNode = treeCharts.Nodes(0).Nodes(0)
             Assert.Equal("Profiles per Media Type", oNode.Text)
-            Invoke(frm, "treeCharts_NodeMouseClick", treeCharts, New TreeNodeMouseClickEventArgs(oNode, MouseButtons.Left, 1, 0, 0))
+            CallPrivate(frm, "treeCharts_NodeMouseClick", treeCharts, New TreeNodeMouseClickEventArgs(oNode, MouseButtons.Left, 1, 0, 0))
 
-            Dim chart As DataVisualization.Charting.Chart = Find(Of DataVisualization.Charting.Chart)(frm, "chart")
+            Dim chart As DataVisualization.Charting.Chart = Find(Of DataVisualization.Charting.Chart)("chart", frm)
             Assert.Equal("Profiles per Media Type", chart.Titles(0).Text)
             Assert.Equal(3, CType(chart.DataSource, DataTable).Rows.Count)
             Dim strImage As String = Path.Combine(mFolder, "chart.png")
@@ -118,7 +94,7 @@ Public Class ReportJobTests
         mDB.WriteDbInfo("HTML_Skin", "Plain")
         Using frm As New CCViewer.frmHTMLExport With {.CCVDB = mDB}
             frm.Show()
-            Invoke(frm, "btStart_Click", Nothing, EventArgs.Empty)
+            CallPrivate(frm, "btStart_Click", Nothing, EventArgs.Empty)
             For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) TypeOf f Is CCViewerUI.frmProgress).ToList
                 frmOpen.Dispose()
             Next
@@ -168,7 +144,7 @@ Public Class ReportJobTests
                 Next
             End Sub
         tmrAnswer.Start()
-        Invoke(frm, "mnuCreateLastWatchedPic_Click", Nothing, EventArgs.Empty)
+        CallPrivate(frm, "mnuCreateLastWatchedPic_Click", Nothing, EventArgs.Empty)
         tmrAnswer.Dispose()
         frm.Dispose()
 

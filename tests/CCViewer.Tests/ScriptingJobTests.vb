@@ -1,5 +1,4 @@
 Imports System.Net
-Imports System.Reflection
 Imports CCViewerUI
 
 ''' <summary>
@@ -8,33 +7,23 @@ Imports CCViewerUI
 ''' Like the program, they need MONO_IOMAP=all.
 ''' </summary>
 Public Class ScriptingJobTests
-    Implements IDisposable
+    Inherits MainFormFixture
 
-    Private ReadOnly mFolder As String = Path.Combine(Path.GetTempPath(), "ccvscript_" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly mGlobals As Type = GetType(CCViewer.frmMain).Assembly.GetType("CCViewer.Globals")
-    Private ReadOnly mOldDocFolder As Object = mGlobals.GetField("DocFolder").GetValue(Nothing)
     Private ReadOnly mOldDB As Object = mGlobals.GetField("mDB").GetValue(Nothing)
-    Private ReadOnly mDB As New clsCCVDB
 
     Public Sub New()
+        MyBase.New("ccvscript_", "scripting.db3")
         Directory.CreateDirectory(Path.Combine(mFolder, "Scripts"))
-        mDB.CreateDatabase(Path.Combine(mFolder, "scripting.db3"))
         ' Mono's WebBrowser has no engine (no Document), so the Overview tab is hidden as View > Tabs does.
         mDB.WriteDbInfo("ShowOverview", "0")
         mGlobals.GetField("mDB").SetValue(Nothing, mDB)
-        mGlobals.GetField("DocFolder").SetValue(Nothing, mFolder & "\")
+        UseDocFolder(mFolder & "\")
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        mGlobals.GetField("DocFolder").SetValue(Nothing, mOldDocFolder)
+    Public Overrides Sub Dispose()
         mGlobals.GetField("mDB").SetValue(Nothing, mOldDB)
-        mDB.Close()
-        Directory.Delete(mFolder, True)
+        MyBase.Dispose()
     End Sub
-
-    Private Shared Function FindControl(Of T As Control)(frm As Form, Name As String) As T
-        Return CType(frm.Controls.Find(Name, True)(0), T)
-    End Function
 
     ''' <summary>Runs Job while a timer hands the first shown form of type TDialog on this thread (other than Skip) to Answer.</summary>
     Private Shared Sub WithDialog(Of TDialog As Form)(Answer As Action(Of TDialog), Job As Action, Optional Skip As Form = Nothing)
@@ -55,23 +44,23 @@ Public Class ScriptingJobTests
         Dim strScript As String = "rem counts the profiles" & vbLf & "MsgBox CCVDB.GetProfiles().Count"
         Dim frm As New CCViewer.frmScripting
         frm.Show()
-        Dim textScript As RichTextBox = FindControl(Of RichTextBox)(frm, "textScript")
+        Dim textScript As RichTextBox = Find(Of RichTextBox)("textScript", frm)
         textScript.Text = strScript
         WithDialog(Of frmInputCombo)(Sub(dlg)
                                           dlg.InputText = "Count/Profiles"
-                                          FindControl(Of Button)(dlg, "btOK").PerformClick()
+                                          Find(Of Button)("btOK", dlg).PerformClick()
                                       End Sub,
-                                      Sub() FindControl(Of Button)(frm, "btSaveScriptAs").PerformClick())
+                                      Sub() Find(Of Button)("btSaveScriptAs", frm).PerformClick())
         frm.Close()
 
         ' The name loses the character a file name can't hold.
         Assert.Equal(strScript, File.ReadAllText(Path.Combine(mFolder, "Scripts", "CountProfiles.ccv-s")))
         frm = New CCViewer.frmScripting
         frm.Show()
-        Dim comboScripts As ComboBox = FindControl(Of ComboBox)(frm, "comboScripts")
+        Dim comboScripts As ComboBox = Find(Of ComboBox)("comboScripts", frm)
         Assert.Equal(2, comboScripts.Items.Count)
         comboScripts.SelectedItem = "CountProfiles"
-        textScript = FindControl(Of RichTextBox)(frm, "textScript")
+        textScript = Find(Of RichTextBox)("textScript", frm)
         Assert.Equal(strScript, textScript.Text)
         ' The highlighting marks the CCVDB object only.
         textScript.Select(textScript.Text.IndexOf("CCVDB"), 5)
@@ -92,7 +81,7 @@ Public Class ScriptingJobTests
                                  strTitle = dlg.Text
                                  dlg.Close()
                              End Sub,
-                             Sub() FindControl(Of Button)(frm, "btRunScript").PerformClick(), frm)
+                             Sub() Find(Of Button)("btRunScript", frm).PerformClick(), frm)
         frm.Close()
 
         Assert.Equal("Scripting Error", strTitle)
@@ -113,7 +102,7 @@ Public Class ScriptingJobTests
         oServer.Start()
         WebRequest.DefaultWebProxy = New WebProxy(oServer.ProxyAddress)
         Try
-            WithDialog(Of frmSelection)(Sub(dlg) FindControl(Of Button)(dlg, "btOK").PerformClick(),
+            WithDialog(Of frmSelection)(Sub(dlg) Find(Of Button)("btOK", dlg).PerformClick(),
                                         Sub() oTools.DownloadCCVData("Script"))
 
             Assert.True(File.Exists(strTarget))
@@ -133,27 +122,12 @@ Public Class ScriptingJobTests
     Public Sub StartCopiesTheMacrosAndExitSavesTheState()
         Dim oProfile As New clsCCVProfile With {.Title = "Alien", .SortTitle = "Alien"}
         mDB.SaveToDB(oProfile)
-        mGlobals.GetField("AppFolder").SetValue(Nothing, Path.GetDirectoryName(New Uri(GetType(CCViewer.frmMain).Assembly.CodeBase).LocalPath) & "\")
-        Dim frm As New CCViewer.frmMain
-        Dim exForm As Exception = Nothing
-        Dim hError As New Threading.ThreadExceptionEventHandler(
-            Sub(sender, e)
-                exForm = e.Exception
-                GetType(CCViewer.frmMain).GetField("mFormInitializing", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, False)
-            End Sub)
-        AddHandler Application.ThreadException, hError
-        frm.Show()
-        Dim tabs As TabControl = FindControl(Of TabControl)(frm, "tabColList")
-        Dim swWait As Stopwatch = Stopwatch.StartNew()
-        While Not tabs.TabPages.ContainsKey("TV_Shows") AndAlso swWait.Elapsed.TotalSeconds < 60
-            Application.DoEvents()
-        End While
+        Dim exForm As Exception = ShowMainForm()
         ' The bundled event macros are copied to Documents\CCViewer3\Macros and loaded from there.
         Assert.True(File.Exists(Path.Combine(mFolder, "Macros", "Events.ccv-m")))
 
         ' Exit runs OnShutDown, saves the layout into the database and closes it.
-        frm.Close()
-        RemoveHandler Application.ThreadException, hError
+        mFrm.Close()
         Assert.Null(exForm)
         Assert.False(mDB.IsDBOpen)
         mDB.Open(Path.Combine(mFolder, "scripting.db3"))
@@ -166,9 +140,9 @@ Public Class ScriptingJobTests
         frm.Show()
         Dim oVersion As Version = GetType(CCViewer.frmSplash).Assembly.GetName().Version
 
-        Assert.Equal("CCViewer", FindControl(Of Label)(frm, "ApplicationTitle").Text)
-        Assert.Contains(oVersion.Major & "." & oVersion.Minor & "." & oVersion.Revision, FindControl(Of Label)(frm, "Version").Text)
-        Assert.Equal("Copyright © 2024 the CCViewer authors", FindControl(Of Label)(frm, "Copyright").Text)
+        Assert.Equal("CCViewer", Find(Of Label)("ApplicationTitle", frm).Text)
+        Assert.Contains(oVersion.Major & "." & oVersion.Minor & "." & oVersion.Revision, Find(Of Label)("Version", frm).Text)
+        Assert.Equal("Copyright © 2024 the CCViewer authors", Find(Of Label)("Copyright", frm).Text)
         frm.Close()
     End Sub
 End Class
