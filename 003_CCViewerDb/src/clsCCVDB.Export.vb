@@ -101,6 +101,17 @@ Partial Public Class clsCCVDB
     End Sub
 
     ''' <summary>
+    ''' Writes the rows of SQL (Values bound to its ? placeholders) by WriteRecords; a failure is reported.
+    ''' </summary>
+    Private Sub ExportRecords(ByVal FileName As String, ByVal RootName As String, ByVal ItemName As String, ByVal SQL As String, ByVal ParamArray Values() As Object)
+        Try
+            WriteRecords(FileName, RootName, ItemName, OpenRecordSet(SQL, Values))
+        Catch ex As Exception
+            RaiseEventError(ex, "Error exporting {0}", FileName)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Writes rows to FileName by its extension: .txt tab separated, .csv comma separated (both
     ''' with a header line), else XML &lt;RootName&gt;&lt;ItemName col="..."/&gt;, packed for .7z/.zip/.gz.
     ''' </summary>
@@ -290,16 +301,12 @@ Partial Public Class clsCCVDB
     ''' Rows of AdditionalInfo, all or of one info name: &lt;AdditionalInfos&gt;&lt;Info .../&gt;.
     ''' </summary>
     Public Sub ExportAdditionalInfo(ByVal FileName As String, ByVal InfoName As String)
-        Try
-            Dim strSQL As String = "SELECT ProfileID, InfoName, InfoValue, InfoType, InfoCategory FROM AdditionalInfo"
-            If InfoName = "" Then
-                WriteRecords(FileName, "AdditionalInfos", "Info", OpenRecordSet(strSQL & " ORDER BY InfoName, ProfileID"))
-            Else
-                WriteRecords(FileName, "AdditionalInfos", "Info", OpenRecordSet(strSQL & " WHERE InfoName = ? ORDER BY ProfileID", InfoName))
-            End If
-        Catch ex As Exception
-            RaiseEventError(ex, "Error exporting {0}", FileName)
-        End Try
+        Dim strSQL As String = "SELECT ProfileID, InfoName, InfoValue, InfoType, InfoCategory FROM AdditionalInfo"
+        If InfoName = "" Then
+            ExportRecords(FileName, "AdditionalInfos", "Info", strSQL & " ORDER BY InfoName, ProfileID")
+        Else
+            ExportRecords(FileName, "AdditionalInfos", "Info", strSQL & " WHERE InfoName = ? ORDER BY ProfileID", InfoName)
+        End If
     End Sub
 
 #End Region
@@ -399,24 +406,16 @@ Partial Public Class clsCCVDB
     ''' Award rows (one per nominee), all or of one award: XML &lt;Awards&gt;&lt;Award .../&gt;, .txt or .csv.
     ''' </summary>
     Public Sub ExportAwards(ByVal FileName As String, ByVal AwardName As String)
-        Try
-            Dim strSQL As String = "SELECT Award, [Year], Category, MovieTitle, MovieYear, Won, Nominee, EpisodeNameSongTitle FROM Awards"
-            If AwardName = "" Then
-                WriteRecords(FileName, "Awards", "Award", OpenRecordSet(strSQL & " ORDER BY Award, [Year], Category"))
-            Else
-                WriteRecords(FileName, "Awards", "Award", OpenRecordSet(strSQL & " WHERE Award = ? ORDER BY [Year], Category", AwardName))
-            End If
-        Catch ex As Exception
-            RaiseEventError(ex, "Error exporting {0}", FileName)
-        End Try
+        Dim strSQL As String = "SELECT Award, [Year], Category, MovieTitle, MovieYear, Won, Nominee, EpisodeNameSongTitle FROM Awards"
+        If AwardName = "" Then
+            ExportRecords(FileName, "Awards", "Award", strSQL & " ORDER BY Award, [Year], Category")
+        Else
+            ExportRecords(FileName, "Awards", "Award", strSQL & " WHERE Award = ? ORDER BY [Year], Category", AwardName)
+        End If
     End Sub
 
     Public Sub ExportAliases(ByVal FileName As String)
-        Try
-            WriteRecords(FileName, "Aliases", "Alias", OpenRecordSet("SELECT AliasName, CommonName, BirthYear, Comment FROM Alias ORDER BY CommonName, AliasName"))
-        Catch ex As Exception
-            RaiseEventError(ex, "Error exporting {0}", FileName)
-        End Try
+        ExportRecords(FileName, "Aliases", "Alias", "SELECT AliasName, CommonName, BirthYear, Comment FROM Alias ORDER BY CommonName, AliasName")
     End Sub
 
     Public Sub ExportSQLQueries(ByVal FileName As String, ByVal Queries As clsCCVSQLQueries)
@@ -435,19 +434,11 @@ Partial Public Class clsCCVDB
     End Sub
 
     Public Sub ExportExchangeRates(ByVal FileName As String)
-        Try
-            WriteRecords(FileName, "ExchangeRates", "Rate", OpenRecordSet("SELECT ExchangeDate, CurrencyID_from, CurrencyID_to, ConversionValue FROM CurrencyRates ORDER BY 2, 3, 1"))
-        Catch ex As Exception
-            RaiseEventError(ex, "Error exporting {0}", FileName)
-        End Try
+        ExportRecords(FileName, "ExchangeRates", "Rate", "SELECT ExchangeDate, CurrencyID_from, CurrencyID_to, ConversionValue FROM CurrencyRates ORDER BY 2, 3, 1")
     End Sub
 
     Public Sub ExportTranslation(ByVal FileName As String)
-        Try
-            WriteRecords(FileName, "Translation", "String", OpenRecordSet("SELECT OriginalString, UserString FROM Translation ORDER BY OriginalString"))
-        Catch ex As Exception
-            RaiseEventError(ex, "Error exporting {0}", FileName)
-        End Try
+        ExportRecords(FileName, "Translation", "String", "SELECT OriginalString, UserString FROM Translation ORDER BY OriginalString")
     End Sub
 
 #End Region

@@ -229,23 +229,36 @@ Partial Public Class clsCCVDB
     ''' Covers in Images\ go to CoverPath.
     ''' </summary>
     Public Sub ImportProfiler3XML(ByVal FileName As String)
+        ImportXmlFile(FileName, "Collection", "{0} is no DVD Profiler collection file.", "Loading XML...", Nothing,
+            Sub(oDoc As XmlDocument, strFile As String, strFolder As String)
+                Dim oNodes As XmlNodeList = oDoc.DocumentElement.SelectNodes("DVD")
+                RaiseEventInfo(GetString("Importing {0} profiles...", oNodes.Count))
+                ProgressStart(oNodes.Count)
+                BeginTransaction()
+                For Each oNode As XmlNode In oNodes
+                    ImportDVD(oNode)
+                    ProgressItem(clsCCVArchive.NodeText(oNode, "Title"))
+                Next
+                WriteDbInfo("Profiler3", CStr(True))
+                CommitTransaction()
+                ImportImages(If(strFolder = "", Path.GetDirectoryName(Path.GetFullPath(strFile)), Path.GetDirectoryName(strFile)), "Images", CoverPath)
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The frame of the XML imports: loads FileName (also from an archive), checks its root element
+    ''' and runs Body with the document, the XML file and the temp folder. A failure commits what was
+    ''' written, is reported and closes the progress; the temp folder and the caches are dropped always.
+    ''' </summary>
+    Private Sub ImportXmlFile(ByVal FileName As String, ByVal RootName As String, ByVal WrongRootMessage As String, ByVal Info As String,
+                              ByVal InfoArg As Object, ByVal Body As Action(Of XmlDocument, String, String))
         Dim strFolder As String = ""
         Try
-            RaiseEventInfo(GetString("Loading XML..."))
+            RaiseEventInfo(If(InfoArg Is Nothing, GetString(Info), GetString(Info, InfoArg)))
             Dim strFile As String = clsCCVArchive.GetImportFile(FileName, strFolder)
             Dim oDoc As XmlDocument = LoadXml(strFile)
-            If oDoc.DocumentElement.Name <> "Collection" Then Throw New XmlException(GetString("{0} is no DVD Profiler collection file.", FileName))
-            Dim oNodes As XmlNodeList = oDoc.DocumentElement.SelectNodes("DVD")
-            RaiseEventInfo(GetString("Importing {0} profiles...", oNodes.Count))
-            ProgressStart(oNodes.Count)
-            BeginTransaction()
-            For Each oNode As XmlNode In oNodes
-                ImportDVD(oNode)
-                ProgressItem(clsCCVArchive.NodeText(oNode, "Title"))
-            Next
-            WriteDbInfo("Profiler3", CStr(True))
-            CommitTransaction()
-            ImportImages(If(strFolder = "", Path.GetDirectoryName(Path.GetFullPath(strFile)), Path.GetDirectoryName(strFile)), "Images", CoverPath)
+            If oDoc.DocumentElement.Name <> RootName Then Throw New XmlException(GetString(WrongRootMessage, FileName))
+            Body(oDoc, strFile, strFolder)
         Catch ex As Exception
             CommitTransaction()
             RaiseEventError(ex, "Error importing {0}", FileName)
@@ -445,33 +458,23 @@ Partial Public Class clsCCVDB
     ''' go to the folders the imported settings name.
     ''' </summary>
     Public Sub ImportTables(ByVal FileName As String)
-        Dim strFolder As String = ""
         Dim lstTables As List(Of String) = GetTableNames()
-        Try
-            RaiseEventInfo(GetString("Loading XML..."))
-            Dim oDoc As XmlDocument = LoadXml(clsCCVArchive.GetImportFile(FileName, strFolder))
-            If oDoc.DocumentElement.Name <> "CCVDatabase" Then Throw New XmlException(GetString("{0} is no database tables file.", FileName))
-            ProgressStart(lstTables.Count)
-            BeginTransaction()
-            For Each strTable As String In lstTables
-                RaiseEventSubInfo(strTable)
-                ExecuteSQL("DELETE FROM [" & strTable & "]")
-                For Each oNode As XmlNode In oDoc.DocumentElement.SelectNodes(strTable)
-                    InsertRecord(strTable, NodeRecord(oNode))
+        ImportXmlFile(FileName, "CCVDatabase", "{0} is no database tables file.", "Loading XML...", Nothing,
+            Sub(oDoc As XmlDocument, strFile As String, strFolder As String)
+                ProgressStart(lstTables.Count)
+                BeginTransaction()
+                For Each strTable As String In lstTables
+                    RaiseEventSubInfo(strTable)
+                    ExecuteSQL("DELETE FROM [" & strTable & "]")
+                    For Each oNode As XmlNode In oDoc.DocumentElement.SelectNodes(strTable)
+                        InsertRecord(strTable, NodeRecord(oNode))
+                    Next
+                    ProgressItem(strTable)
                 Next
-                ProgressItem(strTable)
-            Next
-            CommitTransaction()
-            ImportImages(strFolder, "Covers", CoverPath)
-            ImportImages(strFolder, "Headshots", HeadshotFolderPath)
-        Catch ex As Exception
-            CommitTransaction()
-            RaiseEventError(ex, "Error importing {0}", FileName)
-            ProgressFinish()
-        Finally
-            clsCCVArchive.DeleteTempFolder(strFolder)
-            ClearCaches()
-        End Try
+                CommitTransaction()
+                ImportImages(strFolder, "Covers", CoverPath)
+                ImportImages(strFolder, "Headshots", HeadshotFolderPath)
+            End Sub)
     End Sub
 
 #End Region
@@ -483,48 +486,38 @@ Partial Public Class clsCCVDB
     ''' personal rows (events, reviews, tags, profile links) only when the file holds them.
     ''' </summary>
     Public Sub ImportTVData(ByVal FileName As String)
-        Dim strFolder As String = ""
-        Try
-            RaiseEventInfo(GetString("Importing TV data {0}", Path.GetFileName(FileName)))
-            Dim oDoc As XmlDocument = LoadXml(clsCCVArchive.GetImportFile(FileName, strFolder))
-            If oDoc.DocumentElement.Name <> "TVCollection" Then Throw New XmlException(GetString("{0} is no TV collection file.", FileName))
-            Dim oSeriesNodes As XmlNodeList = oDoc.DocumentElement.SelectNodes("Series")
-            ProgressStart(oSeriesNodes.Count)
-            BeginTransaction()
-            For Each oSeries As XmlNode In oSeriesNodes
-                Dim bPersonal As Boolean = clsCCVArchive.ParseBool(clsCCVArchive.AttrText(oSeries, "Personal"))
-                Dim oRow As XmlNode = oSeries.SelectSingleNode("TVSeries")
-                Dim strSeriesID As String = clsCCVArchive.AttrText(oRow, "SeriesID")
-                RaiseEventSubInfo(clsCCVArchive.AttrText(oRow, "Title"))
-                ExecuteSQL("DELETE FROM TVSeries WHERE SeriesID = ?", strSeriesID)
-                DeleteProfileRows(strSeriesID, "Locks")
-                InsertRecord("TVSeries", NodeRecord(oRow))
-                For Each oLock As XmlNode In oSeries.SelectNodes("Locks")
-                    InsertRecord("Locks", NodeRecord(oLock))
-                Next
-                For Each oEpisode As XmlNode In oSeries.SelectNodes("Episode")
-                    Dim strEpisodeID As String = clsCCVArchive.AttrText(oEpisode.SelectSingleNode("Episodes"), "EpisodeID")
-                    ExecuteSQL("DELETE FROM Episodes WHERE EpisodeID = ?", strEpisodeID)
-                    InsertRecord("Episodes", NodeRecord(oEpisode.SelectSingleNode("Episodes")))
-                    For i As Integer = 0 To mEpisodeTables.GetUpperBound(0)
-                        If mEpisodeTables(i, 2) = "P" AndAlso Not bPersonal Then Continue For
-                        ExecuteSQL(String.Format("DELETE FROM [{0}] WHERE [{1}] = ?", mEpisodeTables(i, 0), mEpisodeTables(i, 1)), strEpisodeID)
-                        For Each oChild As XmlNode In oEpisode.SelectNodes(mEpisodeTables(i, 0))
-                            InsertRecord(mEpisodeTables(i, 0), NodeRecord(oChild), "EventID")
+        ImportXmlFile(FileName, "TVCollection", "{0} is no TV collection file.", "Importing TV data {0}", Path.GetFileName(FileName),
+            Sub(oDoc As XmlDocument, strFile As String, strFolder As String)
+                Dim oSeriesNodes As XmlNodeList = oDoc.DocumentElement.SelectNodes("Series")
+                ProgressStart(oSeriesNodes.Count)
+                BeginTransaction()
+                For Each oSeries As XmlNode In oSeriesNodes
+                    Dim bPersonal As Boolean = clsCCVArchive.ParseBool(clsCCVArchive.AttrText(oSeries, "Personal"))
+                    Dim oRow As XmlNode = oSeries.SelectSingleNode("TVSeries")
+                    Dim strSeriesID As String = clsCCVArchive.AttrText(oRow, "SeriesID")
+                    RaiseEventSubInfo(clsCCVArchive.AttrText(oRow, "Title"))
+                    ExecuteSQL("DELETE FROM TVSeries WHERE SeriesID = ?", strSeriesID)
+                    DeleteProfileRows(strSeriesID, "Locks")
+                    InsertRecord("TVSeries", NodeRecord(oRow))
+                    For Each oLock As XmlNode In oSeries.SelectNodes("Locks")
+                        InsertRecord("Locks", NodeRecord(oLock))
+                    Next
+                    For Each oEpisode As XmlNode In oSeries.SelectNodes("Episode")
+                        Dim strEpisodeID As String = clsCCVArchive.AttrText(oEpisode.SelectSingleNode("Episodes"), "EpisodeID")
+                        ExecuteSQL("DELETE FROM Episodes WHERE EpisodeID = ?", strEpisodeID)
+                        InsertRecord("Episodes", NodeRecord(oEpisode.SelectSingleNode("Episodes")))
+                        For i As Integer = 0 To mEpisodeTables.GetUpperBound(0)
+                            If mEpisodeTables(i, 2) = "P" AndAlso Not bPersonal Then Continue For
+                            ExecuteSQL(String.Format("DELETE FROM [{0}] WHERE [{1}] = ?", mEpisodeTables(i, 0), mEpisodeTables(i, 1)), strEpisodeID)
+                            For Each oChild As XmlNode In oEpisode.SelectNodes(mEpisodeTables(i, 0))
+                                InsertRecord(mEpisodeTables(i, 0), NodeRecord(oChild), "EventID")
+                            Next
                         Next
                     Next
+                    ProgressItem(clsCCVArchive.AttrText(oRow, "Title"))
                 Next
-                ProgressItem(clsCCVArchive.AttrText(oRow, "Title"))
-            Next
-            CommitTransaction()
-        Catch ex As Exception
-            CommitTransaction()
-            RaiseEventError(ex, "Error importing {0}", FileName)
-            ProgressFinish()
-        Finally
-            clsCCVArchive.DeleteTempFolder(strFolder)
-            ClearCaches()
-        End Try
+                CommitTransaction()
+            End Sub)
     End Sub
 
 #End Region
@@ -536,27 +529,17 @@ Partial Public Class clsCCVDB
     ''' the UPC of a stored profile overwrites that profile's data, else it becomes a new profile.
     ''' </summary>
     Public Sub ImportMyMoviesXML(ByVal FileName As String)
-        Dim strFolder As String = ""
-        Try
-            RaiseEventInfo(GetString("Loading XML..."))
-            Dim oDoc As XmlDocument = LoadXml(clsCCVArchive.GetImportFile(FileName, strFolder))
-            If oDoc.DocumentElement.Name <> "Titles" Then Throw New XmlException(GetString("{0} is no MyMovies titles file.", FileName))
-            Dim oNodes As XmlNodeList = oDoc.DocumentElement.SelectNodes("Title")
-            ProgressStart(oNodes.Count)
-            BeginTransaction()
-            For Each oNode As XmlNode In oNodes
-                ImportMyMoviesTitle(oNode)
-                ProgressItem(clsCCVArchive.NodeText(oNode, "LocalTitle"))
-            Next
-            CommitTransaction()
-        Catch ex As Exception
-            CommitTransaction()
-            RaiseEventError(ex, "Error importing {0}", FileName)
-            ProgressFinish()
-        Finally
-            clsCCVArchive.DeleteTempFolder(strFolder)
-            ClearCaches()
-        End Try
+        ImportXmlFile(FileName, "Titles", "{0} is no MyMovies titles file.", "Loading XML...", Nothing,
+            Sub(oDoc As XmlDocument, strFile As String, strFolder As String)
+                Dim oNodes As XmlNodeList = oDoc.DocumentElement.SelectNodes("Title")
+                ProgressStart(oNodes.Count)
+                BeginTransaction()
+                For Each oNode As XmlNode In oNodes
+                    ImportMyMoviesTitle(oNode)
+                    ProgressItem(clsCCVArchive.NodeText(oNode, "LocalTitle"))
+                Next
+                CommitTransaction()
+            End Sub)
     End Sub
 
     Private Sub ImportMyMoviesTitle(ByVal Node As XmlNode)

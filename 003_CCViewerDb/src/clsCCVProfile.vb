@@ -4,57 +4,30 @@
 ''' </summary>
 <System.Runtime.InteropServices.ComVisible(True)>
 Partial Public Class clsCCVProfile
-    Private mIsInDatabase As Boolean = False
+    Inherits clsCCVMediaItem
+
     Private mParent As String = ""
     Private mParentLoaded As Boolean = False
-    Private mRating As clsCCVRating = New clsCCVRating
     Private mRegions As clsCCVRegions
-    Private mLocks As clsCCVLocks
-    Private mFeatures As clsCCVFeatures
-    Private mGenres As clsCCVGenres
-    Private mSubtitles As clsCCVSubtitles
-    Private mStudios As clsCCVStudios
     Private mSRPInfo As clsCCVSRPInfo
-    Private mCast As clsCCVCredits
-    Private mCrew As clsCCVCredits
     Private mEpisodes As clsCCVEpisodes
-    Private mAudioTracks As clsCCVAudioTracks
-    Private mVideoFormat As clsCCVVideoFormat
     Private mDiscs As clsCCVDiscs
     Private mBoxsetChilds As clsCCVBoxset
-    Private mAdditionalInfos As clsCCVInfos
-    Private mMetaInfos As clsCCVInfos
-    Private mEvents As clsCCVEvents
     Private mLoanInfo As clsCCVLoanInfo
     Private mPurchaseInfo As clsCCVPurchaseInfo
-    Private mReview As clsCCVReview
-    Private mTags As clsCCVTags
 
     ''' <summary>A new, empty profile with a fresh ID; every list is empty, nothing loads.</summary>
     Public Sub New()
         ProfileID = ModelNewID()
         mParentLoaded = True
+        NewChildLists()
         mRegions = New clsCCVRegions
-        mLocks = New clsCCVLocks
-        mFeatures = New clsCCVFeatures
-        mGenres = New clsCCVGenres
-        mSubtitles = New clsCCVSubtitles
-        mStudios = New clsCCVStudios
         mSRPInfo = New clsCCVSRPInfo
-        mCast = New clsCCVCredits(True)
-        mCrew = New clsCCVCredits(False)
         mEpisodes = New clsCCVEpisodes
-        mAudioTracks = New clsCCVAudioTracks
-        mVideoFormat = New clsCCVVideoFormat
         mDiscs = New clsCCVDiscs
         mBoxsetChilds = New clsCCVBoxset
-        mAdditionalInfos = New clsCCVInfos
-        mMetaInfos = New clsCCVInfos
-        mEvents = New clsCCVEvents
         mLoanInfo = New clsCCVLoanInfo
         mPurchaseInfo = New clsCCVPurchaseInfo
-        mReview = New clsCCVReview
-        mTags = New clsCCVTags
     End Sub
 
     ''' <summary>Loads the profile ProfileID from CurrentDB; IsInDatabase tells whether it was found.</summary>
@@ -146,16 +119,6 @@ Partial Public Class clsCCVProfile
         End Set
     End Property
 
-    Public Property Rating() As clsCCVRating
-        Get
-            Return mRating
-        End Get
-        Set(ByVal value As clsCCVRating)
-            If value Is Nothing Then value = New clsCCVRating
-            mRating = value
-        End Set
-    End Property
-
     Public ReadOnly Property MediaTypes() As List(Of String)
         Get
             Return New List(Of String)(MediaType.Split(New Char() {"/"c}, StringSplitOptions.RemoveEmptyEntries))
@@ -207,53 +170,6 @@ Partial Public Class clsCCVProfile
         End Get
     End Property
 
-    Public ReadOnly Property Locks() As clsCCVLocks
-        Get
-            If mLocks Is Nothing Then mLocks = clsCCVLocks.Load(ProfileID)
-            Return mLocks
-        End Get
-    End Property
-
-    Public Property Features() As clsCCVFeatures
-        Get
-            If mFeatures Is Nothing Then mFeatures = clsCCVFeatures.Load(ProfileID)
-            Return mFeatures
-        End Get
-        Set(ByVal value As clsCCVFeatures)
-            mFeatures = value
-        End Set
-    End Property
-
-    Public Property Genres() As clsCCVGenres
-        Get
-            If mGenres Is Nothing Then mGenres = clsCCVGenres.Load(ProfileID)
-            Return mGenres
-        End Get
-        Set(ByVal value As clsCCVGenres)
-            mGenres = value
-        End Set
-    End Property
-
-    Public Property Subtitles() As clsCCVSubtitles
-        Get
-            If mSubtitles Is Nothing Then mSubtitles = clsCCVSubtitles.Load(ProfileID)
-            Return mSubtitles
-        End Get
-        Set(ByVal value As clsCCVSubtitles)
-            mSubtitles = value
-        End Set
-    End Property
-
-    Public Property Studios() As clsCCVStudios
-        Get
-            If mStudios Is Nothing Then mStudios = clsCCVStudios.Load(ProfileID)
-            Return mStudios
-        End Get
-        Set(ByVal value As clsCCVStudios)
-            mStudios = value
-        End Set
-    End Property
-
     Public ReadOnly Property SRPInfo() As clsCCVSRPInfo
         Get
             If mSRPInfo Is Nothing Then mSRPInfo = clsCCVSRPInfo.Load(ProfileID)
@@ -261,48 +177,11 @@ Partial Public Class clsCCVProfile
         End Get
     End Property
 
-    Public Property Cast() As clsCCVCredits
-        Get
-            If mCast Is Nothing Then mCast = clsCCVCredits.Load(ProfileID, False, True)
-            Return mCast
-        End Get
-        Set(ByVal value As clsCCVCredits)
-            mCast = value
-        End Set
-    End Property
-
-    Public Property Crew() As clsCCVCredits
-        Get
-            If mCrew Is Nothing Then mCrew = clsCCVCredits.Load(ProfileID, False, False)
-            Return mCrew
-        End Get
-        Set(ByVal value As clsCCVCredits)
-            mCrew = value
-        End Set
-    End Property
-
     ''' <summary>Episodes assigned to this profile (table Profile2Episodes).</summary>
     Public ReadOnly Property Episodes() As clsCCVEpisodes
         Get
             If mEpisodes Is Nothing Then mEpisodes = clsCCVEpisodes.LoadAssigned(ProfileID)
             Return mEpisodes
-        End Get
-    End Property
-
-    Public Property AudioTracks() As clsCCVAudioTracks
-        Get
-            If mAudioTracks Is Nothing Then mAudioTracks = clsCCVAudioTracks.Load(ProfileID)
-            Return mAudioTracks
-        End Get
-        Set(ByVal value As clsCCVAudioTracks)
-            mAudioTracks = value
-        End Set
-    End Property
-
-    Public ReadOnly Property VideoFormat() As clsCCVVideoFormat
-        Get
-            If mVideoFormat Is Nothing Then mVideoFormat = clsCCVVideoFormat.Load(ProfileID)
-            Return mVideoFormat
         End Get
     End Property
 
@@ -316,39 +195,12 @@ Partial Public Class clsCCVProfile
         End Set
     End Property
 
-    Public Property AdditionalInfos() As clsCCVInfos
-        Get
-            If mAdditionalInfos Is Nothing Then mAdditionalInfos = clsCCVInfos.LoadAdditional(ProfileID)
-            Return mAdditionalInfos
-        End Get
-        Set(ByVal value As clsCCVInfos)
-            mAdditionalInfos = value
-        End Set
-    End Property
-
-    Public ReadOnly Property MetaInfos() As clsCCVInfos
-        Get
-            If mMetaInfos Is Nothing Then mMetaInfos = clsCCVInfos.LoadMeta(ProfileID)
-            Return mMetaInfos
-        End Get
-    End Property
-
     ''' <summary>Awards whose movie title (the original title, else the title) and year match this profile.</summary>
     Public ReadOnly Property Awards() As clsCCVAwards
         Get
             If CurrentDB Is Nothing OrElse Not CurrentDB.IsDBOpen Then Return New clsCCVAwards
             Return CurrentDB.GetMovieAwards(If(OriginalTitle <> "", OriginalTitle, Title), ProductionYear)
         End Get
-    End Property
-
-    Public Property Events() As clsCCVEvents
-        Get
-            If mEvents Is Nothing Then mEvents = clsCCVEvents.Load(ProfileID)
-            Return mEvents
-        End Get
-        Set(ByVal value As clsCCVEvents)
-            mEvents = value
-        End Set
     End Property
 
     Public Property LoanInfo() As clsCCVLoanInfo
@@ -367,28 +219,7 @@ Partial Public Class clsCCVProfile
             Return mPurchaseInfo
         End Get
     End Property
-
-    Public ReadOnly Property Review() As clsCCVReview
-        Get
-            If mReview Is Nothing Then mReview = clsCCVReview.Load(ProfileID)
-            Return mReview
-        End Get
-    End Property
-
-    Public ReadOnly Property Tags() As clsCCVTags
-        Get
-            If mTags Is Nothing Then mTags = clsCCVTags.Load(ProfileID)
-            Return mTags
-        End Get
-    End Property
 #End Region
-
-    ''' <summary>False for a profile that is not (or no longer) stored, e.g. a dangling boxset child.</summary>
-    Public ReadOnly Property IsInDatabase() As Boolean
-        Get
-            Return mIsInDatabase
-        End Get
-    End Property
 
     ''' <summary>True for an 8, 12 (UPC) or 13 (EAN) digit code whose check digit fits; blanks and dashes are ignored.</summary>
     Public Function CheckUPC(ByVal UPC As String) As Boolean
@@ -405,21 +236,12 @@ Partial Public Class clsCCVProfile
         Return (10 - intSum Mod 10) Mod 10 = AscW(strDigits(strDigits.Length - 1)) - AscW("0"c)
     End Function
 
-    Public Function GetFrontCoverPath() As String
-        Return ModelCoverPath(ProfileID, True)
+    Protected Overrides Function GetItemID() As String
+        Return ProfileID
     End Function
 
-    Public Function GetBackCoverPath() As String
-        Return ModelCoverPath(ProfileID, False)
-    End Function
-
-    Public Function GetGalleryFolder() As String
-        Return ModelGalleryFolder(ProfileID)
-    End Function
-
-    ''' <summary>File names (without folder) of the images in the gallery folder.</summary>
-    Public Function GetGalleryImages() As Collection
-        Return ModelGalleryImages(ProfileID)
+    Protected Overrides Function IsEpisode() As Boolean
+        Return False
     End Function
 
     Public Sub Save()
@@ -440,10 +262,6 @@ Partial Public Class clsCCVProfile
         If mEpisodes IsNot Nothing Then mEpisodes.RemoveAll(Function(e As clsCCVEpisode) e.EpisodeID = EpisodeID)
     End Sub
 
-    Friend Sub MarkRemoved()
-        mIsInDatabase = False
-    End Sub
-
     ''' <summary>
     ''' Writes the Profiles row and every child list that is loaded; a list never read is left as
     ''' it is in the database.
@@ -456,27 +274,14 @@ Partial Public Class clsCCVProfile
                       CollectionNumber, CollectionType, UPC, ProfileTimestamp, mRating.Rating, mRating.RatingSystem, mRating.RatingDetails,
                       ProductionYear, ReleaseDate, RunningTime, CaseType, Overview, Notes, Eastereggs, LastEdited, WishlistPriority,
                       DataSource, Locality, CountryOfOrigin, MD5, CountAs, SlipCover)
+        SaveChildLists(DB)
         If mRegions IsNot Nothing Then mRegions.Save(DB, ProfileID)
-        If mLocks IsNot Nothing Then mLocks.Save(DB, ProfileID)
-        If mFeatures IsNot Nothing Then mFeatures.Save(DB, ProfileID)
-        If mGenres IsNot Nothing Then mGenres.Save(DB, ProfileID)
-        If mSubtitles IsNot Nothing Then mSubtitles.Save(DB, ProfileID)
-        If mStudios IsNot Nothing Then mStudios.Save(DB, ProfileID)
         If mSRPInfo IsNot Nothing Then mSRPInfo.Save(DB, ProfileID)
-        If mCast IsNot Nothing Then mCast.Save(DB, ProfileID, False, True)
-        If mCrew IsNot Nothing Then mCrew.Save(DB, ProfileID, False, False)
         If mEpisodes IsNot Nothing Then mEpisodes.SaveAssigned(DB, ProfileID)
-        If mAudioTracks IsNot Nothing Then mAudioTracks.Save(DB, ProfileID)
-        If mVideoFormat IsNot Nothing Then mVideoFormat.Save(DB, ProfileID)
         If mDiscs IsNot Nothing Then mDiscs.Save(DB, ProfileID)
         If mBoxsetChilds IsNot Nothing Then mBoxsetChilds.Save(DB, ProfileID)
-        If mAdditionalInfos IsNot Nothing Then mAdditionalInfos.SaveAdditional(DB, ProfileID)
-        If mMetaInfos IsNot Nothing Then mMetaInfos.SaveMeta(DB, ProfileID)
-        If mEvents IsNot Nothing Then mEvents.Save(DB, ProfileID)
         If mLoanInfo IsNot Nothing Then mLoanInfo.Save(DB, ProfileID)
         If mPurchaseInfo IsNot Nothing Then mPurchaseInfo.Save(DB, ProfileID)
-        If mReview IsNot Nothing Then mReview.Save(DB, ProfileID)
-        If mTags IsNot Nothing Then mTags.Save(DB, ProfileID)
         ' A parent set on the child itself is kept; an empty one leaves the boxset's rows alone.
         If mParentLoaded AndAlso mParent <> "" Then
             DB.ExecuteSQL("DELETE FROM BoxSet WHERE ChildID = ? AND BoxSetID <> ?", ProfileID, mParent)

@@ -1,5 +1,4 @@
 Imports System.Drawing
-Imports System.Reflection
 
 ''' <summary>
 ''' Editing jobs of the main window (profiles, episodes, series, cast and crew, tags, review,
@@ -7,19 +6,13 @@ Imports System.Reflection
 ''' from the database afterwards. Dialogs the handlers show are answered from a timer.
 ''' </summary>
 Public Class EditJobTests
-    Implements IDisposable
+    Inherits MainFormFixture
 
-    Private ReadOnly mFolder As String = Path.Combine(Path.GetTempPath(), "ccvedit_" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly mPath As String = Path.Combine(mFolder, "edit.db3")
-    Private ReadOnly mDB As New clsCCVDB
-    Private ReadOnly mGlobals As Type = GetType(CCViewer.frmMain).Assembly.GetType("CCViewer.Globals")
-    Private mFrm As CCViewer.frmMain
     Private mProfileID As String
     Private mSeriesID As String
 
     Public Sub New()
-        Directory.CreateDirectory(mFolder)
-        mDB.CreateDatabase(mPath)
+        MyBase.New("ccvedit_", "edit.db3")
         Dim oProfile As New clsCCVProfile With {.Title = "Alien", .SortTitle = "Alien", .ProductionYear = 1979}
         oProfile.Cast.AddCredit(New clsCCVCredit("Sigourney Weaver", "Ripley"))
         mDB.SaveToDB(oProfile)
@@ -35,85 +28,60 @@ Public Class EditJobTests
         mDB.WriteDbInfo("ShowOverview", "0")
         mDB.Close()
         mDB.Open(mPath)
-        mGlobals.GetField("mDB").SetValue(Nothing, mDB)
-        mGlobals.GetField("AppFolder").SetValue(Nothing, Path.GetDirectoryName(New Uri(GetType(CCViewer.frmMain).Assembly.CodeBase).LocalPath) & "\")
-        mFrm = New CCViewer.frmMain
-        Dim hError As New Threading.ThreadExceptionEventHandler(Sub(sender, e) GetType(CCViewer.frmMain).GetField("mFormInitializing", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(mFrm, False))
-        AddHandler Application.ThreadException, hError
-        mFrm.Show()
-        Dim tabs As TabControl = FindControl(Of TabControl)("tabColList")
-        Dim swWait As Stopwatch = Stopwatch.StartNew()
-        While Not tabs.TabPages.ContainsKey("TV_Shows") AndAlso swWait.Elapsed.TotalSeconds < 60
-            Application.DoEvents()
-        End While
-        RemoveHandler Application.ThreadException, hError
+        ShowMainForm()
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         mGlobals.GetField("intLoanPeriod").SetValue(Nothing, 0)
-        If Not mFrm.IsDisposed Then mFrm.Close()
-        If mDB.IsDBOpen Then mDB.Close()
-        Directory.Delete(mFolder, True)
+        MyBase.Dispose()
     End Sub
 
 #Region "Helpers"
-    Private Function FindControl(Of T As Control)(ByVal Name As String, Optional ByVal Parent As Control = Nothing) As T
-        Return CType(If(Parent, mFrm).Controls.Find(Name, True)(0), T)
-    End Function
-
-    ''' <summary>Calls a private member of frmMain (a handler or helper) with the given arguments.</summary>
-    Private Function CallMain(ByVal Name As String, ByVal ParamArray Args() As Object) As Object
-        Dim oMethod As MethodInfo = GetType(CCViewer.frmMain).GetMethods(BindingFlags.NonPublic Or BindingFlags.Instance).First(
-            Function(m) m.Name = Name AndAlso m.GetParameters.Length = Args.Length AndAlso
-                        m.GetParameters.Select(Function(p, i) Args(i) Is Nothing OrElse p.ParameterType.GetElementType() IsNot Nothing AndAlso p.ParameterType.GetElementType().IsInstanceOfType(Args(i)) OrElse p.ParameterType.IsInstanceOfType(Args(i))).All(Function(b) b))
-        Return oMethod.Invoke(mFrm, Args)
-    End Function
-
-    Private Sub Click(ByVal Handler As String)
-        CallMain(Handler, Nothing, EventArgs.Empty)
+    ''' <summary>Clicks Handler and answers its message box with Yes.</summary>
+    Private Sub ClickAnsweringYes(ByVal Handler As String)
+        AnswerDialogs(Answer(DialogResult.Yes))
+        Click(Handler)
     End Sub
 
-    ''' <summary>Runs Act on each dialog (a form other than frmMain) as soon as it is shown, in order.</summary>
-    Private Sub AnswerDialogs(ByVal ParamArray Acts() As Action(Of Form))
-        Dim intNext As Integer = 0
-        Dim oSeen As New List(Of Form)
-        Dim tmr As New Timer With {.Interval = 150}
-        AddHandler tmr.Tick, Sub()
-                                 Dim oDialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f IsNot mFrm AndAlso f.Visible AndAlso f.Modal AndAlso Not oSeen.Contains(f))
-                                 If oDialog Is Nothing Then Exit Sub
-                                 oSeen.Add(oDialog)
-                                 Dim act As Action(Of Form) = Acts(intNext)
-                                 intNext += 1
-                                 If intNext = Acts.Length Then tmr.Stop()
-                                 act(oDialog)
-                             End Sub
-        tmr.Start()
+    ''' <summary>Clicks Handler, answers Yes and checks that each query finds no row (for Value) in the reopened database.</summary>
+    Private Sub AssertRemovedBy(ByVal Handler As String, ByVal Value As Object, ByVal ParamArray Queries() As String)
+        ClickAnsweringYes(Handler)
+        Reopened()
+        For Each strSQL As String In Queries
+            Assert.Equal(0, Count(strSQL, Value))
+        Next
     End Sub
 
-    ''' <summary>Answers a message box with Yes (or the given result).</summary>
-    Private Shared Function Answer(Optional ByVal Result As DialogResult = DialogResult.Yes) As Action(Of Form)
-        Return Sub(f) f.DialogResult = Result
-    End Function
-
-    Private Shared Function Press(ByVal ButtonName As String) As Action(Of Form)
-        Return Sub(f) CType(f.Controls.Find(ButtonName, True)(0), Button).PerformClick()
-    End Function
-
-    ''' <summary>Types Text into an input dialog (frmInputCombo) and presses OK.</summary>
-    Private Shared Function TypeIn(ByVal Text As String) As Action(Of Form)
+    ''' <summary>Types Title into an edit dialog's title box and presses OK.</summary>
+    Private Shared Function EnterTitle(ByVal Title As String) As Action(Of Form)
         Return Sub(f)
-                   CType(f.Controls.Find("comboInput", True)(0), ComboBox).Text = Text
+                   CType(f.Controls.Find("textTitle", True)(0), TextBox).Text = Title
                    Press("btOK")(f)
                End Sub
     End Function
 
+    ''' <summary>Lends the profile to Bob, 6 days overdue, runs Job and returns the list of the loan-due window it shows.</summary>
+    Private Function OverdueList(ByVal Job As Action) As ListView
+        Dim oProfile As clsCCVProfile = mDB.GetProfiles.ItemByID(mProfileID)
+        oProfile.Events.AddEvent(New clsCCVEvent With {.EventType = "Borrowed", .Timestamp = Now.AddDays(-20), .User = New clsCCVUser("Bob")})
+        oProfile.LoanInfo.LoanDue = Now.AddDays(-6)
+        mDB.SaveToDB(oProfile)
+        Dim oList As ListView = Nothing
+        AnswerDialogs(Sub(f)
+                          oList = CType(f.Controls(0), ListView)
+                          f.Close()
+                      End Sub)
+        Job()
+        Return oList
+    End Function
+
     Private Function FindMenuItem(ByVal Name As String) As ToolStripMenuItem
-        Return CType(GetType(CCViewer.frmMain).GetField("_" & Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(mFrm), ToolStripMenuItem)
+        Return CType(GetType(CCViewer.frmMain).GetField("_" & Name, cFlags).GetValue(mFrm), ToolStripMenuItem)
     End Function
 
     ''' <summary>Focuses the first episode in the episode list (the series must be shown).</summary>
     Private Function FocusEpisode() As clsCCVEpisode
-        Dim oList As ListView = FindControl(Of ListView)("listEpisodes")
+        Dim oList As ListView = Find(Of ListView)("listEpisodes")
         oList.FocusedItem = oList.Items(0)
         oList.Items(0).Selected = True
         Application.DoEvents()
@@ -121,7 +89,7 @@ Public Class EditJobTests
     End Function
 
     Private Function SelectTab(ByVal Name As String) As ListView
-        Dim tabs As TabControl = FindControl(Of TabControl)("tabColList")
+        Dim tabs As TabControl = Find(Of TabControl)("tabColList")
         tabs.SelectedTab = tabs.TabPages(Name)
         Return CType(tabs.SelectedTab.Controls(0), ListView)
     End Function
@@ -203,10 +171,9 @@ Public Class EditJobTests
         oProfile.LoanInfo.LoanDue = New Date(2020, 1, 15)
         mDB.SaveToDB(oProfile)
         ShowProfile(mProfileID)
-        Dim grid As DataGridView = FindControl(Of DataGridView)("gridEvents")
+        Dim grid As DataGridView = Find(Of DataGridView)("gridEvents")
         grid.CurrentCell = grid.Rows(0).Cells(0)
-        AnswerDialogs(Answer())
-        Click("cmnuRemoveEvent_Click")
+        ClickAnsweringYes("cmnuRemoveEvent_Click")
 
         Reopened()
         Dim dt As DataTable = mDB.OpenRecordSet("SELECT EventType FROM Events WHERE ProfileID = ?", mProfileID)
@@ -219,10 +186,7 @@ Public Class EditJobTests
     <Fact>
     Public Sub AddProfileSavesTheNewProfile()
         SelectTab("All")
-        AnswerDialogs(Sub(f)
-                          CType(f.Controls.Find("textTitle", True)(0), TextBox).Text = "Brazil"
-                          Press("btOK")(f)
-                      End Sub)
+        AnswerDialogs(EnterTitle("Brazil"))
         Click("cmnuAddProfile_Click")
 
         Reopened()
@@ -232,12 +196,7 @@ Public Class EditJobTests
     <Fact>
     Public Sub RemoveProfileDeletesItsRows()
         ShowProfile(mProfileID)
-        AnswerDialogs(Answer())
-        Click("cmnuRemoveProfile_Click")
-
-        Reopened()
-        Assert.Equal(0, Count("SELECT ProfileID FROM Profiles WHERE ProfileID = ?", mProfileID))
-        Assert.Equal(0, Count("SELECT ProfileID FROM CastCrew WHERE ProfileID = ?", mProfileID))
+        AssertRemovedBy("cmnuRemoveProfile_Click", mProfileID, "SELECT ProfileID FROM Profiles WHERE ProfileID = ?", "SELECT ProfileID FROM CastCrew WHERE ProfileID = ?")
     End Sub
 
     <Fact>
@@ -289,8 +248,8 @@ Public Class EditJobTests
         Dim oItem As ToolStripMenuItem = FindMenuItem("cmnuPasteCoverImage")
         Dim oMenu As ContextMenuStrip = CType(oItem.Owner, ContextMenuStrip)
         ' As a right click on the front cover opens the menu (Mono's Show(Control, Point) leaves SourceControl empty).
-        Dim oPic As PictureBox = FindControl(Of PictureBox)("picFrontCover")
-        GetType(ContextMenuStrip).GetMethod("SetSourceControl", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oMenu, {oPic})
+        Dim oPic As PictureBox = Find(Of PictureBox)("picFrontCover")
+        GetType(ContextMenuStrip).GetMethod("SetSourceControl", cFlags).Invoke(oMenu, {oPic})
         CallMain("cmnuPasteCoverImage_Click", oItem, EventArgs.Empty)
 
         Assert.True(File.Exists(oProfile.GetFrontCoverPath()))
@@ -321,8 +280,7 @@ Public Class EditJobTests
         Dim oList As ListView = SelectTab("All")
         oList.CheckBoxes = True
         oList.Items.Cast(Of ListViewItem)().First(Function(i) TypeOf i.Tag Is clsCCVProfile).Checked = True
-        AnswerDialogs(Answer())
-        Click("mnuRemoveFlaggedProfiles_Click")
+        ClickAnsweringYes("mnuRemoveFlaggedProfiles_Click")
 
         Reopened()
         Assert.Equal(0, Count("SELECT ProfileID FROM Profiles"))
@@ -331,7 +289,7 @@ Public Class EditJobTests
     <Fact>
     Public Sub ReviewBarClickSetsTheRating()
         ShowProfile(mProfileID)
-        Dim oBar As Control = FindControl(Of Control)("revFilm")
+        Dim oBar As Control = Find(Of Control)("revFilm")
         CallMain("revFilm_MouseClick", oBar, New MouseEventArgs(MouseButtons.Left, 1, CInt(oBar.Width * 0.7), 2, 0))
 
         Reopened()
@@ -343,7 +301,7 @@ Public Class EditJobTests
         ShowProfile(mProfileID)
         AnswerDialogs(TypeIn("Genre"))
         Click("cmnuAddTag_Click")
-        Dim oTree As TreeView = FindControl(Of TreeView)("treeTags")
+        Dim oTree As TreeView = Find(Of TreeView)("treeTags")
         oTree.SelectedNode = oTree.Nodes("Genre")
         AnswerDialogs(TypeIn("Horror"))
         Click("cmnuAddChildTag_Click")
@@ -368,16 +326,7 @@ Public Class EditJobTests
 
     <Fact>
     Public Sub ShowLoanDueListsTheOverdueTitle()
-        Dim oProfile As clsCCVProfile = mDB.GetProfiles.ItemByID(mProfileID)
-        oProfile.Events.AddEvent(New clsCCVEvent With {.EventType = "Borrowed", .Timestamp = Now.AddDays(-20), .User = New clsCCVUser("Bob")})
-        oProfile.LoanInfo.LoanDue = Now.AddDays(-6)
-        mDB.SaveToDB(oProfile)
-        Dim oList As ListView = Nothing
-        AnswerDialogs(Sub(f)
-                          oList = CType(f.Controls(0), ListView)
-                          f.Close()
-                      End Sub)
-        Click("mnuShowLoanDue_Click")
+        Dim oList As ListView = OverdueList(Sub() Click("mnuShowLoanDue_Click"))
 
         Assert.Equal("Alien", oList.Items(0).Text)
         Assert.Equal("Bob", oList.Items(0).SubItems(2).Text)
@@ -388,10 +337,7 @@ Public Class EditJobTests
     Public Sub EditEpisodeSavesTheTitle()
         ShowSeries()
         Dim oEpisode As clsCCVEpisode = FocusEpisode()
-        AnswerDialogs(Sub(f)
-                          CType(f.Controls.Find("textTitle", True)(0), TextBox).Text = "Pilot, Part 1"
-                          Press("btOK")(f)
-                      End Sub)
+        AnswerDialogs(EnterTitle("Pilot, Part 1"))
         Click("cmnuEditEpisode_Click")
 
         Reopened()
@@ -420,12 +366,7 @@ Public Class EditJobTests
     Public Sub RemoveEpisodeDeletesIt()
         ShowSeries()
         Dim oEpisode As clsCCVEpisode = FocusEpisode()
-        AnswerDialogs(Answer())
-        Click("cmnuRemoveEpisode_Click")
-
-        Reopened()
-        Assert.Equal(0, Count("SELECT EpisodeID FROM Episodes WHERE EpisodeID = ?", oEpisode.EpisodeID))
-        Assert.Equal(0, Count("SELECT EpisodeID FROM TVCastCrew WHERE EpisodeID = ?", oEpisode.EpisodeID))
+        AssertRemovedBy("cmnuRemoveEpisode_Click", oEpisode.EpisodeID, "SELECT EpisodeID FROM Episodes WHERE EpisodeID = ?", "SELECT EpisodeID FROM TVCastCrew WHERE EpisodeID = ?")
     End Sub
 
     <Fact>
@@ -459,25 +400,15 @@ Public Class EditJobTests
     <Fact>
     Public Sub EditAddAndRemoveTVSeries()
         ShowSeries()
-        AnswerDialogs(Sub(f)
-                          CType(f.Controls.Find("textTitle", True)(0), TextBox).Text = "Space Show II"
-                          Press("btOK")(f)
-                      End Sub)
+        AnswerDialogs(EnterTitle("Space Show II"))
         Click("cmnuEditTVShow_Click")
-        AnswerDialogs(Sub(f)
-                          CType(f.Controls.Find("textTitle", True)(0), TextBox).Text = "Other Show"
-                          Press("btOK")(f)
-                      End Sub)
+        AnswerDialogs(EnterTitle("Other Show"))
         Click("cmnuAddTVShow_Click")
         Assert.Equal("Space Show II", Reopened().OpenRecordSet("SELECT Title FROM TVSeries WHERE SeriesID = ?", mSeriesID).Rows(0)(0))
         Assert.Equal(1, Count("SELECT SeriesID FROM TVSeries WHERE Title = ?", "Other Show"))
 
         ShowSeries()
-        AnswerDialogs(Answer())
-        Click("cmnuRemoveTVSeries_Click")
-        Reopened()
-        Assert.Equal(0, Count("SELECT SeriesID FROM TVSeries WHERE SeriesID = ?", mSeriesID))
-        Assert.Equal(0, Count("SELECT EpisodeID FROM Episodes WHERE SeriesID = ?", mSeriesID))
+        AssertRemovedBy("cmnuRemoveTVSeries_Click", mSeriesID, "SELECT SeriesID FROM TVSeries WHERE SeriesID = ?", "SELECT EpisodeID FROM Episodes WHERE SeriesID = ?")
     End Sub
 
     <Fact>
@@ -486,10 +417,8 @@ Public Class EditJobTests
         FocusEpisode()
         Click("cmnuCopyCastToClipboard_Click")
         ShowProfile(mProfileID)
-        AnswerDialogs(Answer())
-        Click("mnuPasteCastFromClipboard_Click")
-        AnswerDialogs(Answer())
-        Click("cmnuPastAppendCast_Click")
+        ClickAnsweringYes("mnuPasteCastFromClipboard_Click")
+        ClickAnsweringYes("cmnuPastAppendCast_Click")
 
         Reopened()
         Dim oCast As clsCCVCredits = New clsCCVProfile(mProfileID).Cast
@@ -501,7 +430,7 @@ Public Class EditJobTests
     <Fact>
     Public Sub CommonNameIsStoredAsAlias()
         ShowProfile(mProfileID)
-        Dim oList As ListView = FindControl(Of ListView)("listCast")
+        Dim oList As ListView = Find(Of ListView)("listCast")
         oList.FocusedItem = oList.Items(0)
         AnswerDialogs(TypeIn("Susan Weaver"))
         Click("cmnuEditCommonNameCast_Click")
@@ -531,11 +460,11 @@ Public Class EditJobTests
     <Fact>
     Public Sub PersonClickListsAppearances()
         ShowProfile(mProfileID)
-        Dim oList As ListView = FindControl(Of ListView)("listCast")
+        Dim oList As ListView = Find(Of ListView)("listCast")
         oList.FocusedItem = oList.Items(0)
         CallMain("listCast_MouseUp", oList, New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
 
-        Dim oAppearances As ListView = FindControl(Of ListView)("listAppearances")
+        Dim oAppearances As ListView = Find(Of ListView)("listAppearances")
         Assert.Contains("Alien", oAppearances.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
     End Sub
 
@@ -597,14 +526,13 @@ Public Class EditJobTests
     <Fact>
     Public Sub CrewMappingEditorStoresANewRole()
         AnswerDialogs(Sub(f)
-                          Dim tFrm As Type = f.GetType()
                           AnswerDialogs(TypeIn("Stunts"))
-                          tFrm.GetMethod("cmnuAddCategory_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {Nothing, EventArgs.Empty})
+                          Click("cmnuAddCategory_Click", f)
                           Dim oTree As TreeView = CType(f.Controls.Find("treeCrewMap", True)(0), TreeView)
                           oTree.SelectedNode = oTree.Nodes("Stunts")
                           AnswerDialogs(TypeIn("Stunt Double"))
-                          tFrm.GetMethod("cmnuAddCrewRole_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {Nothing, EventArgs.Empty})
-                          AnswerDialogs(Answer())
+                          Click("cmnuAddCrewRole_Click", f)
+                          AnswerDialogs(Answer(DialogResult.Yes))
                           f.Close()
                       End Sub)
         Click("mnuEditCrewMapping_Click")
@@ -619,16 +547,12 @@ Public Class EditJobTests
         ShowProfile(mProfileID)
         AnswerDialogs(TypeIn("Old"))
         Click("cmnuAddTag_Click")
-        Dim oTree As TreeView = FindControl(Of TreeView)("treeTags")
+        Dim oTree As TreeView = Find(Of TreeView)("treeTags")
         oTree.Nodes("Old").Checked = True
         CallMain("treeTags_AfterCheck", oTree, New TreeViewEventArgs(oTree.Nodes("Old"), TreeViewAction.ByMouse))
         Assert.Equal(1, Count("SELECT ProfileID FROM Tags WHERE ProfileID = ?", mProfileID))
         oTree.SelectedNode = oTree.Nodes("Old")
-        AnswerDialogs(Answer())
-        Click("cmnuRemoveTag_Click")
-
-        Reopened()
-        Assert.Equal(0, Count("SELECT ProfileID FROM Tags WHERE ProfileID = ?", mProfileID))
+        AssertRemovedBy("cmnuRemoveTag_Click", mProfileID, "SELECT ProfileID FROM Tags WHERE ProfileID = ?")
     End Sub
 
     ''' <summary>Fills the tabs of frmEditProfile beyond the title: personal, details, regions, discs, audio, infos, locks.</summary>
@@ -654,10 +578,10 @@ Public Class EditJobTests
         ' Rows go in through the grids' binding sources (Mono's grid throws on a first row added under its new-row line).
         tabs.SelectedTab = tabs.TabPages("tabDiscs")
         CType(f.Controls.Find("gridDiscs", True)(0), DataGridView).AllowUserToAddRows = False
-        CType(f.GetType().GetField("_gridDiscsSource", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), BindingSource).Add(New clsCCVDisc With {.DescriptionA = "Main feature"})
+        CType(f.GetType().GetField("_gridDiscsSource", cFlags).GetValue(f), BindingSource).Add(New clsCCVDisc With {.DescriptionA = "Main feature"})
         tabs.SelectedTab = tabs.TabPages("tabAudioVideo")
         CType(f.Controls.Find("gridAudio", True)(0), DataGridView).AllowUserToAddRows = False
-        CType(f.GetType().GetField("_gridAudioSource", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), BindingSource).Add(New clsCCVAudioTrack With {.Language = "English"})
+        CType(f.GetType().GetField("_gridAudioSource", cFlags).GetValue(f), BindingSource).Add(New clsCCVAudioTrack With {.Language = "English"})
         CType(f.Controls.Find("chkWidescreen", True)(0), CheckBox).Checked = True
         tabs.SelectedTab = tabs.TabPages("tabAdditionalInfos")
         AnswerDialogs(TypeIn("Shelf"))
@@ -720,7 +644,7 @@ Public Class EditJobTests
         AnswerDialogs(TypeIn("Ann Actor"))
         Click("mnuFindAppearances_Click")
 
-        Dim oAppearances As ListView = FindControl(Of ListView)("listAppearances")
+        Dim oAppearances As ListView = Find(Of ListView)("listAppearances")
         Assert.Contains("Space Show", String.Join("|", oAppearances.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text)))
     End Sub
 
@@ -739,17 +663,8 @@ Public Class EditJobTests
 
     <Fact>
     Public Sub LoanDueIsShownAtStartUp()
-        Dim oProfile As clsCCVProfile = mDB.GetProfiles.ItemByID(mProfileID)
-        oProfile.Events.AddEvent(New clsCCVEvent With {.EventType = "Borrowed", .Timestamp = Now.AddDays(-20), .User = New clsCCVUser("Bob")})
-        oProfile.LoanInfo.LoanDue = Now.AddDays(-6)
-        mDB.SaveToDB(oProfile)
         mDB.WriteDbInfo("ShowLoanDueOnStartUp", "1")
-        Dim oList As ListView = Nothing
-        AnswerDialogs(Sub(f)
-                          oList = CType(f.Controls(0), ListView)
-                          f.Close()
-                      End Sub)
-        mFrm.ReloadDatabase()
+        Dim oList As ListView = OverdueList(Sub() mFrm.ReloadDatabase())
 
         Assert.Equal("Alien", oList.Items(0).Text)
     End Sub
@@ -760,18 +675,24 @@ Public Class EditJobTests
         End Using
     End Function
 
-    <Fact>
-    Public Sub HeadshotsBrowseMakePrimaryAndAddFromFile()
+    ''' <summary>Points the headshot folder at "heads" in the test folder and writes Name.jpg there, 10 pixels high.</summary>
+    Private Function HeadshotFile(ByVal Name As String) As String
         mDB.HeadshotFolderPath = Path.Combine(mFolder, "heads")
         Directory.CreateDirectory(mDB.HeadshotFolderPath)
-        Dim strBase As String = Path.Combine(mDB.HeadshotFolderPath, "Sigourney Weaver.jpg")
+        Dim strBase As String = Path.Combine(mDB.HeadshotFolderPath, Name & ".jpg")
         Call New Bitmap(10, 10).Save(strBase, Imaging.ImageFormat.Jpeg)
+        Return strBase
+    End Function
+
+    <Fact>
+    Public Sub HeadshotsBrowseMakePrimaryAndAddFromFile()
+        Dim strBase As String = HeadshotFile("Sigourney Weaver")
         Call New Bitmap(10, 20).Save(strBase.Replace(".jpg", "_1.jpg"), Imaging.ImageFormat.Jpeg)
         ShowProfile(mProfileID)
-        Dim oList As ListView = FindControl(Of ListView)("listCast")
+        Dim oList As ListView = Find(Of ListView)("listCast")
         oList.FocusedItem = oList.Items(0)
         CallMain("listCast_MouseUp", oList, New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
-        Dim oPic As PictureBox = FindControl(Of PictureBox)("picHeadshot")
+        Dim oPic As PictureBox = Find(Of PictureBox)("picHeadshot")
         Assert.Equal(strBase, oPic.ImageLocation)
 
         ' A left click shows the alternate; Make primary swaps it with the base file.
@@ -792,16 +713,13 @@ Public Class EditJobTests
 
     <Fact>
     Public Sub ManageHeadshotsRemovesDuplicatesAndFillsGaps()
-        mDB.HeadshotFolderPath = Path.Combine(mFolder, "heads")
-        Directory.CreateDirectory(mDB.HeadshotFolderPath)
-        Dim strBase As String = Path.Combine(mDB.HeadshotFolderPath, "Ann Actor.jpg")
-        Call New Bitmap(10, 10).Save(strBase, Imaging.ImageFormat.Jpeg)
+        Dim strBase As String = HeadshotFile("Ann Actor")
         File.Copy(strBase, strBase.Replace(".jpg", "_1.jpg"))
         Call New Bitmap(10, 40).Save(strBase.Replace(".jpg", "_2.jpg"), Imaging.ImageFormat.Jpeg)
         Dim intListed As Integer
         AnswerDialogs(Sub(f)
                           intListed = CType(f.Controls.Find("listFiles", True)(0), ListBox).Items.Count
-                          AnswerDialogs(Answer(DialogResult.OK))
+                          AnswerDialogs(Answer())
                           Press("btRemoveDuplicates")(f)
                           f.Close()
                       End Sub)
