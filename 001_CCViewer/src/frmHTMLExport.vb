@@ -482,7 +482,7 @@ Public Class frmHTMLExport
 
         ' episodes?
         strEpisodeSkinFolder = ""
-        If chkGenerateEpisodes.Checked Then
+        If bCreateEpisodeHTML Then
             If IO.Directory.Exists(DocFolder & "Skins\" & comboEpisodeSkin.Text) Then
                 strEpisodeSkinFolder = DocFolder & "Skins\" & comboEpisodeSkin.Text & "\"
             Else

@@ -322,6 +322,7 @@ Partial Public Class frmMain
         mTools.UpdateTVShows()
         ' The list is rebuilt after the update so new or changed series appear.
         ListAllTVShows()
+        UpdateCollectionCount()
     End Sub
     Private Sub mnuUpdateAwards_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuUpdateAwards.Click
         mTools.DownloadCCVData("Award", VersionString)

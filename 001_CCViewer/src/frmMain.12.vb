@@ -25,6 +25,7 @@ Partial Public Class frmMain
                 "Translation", MessageBoxButtons.YesNoCancel)
             If result = Windows.Forms.DialogResult.Yes Then
                 mnuUseTranslation.Checked = True
+                mDB.UseTranslation = True
             End If
         End If
         If mnuUseTranslation.Checked Then mDB.TranslateForm(Me, False)
@@ -116,9 +117,8 @@ Partial Public Class frmMain
             Else
                 mDB.ExportAdditionalInfo(frmSave.FileName, sInfoName)
             End If
+            MessageBox.Show(GetString("Export finished!"))
         End If
-
-        MessageBox.Show(GetString("Export finished!"))
     End Sub
 
     Private Sub cmnuCopyCastToClipboard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmnuCopyCastToClipboard.Click
@@ -210,6 +210,7 @@ Partial Public Class frmMain
                 Dim NewCredit As New clsCCVCredit
                 With NewCredit
                     .FullName = Credit.FullName
+                    .BirthYear = Credit.BirthYear
                     .Role = Credit.Role
                     .DubbingArtist = Credit.DubbingArtist
                     .IsCreditOnly = Credit.IsCreditOnly
@@ -290,6 +291,7 @@ Partial Public Class frmMain
                 Dim NewCredit As New clsCCVCredit
                 With NewCredit
                     .FullName = Credit.FullName
+                    .BirthYear = Credit.BirthYear
                     .Role = Credit.Role
                     .DubbingArtist = Credit.DubbingArtist
                     .IsCreditOnly = Credit.IsCreditOnly

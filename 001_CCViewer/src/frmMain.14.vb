@@ -147,6 +147,7 @@ Partial Public Class frmMain
                 End If
                 lstView.EndUpdate()
 			Next
+			UpdateCollectionCount()
 
 		End If
 

@@ -217,6 +217,7 @@ Partial Public Class frmMain
         Globals.mDB.WriteDbInfo("UseOriginalTitle", CInt(mnuUseOriginalTitle.Checked))
         Globals.mDB.WriteDbInfo("UseCustomTitle", CInt(mnuUseCustomTitle.Checked))
         Globals.mDB.WriteDbInfo("AppendEdition", CInt(mnuAppendEdition.Checked))
+        Globals.mDB.WriteDbInfo("NestBoxsets", CInt(mnuNestBoxset.Checked))
 
         Globals.mDB.WriteDbInfo("CurrentSkin", Globals.CurrentSkin)
         Globals.mDB.WriteDbInfo("LastSkin", mLastSkin)

@@ -212,9 +212,10 @@ Partial Public Class frmMain
             sLastDB = My.Application.CommandLineArgs(0).Replace("""", "")
             If sLastDB.EndsWith(".ccv-db") Then
                 ' A .ccv-db stub stands for the .mdb of the same name next to it, e.g.
-                ' "Films.ccv-db" becomes "Films.mdb". The 7 is the length of ".ccv-db". The match
-                ' is case-sensitive.
+                ' "Films.ccv-db" becomes "Films.mdb", or for the .db3 of that name where only that
+                ' exists. The 7 is the length of ".ccv-db". The match is case-sensitive.
                 sLastDB = sLastDB.Substring(0, sLastDB.Length - 7) & ".mdb"
+                If Not File.Exists(sLastDB) AndAlso File.Exists(Path.ChangeExtension(sLastDB, ".db3")) Then sLastDB = Path.ChangeExtension(sLastDB, ".db3")
             End If
         Else
             sLastDB = My.Settings.LastDatabasePath

@@ -2,6 +2,9 @@
 Public Class clsCCVInfos
     Inherits List(Of clsCCVInfo)
 
+    ' The list this one was copied from (see Copy), else Nothing.
+    Private mOriginal As clsCCVInfos
+
     Public Sub AddInfo(ByVal Info As clsCCVInfo)
         MyBase.Add(Info)
     End Sub
@@ -15,7 +18,20 @@ Public Class clsCCVInfos
             oInfo.Value = Value
         End If
         If Type <> "" Then oInfo.Type = Type
+        If mOriginal IsNot Nothing Then mOriginal.AddOrUpdateInfo(Name, Value, Type)
     End Sub
+
+    ''' <summary>
+    ''' A copy with infos of its own, so an editor that changes them (and is cancelled) leaves this
+    ''' list as it is; AddOrUpdateInfo on the copy updates this list too.
+    ''' </summary>
+    Friend Function Copy() As clsCCVInfos
+        Dim oCopy As New clsCCVInfos With {.mOriginal = Me}
+        For Each oInfo As clsCCVInfo In Me
+            oCopy.Add(New clsCCVInfo(oInfo.Name, oInfo.Value) With {.Type = oInfo.Type, .Category = oInfo.Category})
+        Next
+        Return oCopy
+    End Function
 
     Public Function InfoValueByName(ByVal Name As String, ByVal DefaultValue As String) As String
         Dim oInfo As clsCCVInfo = FindInfo(Name)

@@ -142,7 +142,8 @@ Public MustInherit Class clsCCVMediaItem
     Public Property AdditionalInfos() As clsCCVInfos
         Get
             If mAdditionalInfos Is Nothing Then mAdditionalInfos = clsCCVInfos.LoadAdditional(GetItemID())
-            Return mAdditionalInfos
+            ' A copy: the editors change the infos they are handed, and a Cancel must not keep that.
+            Return mAdditionalInfos.Copy()
         End Get
         Set(ByVal value As clsCCVInfos)
             mAdditionalInfos = value

@@ -180,6 +180,15 @@ Public Class BrowseJobTests
     End Sub
 
     <Fact>
+    Public Sub NestBoxsetIsRemembered()
+        Click("mnuNestBoxset_Click")
+        mFrm.Close()
+        mDB.Open(mPath)
+        ShowMainForm()
+        Assert.False(Field(Of ToolStripMenuItem)("mnuNestBoxset").Checked)
+    End Sub
+
+    <Fact>
     Public Sub GotoProfileFindsTitleAndUPC()
         AnswerDialogs(TypeIn("Sample Box"))
         Click("mnuGotoProfile_Click")

@@ -123,6 +123,20 @@ Public Class DataJobTests
         CallMain("ProfileClicked", oList, EventArgs.Empty)
         Return oItem.Tag
     End Function
+
+    ''' <summary>Runs Job with the update server stand-in reached through its proxy, as in UpdateServerTests.</summary>
+    Private Sub WithUpdateServer(ByVal Job As Action)
+        Dim oServer As New UpdateServer.clsUpdateServer(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "www"), 0)
+        Dim oOldProxy As Net.IWebProxy = Net.WebRequest.DefaultWebProxy
+        oServer.Start()
+        Net.WebRequest.DefaultWebProxy = New Net.WebProxy(oServer.ProxyAddress)
+        Try
+            Job()
+        Finally
+            Net.WebRequest.DefaultWebProxy = oOldProxy
+            oServer.Stop()
+        End Try
+    End Sub
 #End Region
 
 #Region "Awards"
@@ -393,6 +407,13 @@ Public Class DataJobTests
     End Sub
 
     <Fact>
+    Public Sub OnlineTVUpdateCountsTheNewSeries()
+        AnswerDialogs(Press("btOK"))
+        WithUpdateServer(Sub() Click("mnuUpdateTVSeries_Click"))
+        Assert.Equal("TV Series (3)", Find(Of TabControl)("tabColList").TabPages("TV_Shows").Text)
+    End Sub
+
+    <Fact>
     Public Sub AndroidMenusShowOnlyWithAndroidSupport()
         Dim mnuExport As ToolStripMenuItem = MenuItem("mnuExportTVAndroid")
         Assert.False(mnuExport.Available)
@@ -567,6 +588,13 @@ Public Class DataJobTests
         Assert.Equal("Einlesen", mnuImport.Text)
         Click("mnuUseTranslation_Click")
         Assert.Equal("&Import", mnuImport.Text)
+    End Sub
+
+    <Fact>
+    Public Sub OnlineTranslationUpdateEnabledTranslatesTheWindow()
+        AnswerDialogs(Press("btOK"), ButtonAnswer("Yes"))
+        WithUpdateServer(Sub() Click("mnuUpdateTranslation_Click"))
+        Assert.Equal("Titel", CType(Find(Of TabControl)("tabColList").TabPages("All").Controls(0), ListView).Columns(0).Text)
     End Sub
 
     <Fact>

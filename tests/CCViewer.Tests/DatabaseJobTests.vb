@@ -326,4 +326,11 @@ Public Class DatabaseJobTests
         oDoc.Load(strAll)
         Assert.Equal(2, oDoc.SelectNodes("/AdditionalInfos/Info").Count)
     End Sub
+
+    <Fact>
+    Public Sub AdditionalInfosExportCancelledSaysNothing()
+        AnswerDialogs(ButtonAnswer("OK"), Answer(DialogResult.Cancel))
+        Click("mnuExportAdditionalInfo_Click")
+        Assert.Empty(mUnexpected)
+    End Sub
 End Class

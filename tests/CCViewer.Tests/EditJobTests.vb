@@ -269,6 +269,7 @@ Public Class EditJobTests
         AnswerDialogs(TypeIn("Owned"))
         Click("mnuEditFlaggedCollectionType_Click")
 
+        Assert.Equal("Owned (1)", Find(Of TabControl)("tabColList").TabPages("Owned").Text)
         Reopened()
         Dim oProfile As New clsCCVProfile(mProfileID)
         Assert.Equal("Owned", oProfile.CollectionType)
@@ -414,7 +415,7 @@ Public Class EditJobTests
     <Fact>
     Public Sub CopiedCastPastesOverAnotherProfile()
         ShowSeries()
-        FocusEpisode()
+        FocusEpisode().Cast(0).BirthYear = 1960
         Click("cmnuCopyCastToClipboard_Click")
         ShowProfile(mProfileID)
         ClickAnsweringYes("mnuPasteCastFromClipboard_Click")
@@ -425,6 +426,7 @@ Public Class EditJobTests
         Assert.Equal(2, oCast.Count)
         Assert.Equal("Ann Actor", oCast(0).FullName)
         Assert.Equal("Captain", oCast(1).Role)
+        Assert.Equal(1960, oCast(1).BirthYear)
     End Sub
 
     <Fact>
@@ -503,6 +505,26 @@ Public Class EditJobTests
 
         Reopened()
         Assert.Equal("B3", New clsCCVProfile(mProfileID).AdditionalInfos.InfoValueByName("Shelf", ""))
+    End Sub
+
+    <Fact>
+    Public Sub EditAdditionalInfoCancelKeepsTheValue()
+        Dim oShown As clsCCVProfile = ShowProfile(mProfileID)
+        oShown.AdditionalInfos.AddOrUpdateInfo("Shelf", "A1")
+        mDB.SaveToDB(oShown)
+        AnswerDialogs(Sub(f)
+                          Dim oList As ListView = CType(f.Controls.Find("listInfoNames", True)(0), ListView)
+                          oList.FocusedItem = oList.Items(0)
+                          CType(f.Controls.Find("textValue", True)(0), TextBox).Text = "B3"
+                          Press("btCancel")(f)
+                      End Sub)
+        Click("cmnuEditAdditionalInfo_Click")
+        ' A later save of the profile writes its infos.
+        AnswerDialogs(TypeIn("tt0078748"))
+        Click("cmnuEditIMDbLink_Click")
+
+        Reopened()
+        Assert.Equal("A1", New clsCCVProfile(mProfileID).AdditionalInfos.InfoValueByName("Shelf", ""))
     End Sub
 
     <Fact>

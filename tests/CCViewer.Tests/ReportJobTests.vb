@@ -115,6 +115,27 @@ Public Class ReportJobTests
     End Sub
 
     <Fact>
+    Public Sub HtmlExportWithANewSkinWritesTheProfilePages()
+        Using frmSkin As New CCViewer.frmEditSkin
+            frmSkin.Show()
+            AnswerDialogs(TypeIn("Mine"))
+            CallPrivate(frmSkin, "btNewSkin_Click", Nothing, EventArgs.Empty)
+        End Using
+        Dim strExport As String = Path.Combine(mFolder, "Export")
+        mDB.WriteDbInfo("HTML_ExportPath", strExport)
+        Using frm As New CCViewer.frmHTMLExport With {.CCVDB = mDB}
+            frm.Show()
+            Find(Of ComboBox)("comboDefaultSkin", frm).SelectedItem = "Mine"
+            CallPrivate(frm, "btStart_Click", Nothing, EventArgs.Empty)
+            For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) TypeOf f Is CCViewerUI.frmProgress).ToList
+                frmOpen.Dispose()
+            Next
+        End Using
+
+        Assert.True(File.Exists(Path.Combine(strExport, "Profiles", "0002.html")))
+    End Sub
+
+    <Fact>
     Public Sub LastWatchedStripPutsTheWatchedCoversSideBySide()
         mDB.ExecuteSQL("INSERT INTO Events (ProfileID, UserID, EventType, EventTimeStamp, Comment) VALUES (?, ?, ?, ?, ?)", "0003", "", "Watched", New Date(2011, 1, 1), "")
         Dim strStrip As String = Path.Combine(mFolder, "strip.png")
