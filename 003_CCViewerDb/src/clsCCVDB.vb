@@ -504,10 +504,6 @@ Partial Public Class clsCCVDB
         RaiseEvent EVT_ERROR(Me, New ProgressEventArgs With {.ex = ex, .Message = Message, .MessageArguments = Args})
     End Sub
 
-    Friend Sub RaiseEventErrorMessage(ByVal Message As String, ByVal ParamArray Args() As Object)
-        RaiseEvent EVT_ERROR_MSG(Me, New ProgressEventArgs With {.Message = Message, .MessageArguments = Args})
-    End Sub
-
 #End Region
 
 End Class

@@ -1,7 +1,7 @@
 ' STAND-IN for Microsoft.WindowsAPICodePack.Shell (Windows 7 taskbar progress and jump list).
 ' The real library is not served here and talks to the Windows shell through COM. This plain stand-in
 ' keeps only the members the program calls. IsPlatformSupported is False (there is no Windows taskbar),
-' so the callers skip the progress calls; the progress state and the recent-file list are only kept here.
+' so the callers skip the progress calls; the recent file the program hands to JumpList.AddToRecent is ignored.
 
 Namespace Microsoft.WindowsAPICodePack.Taskbar
 
@@ -15,9 +15,6 @@ Namespace Microsoft.WindowsAPICodePack.Taskbar
 
     Public Class TaskbarManager
         Private Shared mInstance As TaskbarManager
-        Private mProgressValue As Integer
-        Private mProgressMaximum As Integer
-        Private mProgressState As TaskbarProgressBarState = TaskbarProgressBarState.NoProgress
 
         ''' <summary>False: no Windows taskbar exists on this platform.</summary>
         Public Shared ReadOnly Property IsPlatformSupported As Boolean
@@ -33,25 +30,18 @@ Namespace Microsoft.WindowsAPICodePack.Taskbar
             End Get
         End Property
 
+        ''' <summary>Not reached: the callers check IsPlatformSupported first.</summary>
         Public Sub SetProgressValue(ByVal currentValue As Integer, ByVal maximumValue As Integer)
-            mProgressValue = currentValue
-            mProgressMaximum = maximumValue
-            mProgressState = TaskbarProgressBarState.Normal
         End Sub
 
+        ''' <summary>Not reached: the callers check IsPlatformSupported first.</summary>
         Public Sub SetProgressState(ByVal state As TaskbarProgressBarState)
-            mProgressState = state
-            If state = TaskbarProgressBarState.NoProgress Then mProgressValue = 0
         End Sub
     End Class
 
     Public Class JumpList
-        Private Shared mRecent As New List(Of String)
-
-        ''' <summary>Keeps the path at the top of the recent list (no shell jump list here).</summary>
+        ''' <summary>Takes the path and ignores it: there is no shell jump list here.</summary>
         Public Shared Sub AddToRecent(ByVal destination As String)
-            mRecent.Remove(destination)
-            mRecent.Insert(0, destination)
         End Sub
     End Class
 

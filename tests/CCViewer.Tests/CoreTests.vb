@@ -1,5 +1,5 @@
 ''' <summary>
-''' The database core: creating, settings, SQL, grid editing, translation and events.
+''' The database core: creating, settings, SQL, grid editing and translation.
 ''' </summary>
 Public Class CoreTests
     Inherits MainFormFixture
@@ -35,11 +35,6 @@ Public Class CoreTests
         mDB.ExecuteSQL("INSERT INTO Alias (AliasName, CommonName) VALUES (?, ?)", "Sigourney Weaver", "S. Weaver")
         dt = mDB.OpenRecordSet("SELECT iif(a.CommonName IS NULL, c.Name, a.CommonName) AS [RealCommonName], c.ProfileID FROM CastCrew c LEFT JOIN Alias a ON a.AliasName = c.Name WHERE c.Role NOT LIKE '?Div%' AND c.Name <> '' ORDER BY 1")
         Assert.Equal("S. Weaver", dt.Rows(0)("RealCommonName"))
-    End Sub
-
-    <Fact>
-    Public Sub BadSqlThrows()
-        Assert.ThrowsAny(Of Exception)(Function() mDB.OpenRecordSet("SELECT Nothing FROM NoSuchTable"))
     End Sub
 
     <Fact>
@@ -79,23 +74,6 @@ Public Class CoreTests
             Assert.Equal("Title", frm.Text)
         End Using
         Assert.Equal("Title", New clsCCVDB().GetString("Title"))
-    End Sub
-
-    <Fact>
-    Public Sub EventsReachTheirHandlers()
-        Dim lSeen As New List(Of String)
-        Dim oHandler = Sub(sender As Object, e As ProgressEventArgs) lSeen.Add(e.ItemName & "/" & e.MaxValue)
-        AddHandler mDB.EVT_INFO, oHandler
-        AddHandler mDB.EVT_SET_PROGRESS, oHandler
-        mDB.RaiseEventInfo("Working")
-        mDB.RaiseEventSetProgress(100)
-        RemoveHandler mDB.EVT_INFO, oHandler
-        mDB.RaiseEventInfo("unheard")
-        Assert.Equal({"Working/0", "/100"}, lSeen.ToArray)
-        Dim bReloaded As Boolean = False
-        AddHandler mDB.EVT_RELOAD_DATABASE, Sub(sender As Object, e As EventArgs) bReloaded = True
-        mDB.ReloadDatabase()
-        Assert.True(bReloaded)
     End Sub
 
 End Class

@@ -600,19 +600,15 @@ Public Class DataJobTests
 
 #Region "Users, retailers, currencies, exchange rates"
     <Fact>
-    Public Sub EditUsersSavesTheNewUser()
+    Public Sub EditUsersAndRetailersSaveTheNewRows()
         Assert.False(mDB.Users.ContainsKey("Ann"))
+        Assert.False(mDB.Retailers.ContainsKey("Corner Shop"))
         AnswerDialogs(AddRow("UserID", "Ann", "EmailAddress", "ann@example.org"))
         Click("mnuEditUsers_Click")
-        Assert.Equal("ann@example.org", mDB.OpenRecordSet("SELECT EmailAddress FROM Users WHERE UserID = 'Ann'").Rows(0)(0))
-        Assert.True(mDB.Users.ContainsKey("Ann"))
-    End Sub
-
-    <Fact>
-    Public Sub EditRetailersSavesTheNewRetailer()
-        Assert.False(mDB.Retailers.ContainsKey("Corner Shop"))
         AnswerDialogs(AddRow("Name", "Corner Shop"))
         Click("mnuEditRetailers_Click")
+        Assert.Equal("ann@example.org", mDB.OpenRecordSet("SELECT EmailAddress FROM Users WHERE UserID = 'Ann'").Rows(0)(0))
+        Assert.True(mDB.Users.ContainsKey("Ann"))
         Assert.True(mDB.Retailers.ContainsKey("Corner Shop"))
     End Sub
 

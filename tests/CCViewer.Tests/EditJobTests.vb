@@ -384,16 +384,20 @@ Public Class EditJobTests
     End Sub
 
     <Fact>
-    Public Sub CopySeasonCastAndEpisodeList()
+    Public Sub CopySeasonCastCrewAndEpisodeList()
         ShowSeries()
         FocusEpisode()
         Click("cmnuCopyClipboardSeasonCast_Click")
         Dim strCast As String = Clipboard.GetText
+        Click("cmnuCopyClipboardSeasonCrew_Click")
+        Dim strCrew As String = Clipboard.GetText
         Click("cmnuCopyClipboardEpisodeList_Click")
         Dim strList As String = Clipboard.GetText
 
         Assert.Contains("Ann Actor", strCast)
         Assert.Contains("1. Pilot", strCast)
+        Assert.Contains("Dan Director", strCrew)
+        Assert.DoesNotContain("Ann Actor", strCrew)
         Assert.StartsWith("Season 1" & vbCrLf & "1. Pilot" & vbCrLf, strList)
     End Sub
 
@@ -646,19 +650,6 @@ Public Class EditJobTests
 
         Dim oAppearances As ListView = Find(Of ListView)("listAppearances")
         Assert.Contains("Space Show", String.Join("|", oAppearances.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text)))
-    End Sub
-
-    <Fact>
-    Public Sub CopySeasonCrew()
-        ShowSeries()
-        FocusEpisode()
-        Clipboard.Clear()
-        Click("cmnuCopyClipboardSeasonCrew_Click")
-
-        Dim strCrew As String = Clipboard.GetText
-        Assert.Contains("Dan Director", strCrew)
-        Assert.Contains("1. Pilot", strCrew)
-        Assert.DoesNotContain("Ann Actor", strCrew)
     End Sub
 
     <Fact>

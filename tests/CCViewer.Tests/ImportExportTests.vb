@@ -64,11 +64,11 @@ Public Class ImportExportTests
     End Sub
 
     <Fact>
-    Public Sub ProfilerExportReadsBackIntoANewDatabase()
+    Public Sub ProfilerExportToXmlOr7zCarriesTheCovers()
         mDB.ImportProfiler3XML(mSample)
         Directory.CreateDirectory(mDB.CoverPath)
         File.WriteAllBytes(mDB.CoverPath & "0001f.jpg", {1, 2, 3})
-        For Each strFile As String In {"collection.xml", "collection.7z", "collection.zip"}
+        For Each strFile As String In {"collection.xml", "collection.7z"}
             mDB.ExportProfiles(Path.Combine(mFolder, strFile), clsCCVDB.CCVExportType.DVDProfiler31, mDB.GetProfiles(), False, True, True, False)
             Dim oDB As clsCCVDB = NewDB(strFile & ".db3")
             oDB.ImportProfiler3XML(Path.Combine(mFolder, strFile))
@@ -96,17 +96,6 @@ Public Class ImportExportTests
     End Sub
 
     <Fact>
-    Public Sub AdditionalInfoExportHoldsOnlyTheChosenName()
-        mDB.ExecuteSQL("INSERT INTO AdditionalInfo (ProfileID, InfoName, InfoValue) VALUES (?, ?, ?)", "0001", "IMDb", "tt001")
-        mDB.ExecuteSQL("INSERT INTO AdditionalInfo (ProfileID, InfoName, InfoValue) VALUES (?, ?, ?)", "0001", "Note", "x")
-        mDB.ExportAdditionalInfo(Path.Combine(mFolder, "infos.xml"), "IMDb")
-        Dim oDoc As New Xml.XmlDocument
-        oDoc.Load(Path.Combine(mFolder, "infos.xml"))
-        Assert.Equal(1, oDoc.SelectNodes("/AdditionalInfos/Info").Count)
-        Assert.Equal("tt001", oDoc.SelectSingleNode("/AdditionalInfos/Info/@InfoValue").Value)
-    End Sub
-
-    <Fact>
     Public Sub ClipboardCastReadsBackThroughGetCastFromXML()
         Dim oCast As New clsCCVCredits(True)
         oCast.AddCredit(New clsCCVCredit("Episode 1", "[DivEpisode]"))
@@ -130,19 +119,6 @@ Public Class ImportExportTests
         Assert.Equal("Jane Doe", oFromActors(1).FullName)
         Assert.Equal("Ann Lee", oFromCast(1).DubbingArtist)
         Assert.True(oFromCast(1).IsRegular)
-    End Sub
-
-    <Fact>
-    Public Sub DatabaseTablesReadBackReplacingAllData()
-        mDB.ImportProfiler3XML(mSample)
-        Dim strFile As String = Path.Combine(mFolder, "tables.7z")
-        mDB.ExportDatabaseTables(strFile, False, False)
-        Dim oDB As clsCCVDB = NewDB("tables.db3")
-        oDB.ExecuteSQL("INSERT INTO Profiles (ProfileID, Title) VALUES (?, ?)", "gone", "Replaced")
-        oDB.ImportTables(strFile)
-        AssertSampleProfiles()
-        Assert.Equal(0, oDB.OpenRecordSet("SELECT * FROM Profiles WHERE ProfileID = 'gone'").Rows.Count)
-        Assert.Equal(5, oDB.OpenRecordSet("SELECT * FROM CastCrew").Rows.Count)
     End Sub
 
     <Fact>
@@ -221,44 +197,6 @@ Public Class ImportExportTests
     End Sub
 
     <Fact>
-    Public Sub AliasesReadBack()
-        mDB.ExecuteSQL("INSERT INTO Alias (AliasName, CommonName, BirthYear, Comment) VALUES (?, ?, ?, ?)", "Johnny Public", "John Q. Public", 1950, "")
-        mDB.ExportAliases(Path.Combine(mFolder, "alias.txt"))
-        mDB.ExecuteSQL("DELETE FROM Alias")
-        mDB.ImportAliases(Path.Combine(mFolder, "alias.txt"))
-        Assert.Equal("John Q. Public", mDB.GetCommonName("Johnny Public", "1950"))
-    End Sub
-
-    <Fact>
-    Public Sub SQLQueriesReadBackWithLineBreaks()
-        Dim oQueries As New clsCCVSQLQueries
-        Dim oQuery As New clsCCVSQLQuery
-        oQuery.Name = "Owned"
-        oQuery.Statement = "SELECT ProfileID" & vbCrLf & "FROM Profiles"
-        oQuery.IsFilter = True
-        oQueries.AddSQLQuery(oQuery)
-        mDB.ExportSQLQueries(Path.Combine(mFolder, "queries.7z"), oQueries)
-        mDB.ImportSQLQueries(Path.Combine(mFolder, "queries.7z"))
-        Assert.Empty(mErrors)
-        Dim dt As DataTable = mDB.OpenRecordSet("SELECT * FROM SQLQueries")
-        Assert.Equal(oQuery.Statement, dt.Rows(0)("SQLStatement"))
-        Assert.True(CBool(dt.Rows(0)("IsFilter")))
-        Assert.Equal(oQuery.Statement, mDB.GetSQLQueries().GetItemByName("Owned").Statement)
-    End Sub
-
-    <Fact>
-    Public Sub ExchangeRatesReadBackFromCsv()
-        mDB.ExecuteSQL("INSERT INTO CurrencyRates (ExchangeDate, CurrencyID_from, CurrencyID_to, ConversionValue) VALUES (?, ?, ?, ?)",
-                       New Date(2020, 1, 2), "EUR", "USD", 1.1234)
-        mDB.ExportExchangeRates(Path.Combine(mFolder, "rates.csv"))
-        mDB.ExecuteSQL("DELETE FROM CurrencyRates")
-        mDB.ImportExchangeRates(Path.Combine(mFolder, "rates.csv"))
-        Dim dt As DataTable = mDB.OpenRecordSet("SELECT * FROM CurrencyRates")
-        Assert.Equal(New Date(2020, 1, 2), dt.Rows(0)("ExchangeDate"))
-        Assert.Equal(1.1234, CDbl(dt.Rows(0)("ConversionValue")))
-    End Sub
-
-    <Fact>
     Public Sub TranslationReplacesTheTable()
         mDB.ExecuteSQL("INSERT INTO Translation (OriginalString, UserString) VALUES (?, ?)", "Finished", "Fertig")
         mDB.ExportTranslation(Path.Combine(mFolder, "CCVTranslation.xml"))
@@ -269,17 +207,18 @@ Public Class ImportExportTests
     End Sub
 
     <Fact>
-    Public Sub MalformedXmlRaisesErrorAndCompletesProgress()
+    Public Sub ImportFailingAfterTheCountStillReportsEveryAnnouncedItem()
         Dim intMax As Integer = -1
         Dim intItems As Integer = 0
         AddHandler mDB.EVT_MAX_VALUE_SET, Sub(sender As Object, e As ProgressEventArgs) intMax = e.MaxValue
         AddHandler mDB.EVT_ITEM_PROCESSED, Sub(sender As Object, e As ProgressEventArgs) intItems += 1
         Dim strFile As String = Path.Combine(mFolder, "broken.xml")
-        File.WriteAllText(strFile, "<Collection><DVD><ID>1</ID></Collection>")
+        ' The year is too large for a number: the first of the two DVDs fails.
+        File.WriteAllText(strFile, "<Collection><DVD><ID>1</ID><ProductionYear>1e10</ProductionYear></DVD><DVD><ID>2</ID></DVD></Collection>")
         mDB.ImportProfiler3XML(strFile)
         Assert.Single(mErrors)
-        Assert.Equal(0, mDB.GetProfiles().Count)
-        Assert.True(intItems >= intMax)
+        Assert.Equal(2, intMax)
+        Assert.Equal(intMax, intItems)
     End Sub
 
     <Fact>

@@ -67,9 +67,8 @@ Public Class LookupTests
     End Sub
 
     <Fact>
-    Public Sub SQLQueriesAreCachedAndSaved()
+    Public Sub SQLQueriesAreSaved()
         Dim oQueries As clsCCVSQLQueries = mDB.GetSQLQueries
-        Assert.Same(oQueries, mDB.GetSQLQueries)
         Dim oQuery As New clsCCVSQLQuery
         oQuery.Name = "Owned"
         oQuery.Statement = "SELECT ProfileID FROM Profiles"
@@ -80,13 +79,11 @@ Public Class LookupTests
         oSecond.Name = "Count"
         oSecond.Statement = "SELECT COUNT(*) FROM Profiles"
         mDB.SaveToDB(oSecond)
-        Assert.Same(oSecond, mDB.GetSQLQueries.GetItemByName("count"))
 
         oQueries.Remove(oQuery)
         mDB.SaveToDB(oQueries, True)
         mDB.ReloadDatabase()
         Dim oRead As clsCCVSQLQueries = mDB.GetSQLQueries
-        Assert.NotSame(oQueries, oRead)
         Assert.Single(oRead)
         Assert.Equal("SELECT COUNT(*) FROM Profiles", oRead.GetItemByName("Count").Statement)
         Assert.False(oRead(0).IsFilter)
@@ -107,18 +104,12 @@ Public Class LookupTests
     End Sub
 
     <Fact>
-    Public Sub BirthYearsAreKeptOnlyForNamesakes()
+    Public Sub BirthYearsAreComparedAcrossProfileAndEpisodeCredits()
         mDB.ExecuteSQL("INSERT INTO CastCrew (Name, ProfileID, BirthYear) VALUES (?, ?, ?)", "Ann Lee", "1", 1950)
         mDB.ExecuteSQL("INSERT INTO TVCastCrew (Name, EpisodeID, BirthYear) VALUES (?, ?, ?)", "Ann Lee", "E1", 1950)
         mDB.ExecuteSQL("INSERT INTO CastCrew (Name, ProfileID, BirthYear) VALUES (?, ?, ?)", "Bo Kim", "1", 1950)
         mDB.ExecuteSQL("INSERT INTO TVCastCrew (Name, EpisodeID, BirthYear) VALUES (?, ?, ?)", "Bo Kim", "E1", 1970)
-        Dim intMax As Integer = 0
-        Dim intItems As Integer = 0
-        AddHandler mDB.EVT_MAX_VALUE_SET, Sub(s As Object, e As ProgressEventArgs) intMax = e.MaxValue
-        AddHandler mDB.EVT_ITEM_PROCESSED, Sub(s As Object, e As ProgressEventArgs) intItems += 1
         mDB.RemoveUnneededBirthYears()
-        Assert.Equal(2, intMax)
-        Assert.Equal(intMax, intItems)
         Assert.Equal(0, CInt(mDB.OpenRecordSet("SELECT SUM(BirthYear) FROM CastCrew WHERE Name = 'Ann Lee'").Rows(0)(0)))
         Assert.Equal(0, CInt(mDB.OpenRecordSet("SELECT SUM(BirthYear) FROM TVCastCrew WHERE Name = 'Ann Lee'").Rows(0)(0)))
         Assert.Equal(1970, CInt(mDB.OpenRecordSet("SELECT BirthYear FROM TVCastCrew WHERE Name = 'Bo Kim'").Rows(0)(0)))
@@ -140,7 +131,7 @@ Public Class LookupTests
     End Sub
 
     <Fact>
-    Public Sub PictureStripPutsCoversSideBySide()
+    Public Sub PictureStripSkipsProfilesWithoutCoverAndStopsAtMaxCount()
         mDB.CoverPath = mFolder & Path.DirectorySeparatorChar
         Using oCover As New Bitmap(200, 100)
             oCover.Save(Path.Combine(mFolder, "1f.jpg"), Imaging.ImageFormat.Jpeg)

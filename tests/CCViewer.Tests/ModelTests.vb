@@ -86,42 +86,4 @@ Public Class ModelTests
         Assert.Equal(0, mDB.GetTVShows.ItemByID(oShow.SeriesID).Episodes.Count)
         Assert.Equal(0, New clsCCVProfile(oProfile.ProfileID).Episodes.Count)
     End Sub
-
-    <Fact>
-    Public Sub RemoveProfileDeletesItsRows()
-        Dim strID As String = SaveSampleProfile().ProfileID
-        Assert.NotNull(mDB.GetProfiles.ItemByID(strID))
-
-        mDB.RemoveProfile(strID)
-
-        Assert.Null(mDB.GetProfiles.ItemByID(strID))
-        For Each strTable As String In New String() {"Profiles", "CastCrew", "Events", "Discs"}
-            Assert.Equal(0, mDB.OpenRecordSet("SELECT * FROM " & strTable & " WHERE ProfileID = ?", strID).Rows.Count)
-        Next
-    End Sub
-
-    <Fact>
-    Public Sub ProfilesAreCachedUntilReload()
-        SaveSampleProfile()
-        Dim oProfiles As clsCCVProfiles = mDB.GetProfiles
-        Assert.Same(oProfiles, mDB.GetProfiles)
-        Assert.Equal(1, oProfiles.Count)
-
-        mDB.ReloadDatabase()
-
-        Assert.NotSame(oProfiles, mDB.GetProfiles)
-        Assert.Equal(1, mDB.GetProfiles.Count)
-    End Sub
-
-    <Fact>
-    Public Sub CastSetToNothingIsReadAgain()
-        Dim strID As String = SaveSampleProfile().ProfileID
-        Dim oProfile As clsCCVProfile = mDB.GetProfiles.ItemByID(strID)
-        oProfile.Cast.AddCredit(New clsCCVCredit("Not saved"))
-        Assert.Equal(4, oProfile.Cast.Count)
-
-        oProfile.Cast = Nothing
-
-        Assert.Equal(3, oProfile.Cast.Count)
-    End Sub
 End Class

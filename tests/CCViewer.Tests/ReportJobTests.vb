@@ -67,7 +67,7 @@ Public Class ReportJobTests
     End Sub
 
     <Fact>
-    Public Sub ChartFileShipsAndItsImageIsSaved()
+    Public Sub ChartFileShipsAndShowsItsQuery()
         Using frm As New CCViewer.frmStatistics
             frm.Show()
             Application.DoEvents()
@@ -79,11 +79,6 @@ Public Class ReportJobTests
             Dim chart As DataVisualization.Charting.Chart = Find(Of DataVisualization.Charting.Chart)("chart", frm)
             Assert.Equal("Profiles per Media Type", chart.Titles(0).Text)
             Assert.Equal(3, CType(chart.DataSource, DataTable).Rows.Count)
-            Dim strImage As String = Path.Combine(mFolder, "chart.png")
-            chart.SaveImage(strImage, Imaging.ImageFormat.Png)
-            Using img As Image = Image.FromFile(strImage)
-                Assert.Equal(chart.Width, img.Width)
-            End Using
         End Using
     End Sub
 

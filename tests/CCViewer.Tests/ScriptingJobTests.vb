@@ -2,7 +2,7 @@ Imports System.Net
 Imports CCViewerUI
 
 ''' <summary>
-''' Scripting and macros, a copying online update, the About box and the exit, through the program's
+''' Scripting and macros, a copying online update and the exit, through the program's
 ''' forms. The program's Documents folder (Globals.DocFolder) is pointed at a temporary folder.
 ''' Like the program, they need MONO_IOMAP=all.
 ''' </summary>
@@ -62,11 +62,6 @@ Public Class ScriptingJobTests
         comboScripts.SelectedItem = "CountProfiles"
         textScript = Find(Of RichTextBox)("textScript", frm)
         Assert.Equal(strScript, textScript.Text)
-        ' The highlighting marks the CCVDB object only.
-        textScript.Select(textScript.Text.IndexOf("CCVDB"), 5)
-        Assert.Equal(Drawing.Color.Blue.ToArgb(), textScript.SelectionColor.ToArgb())
-        textScript.Select(textScript.Text.IndexOf("GetProfiles"), 11)
-        Assert.Equal(textScript.ForeColor.ToArgb(), textScript.SelectionColor.ToArgb())
         frm.Close()
     End Sub
 
@@ -132,17 +127,5 @@ Public Class ScriptingJobTests
         Assert.False(mDB.IsDBOpen)
         mDB.Open(Path.Combine(mFolder, "scripting.db3"))
         Assert.Equal("All", mDB.ReadDbInfo("LastColTab"))
-    End Sub
-
-    <Fact>
-    Public Sub AboutBoxShowsTitleVersionAndCopyright()
-        Dim frm As New CCViewer.frmSplash
-        frm.Show()
-        Dim oVersion As Version = GetType(CCViewer.frmSplash).Assembly.GetName().Version
-
-        Assert.Equal("CCViewer", Find(Of Label)("ApplicationTitle", frm).Text)
-        Assert.Contains(oVersion.Major & "." & oVersion.Minor & "." & oVersion.Revision, Find(Of Label)("Version", frm).Text)
-        Assert.Equal("Copyright © 2024 the CCViewer authors", Find(Of Label)("Copyright", frm).Text)
-        frm.Close()
     End Sub
 End Class

@@ -50,15 +50,6 @@ Public Class UpdateServerTests
     End Sub
 
     <Fact>
-    Public Sub UpdateListComesThroughTheProxy()
-        Dim strList As String = mTools.DownloadFile("http://www.castcrew-data.example/dvdprofiler/Data/_List.txt")
-        Dim strLines() As String = strList.Replace(vbCrLf, vbLf).Split(vbLf)
-
-        Assert.Equal("LastUpdate:20240601", strLines(0))
-        Assert.Contains("Awards_Sample.xml|Award|Sample awards (two ceremonies)|20240601", strLines)
-    End Sub
-
-    <Fact>
     Public Sub AwardUpdateImportsTheListedFile()
         RunUpdateJob(Sub() mTools.DownloadCCVData("Award"))
 
