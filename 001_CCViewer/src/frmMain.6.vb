@@ -445,6 +445,7 @@ Partial Public Class frmMain
             newEvent.User = Event1.User
             newEvent.Comment = Event1.Comment
         Next
+        gridEvents.DataSource = Nothing
         ClsCCVEventsBindingSource.DataSource = tempEvents
         gridEvents.DataSource = ClsCCVEventsBindingSource
     End Sub

@@ -294,13 +294,27 @@ Partial Public Class clsCCVDB
             oBuilder.QuotePrefix = "["
             oBuilder.QuoteSuffix = "]"
         End If
-        oAdapter.MissingSchemaAction = MissingSchemaAction.AddWithKey
+        oAdapter.MissingSchemaAction = MissingSchemaAction.Add
         oAdapter.Fill(ds, TableName)
         Return oAdapter
     End Function
 
     Public Sub SaveDataSet(ByVal Handle As Object, ByVal ds As DataSet, ByVal TableName As String)
+        EndGridEdits(ds.Tables(TableName))
         CType(Handle, DbDataAdapter).Update(ds, TableName)
+    End Sub
+
+    ''' <summary>
+    ''' Ends the edits a grid leaves open in Table (the row it stayed on, its new row) and drops the
+    ''' rows without any value that Mono's grid adds when its new row is clicked.
+    ''' </summary>
+    Private Sub EndGridEdits(ByVal Table As DataTable)
+        For Each oView As DataRowView In Table.DefaultView
+            oView.EndEdit()
+        Next
+        For Each oRow As DataRow In Table.Select("", "", DataViewRowState.Added)
+            If oRow.ItemArray.All(Function(oValue) IsDBNull(oValue)) Then Table.Rows.Remove(oRow)
+        Next
     End Sub
 
 #End Region
@@ -417,6 +431,7 @@ Partial Public Class clsCCVDB
     End Function
 
     Public Sub SaveTranslation(ByVal Table As DataTable)
+        EndGridEdits(Table)
         BeginTransaction()
         ExecuteSQL("DELETE FROM Translation")
         For Each oRow As DataRow In Table.Rows
@@ -425,7 +440,6 @@ Partial Public Class clsCCVDB
             End If
         Next
         CommitTransaction()
-        mTranslation = Nothing
     End Sub
 
     ''' <summary>

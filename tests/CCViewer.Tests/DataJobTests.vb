@@ -74,6 +74,24 @@ Public Class DataJobTests
                End Sub
     End Function
 
+    ''' <summary>Clicks the grid's new row ("*") of frmEditDatatable as the mouse does.</summary>
+    Private Shared Sub ClickNewRow(ByVal f As Form)
+        Dim grid As DataGridView = CType(f.Controls.Find("dataGrid", True)(0), DataGridView)
+        Dim rect As Drawing.Rectangle = grid.GetCellDisplayRectangle(0, grid.NewRowIndex, False)
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, rect.X + 5, rect.Y + 5, 0)
+        CallPrivate(grid, "OnMouseDown", e)
+        CallPrivate(grid, "OnMouseUp", e)
+    End Sub
+
+    ''' <summary>Types Text into the cell of Column in the row frmEditDatatable's grid stands on; the row is not left.</summary>
+    Private Shared Sub TypeInCell(ByVal f As Form, ByVal Column As String, ByVal Text As String)
+        Dim grid As DataGridView = CType(f.Controls.Find("dataGrid", True)(0), DataGridView)
+        grid.CurrentCell = grid.CurrentRow.Cells(Column)
+        grid.BeginEdit(True)
+        grid.EditingControl.Text = Text
+        grid.EndEdit()
+    End Sub
+
     Private Function MenuItem(ByVal Name As String) As ToolStripMenuItem
         Return CType(mFrm.GetType.GetProperty(Name, cFlags).GetValue(mFrm), ToolStripMenuItem)
     End Function
@@ -571,8 +589,13 @@ Public Class DataJobTests
 
     <Fact>
     Public Sub TranslationTableEditorSavesAndAppliesTheTable()
+        mDB.ExecuteSQL("INSERT INTO Translation (OriginalString, UserString) VALUES (?, ?)", "&Export", "Exportieren")
         Click("mnuUseTranslation_Click")
-        AnswerDialogs(AddRow("Original String", "&Export", "Translation", "Ausgeben"))
+        Assert.Equal("Exportieren", MenuItem("mnuExport").Text)
+        AnswerDialogs(Sub(f)
+                          CType(f, CCViewerUI.frmEditDatatable).Table.Rows(0)("Translation") = "Ausgeben"
+                          Press("btOK")(f)
+                      End Sub)
         Click("mnuEditTranslation_Click")
 
         Assert.Equal("Ausgeben", mDB.OpenRecordSet("SELECT UserString FROM Translation WHERE OriginalString = '&Export'").Rows(0)(0))
@@ -600,11 +623,16 @@ Public Class DataJobTests
 
 #Region "Users, retailers, currencies, exchange rates"
     <Fact>
-    Public Sub EditUsersSavesTheNewUser()
+    Public Sub EditUsersSavesTheUserTypedIntoTheNewRow()
+        mDB.ExecuteSQL("INSERT INTO Users (UserID, IsActive) VALUES (?, ?)", "Bob", True)
         Assert.False(mDB.Users.ContainsKey("Ann"))
-        AnswerDialogs(AddRow("UserID", "Ann", "EmailAddress", "ann@example.org"))
+        AnswerDialogs(Sub(f)
+                          ClickNewRow(f)
+                          TypeInCell(f, "UserID", "Ann")
+                          Press("btOK")(f)
+                      End Sub)
         Click("mnuEditUsers_Click")
-        Assert.Equal("ann@example.org", mDB.OpenRecordSet("SELECT EmailAddress FROM Users WHERE UserID = 'Ann'").Rows(0)(0))
+        Assert.Equal({"Ann", "Bob"}, mDB.OpenRecordSet("SELECT UserID FROM Users ORDER BY UserID").Rows.Cast(Of DataRow).Select(Function(r) r(0)).ToArray())
         Assert.True(mDB.Users.ContainsKey("Ann"))
     End Sub
 
@@ -617,9 +645,12 @@ Public Class DataJobTests
     End Sub
 
     <Fact>
-    Public Sub EditCurrenciesRereadsTheCurrencies()
-        Assert.False(mDB.Currencies.ContainsKey("CHF"))
-        AnswerDialogs(AddRow("CurrencyID", "CHF", "CurrencyName", "Swiss Franc", "CurrencySymbol", "Fr."))
+    Public Sub EditCurrenciesKeepsTheEditOfTheRowNeverLeft()
+        mDB.ExecuteSQL("INSERT INTO Currencies (CurrencyID, CurrencyName, CurrencySymbol) VALUES (?, ?, ?)", "CHF", "Swiss Franc", "SFr")
+        AnswerDialogs(Sub(f)
+                          TypeInCell(f, "CurrencySymbol", "Fr.")
+                          Press("btOK")(f)
+                      End Sub)
         Click("mnuEditCurrencies_Click")
         Assert.Equal("Fr.", mDB.Currencies("CHF").Symbol)
     End Sub

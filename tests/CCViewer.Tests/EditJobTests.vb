@@ -166,14 +166,16 @@ Public Class EditJobTests
     <Fact>
     Public Sub RemoveEventDeletesIt()
         Dim oProfile As clsCCVProfile = mDB.GetProfiles.ItemByID(mProfileID)
-        oProfile.Events.AddEvent(New clsCCVEvent With {.EventType = "Borrowed", .Timestamp = New Date(2020, 1, 1)})
-        oProfile.Events.AddEvent(New clsCCVEvent With {.EventType = "Watched", .Timestamp = New Date(2020, 2, 1)})
-        oProfile.LoanInfo.LoanDue = New Date(2020, 1, 15)
+        oProfile.Events.AddEvent(New clsCCVEvent With {.EventType = "Watched", .Timestamp = New Date(2020, 1, 1)})
+        oProfile.Events.AddEvent(New clsCCVEvent With {.EventType = "Borrowed", .Timestamp = New Date(2020, 2, 1)})
+        oProfile.LoanInfo.LoanDue = New Date(2020, 2, 15)
         mDB.SaveToDB(oProfile)
         ShowProfile(mProfileID)
         Dim grid As DataGridView = Find(Of DataGridView)("gridEvents")
-        grid.CurrentCell = grid.Rows(0).Cells(0)
+        ' The last row: the grid's current row is then past the end of the shorter list.
+        grid.CurrentCell = grid.Rows(1).Cells(0)
         ClickAnsweringYes("cmnuRemoveEvent_Click")
+        Assert.Equal(1, grid.Rows.Count)
 
         Reopened()
         Dim dt As DataTable = mDB.OpenRecordSet("SELECT EventType FROM Events WHERE ProfileID = ?", mProfileID)
