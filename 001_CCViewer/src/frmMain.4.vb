@@ -353,7 +353,7 @@ Partial Public Class frmMain
 
             ShowLinks(CCVProfile.AdditionalInfos)
             'created via designer...
-            If Not tabOverview.Parent Is Nothing Then
+            If Not tabOverview.Parent Is Nothing AndAlso webOverview.Document IsNot Nothing Then
                 webOverview.Document.Body.InnerHtml = ConvertBBTextForBrowser(CCVProfile.Overview)
                 webNotes.Document.Body.InnerHtml = ConvertBBTextForBrowser(CCVProfile.Notes)
                 webEastereggs.Document.Body.InnerHtml = ConvertBBTextForBrowser(CCVProfile.Eastereggs)
@@ -417,7 +417,7 @@ Partial Public Class frmMain
 
             ShowLinks(CCVEpisode.AdditionalInfos)
             'created via designer...
-            If Not tabOverview.Parent Is Nothing Then
+            If Not tabOverview.Parent Is Nothing AndAlso webOverview.Document IsNot Nothing Then
                 webOverview.Document.Body.InnerHtml = ConvertBBTextForBrowser(CCVEpisode.Overview)
                 webNotes.Document.Body.InnerHtml = ConvertBBTextForBrowser(CCVEpisode.Notes)
                 webEastereggs.Document.Body.InnerHtml = ""

@@ -166,7 +166,7 @@ Partial Public Class frmMain
             ' doubled only in those cases.
             If bAutoExpandBoxsets Or (Not BoxsetNestingPossible) Then progressStatusBar.Maximum *= 2
 
-            For Each lItem As ListViewItem In lView.Items
+            For Each lItem As ListViewItem In lView.Items.Cast(Of ListViewItem).ToArray
                 Dim lCCVProfile As clsCCVProfile = lItem.Tag
                 ' A non-empty Parent marks a boxset child. All children are dropped here and added
                 ' back below, either nested under their parent or as flat rows.
@@ -181,7 +181,7 @@ Partial Public Class frmMain
                 progressStatusBar.Increment(1)
             Next
 
-            For Each lItem As ListViewItem In lView.Items
+            For Each lItem As ListViewItem In lView.Items.Cast(Of ListViewItem).ToArray
                 Dim lCCVProfile As clsCCVProfile = lItem.Tag
                 ShowMediaTypeIcon(lItem)
                 If BoxsetNestingPossible Then
@@ -448,6 +448,7 @@ Partial Public Class frmMain
 
             lblDatabaseName.Text = IO.Path.GetFileName(objFileBrowser.FileName)
             mDB.Open(objFileBrowser.FileName)
+            If Not mDB.IsDBOpen Then Exit Sub
             AddToJumpList(objFileBrowser.FileName)
 
             mDB.ReloadDatabase()
@@ -506,6 +507,7 @@ Partial Public Class frmMain
             lblDatabaseName.Text = IO.Path.GetFileName(objFileBrowser.FileName)
             IsViewerDatabase = True
             mDB.CreateDatabase(objFileBrowser.FileName)
+            If Not mDB.IsDBOpen Then Exit Sub
             My.Settings.LastDatabasePath = objFileBrowser.FileName
             AddToJumpList(objFileBrowser.FileName)
             LoadDatabase()

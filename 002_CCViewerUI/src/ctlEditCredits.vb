@@ -100,7 +100,7 @@ Public Class ctlEditCredits
 	Private Sub RemoveEntry()
 		Dim row As DataGridViewRow
 		For Each row In gridCredits.SelectedRows
-			gridCredits.Rows.Remove(row)
+			gridSource.Remove(row.DataBoundItem)
 		Next
 	End Sub
 

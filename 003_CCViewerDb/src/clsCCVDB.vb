@@ -115,12 +115,20 @@ Partial Public Class clsCCVDB
     Public Sub Open(ByVal Path As String)
         Close()
         mType = IO.Path.GetExtension(Path).ToLower
-        If mType = ".db3" Then
-            mConnection = New SqliteConnection("Data Source=" & Path & ";Version=3;")
-        Else
-            mConnection = New OleDbConnection(GetOleDbConnectionString(Path))
-        End If
-        mConnection.Open()
+        Try
+            If mType = ".db3" Then
+                mConnection = New SqliteConnection("Data Source=" & Path & ";Version=3;")
+            Else
+                ' Jet/ACE exists only on Windows; elsewhere (Mono) a constructed OleDbConnection ends the program from its finalizer.
+                If Environment.OSVersion.Platform <> PlatformID.Win32NT Then Throw New PlatformNotSupportedException("Access databases need the Jet/ACE provider of Windows.")
+                mConnection = New OleDbConnection(GetOleDbConnectionString(Path))
+            End If
+            mConnection.Open()
+        Catch ex As Exception
+            Close()
+            RaiseEventError(ex, "Error opening {0}", Path)
+            Exit Sub
+        End Try
         mDatabasePath = Path
         CurrentDB = Me
         ClearCaches()
@@ -151,11 +159,17 @@ Partial Public Class clsCCVDB
         If IO.Path.GetExtension(Path).ToLower = ".db3" Then
             SqliteConnection.CreateFile(Path)
         Else
-            Dim oCatalog As Object = CreateObject("ADOX.Catalog")
-            oCatalog.Create(GetOleDbConnectionString(Path))
-            oCatalog.ActiveConnection.Close()
+            Try
+                Dim oCatalog As Object = CreateObject("ADOX.Catalog")
+                oCatalog.Create(GetOleDbConnectionString(Path))
+                oCatalog.ActiveConnection.Close()
+            Catch ex As Exception
+                RaiseEventError(ex, "Error creating {0}", Path)
+                Exit Sub
+            End Try
         End If
         Open(Path)
+        If Not IsDBOpen() Then Exit Sub
         For Each sTable As String In mSchema
             ExecuteSQL(GetCreateTableSQL(sTable))
         Next

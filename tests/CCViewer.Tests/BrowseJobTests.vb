@@ -109,6 +109,15 @@ Public Class BrowseJobTests
     End Sub
 
     <Fact>
+    Public Sub ProfileIsShownWithTheOverviewTab()
+        ' View > Tabs > Overview, as on a new database (the browser holds no document here).
+        Field(Of ToolStripMenuItem)("mnuViewOverview").Checked = True
+        ClickRow(SelectTab("All"), "Other Film")
+        Assert.NotNull(Field(Of TabPage)("tabOverview").Parent)
+        Assert.Equal("0003", Shown().ProfileID)
+    End Sub
+
+    <Fact>
     Public Sub SelectedSeriesListsItsEpisodesAndShowsTheFirst()
         Dim listTV As ListView = SelectTab("TV_Shows")
         listTV.FocusedItem = listTV.Items(0)
@@ -169,6 +178,19 @@ Public Class BrowseJobTests
         Click("cmnuSortByProductionYearAscending_Click")
         Assert.Equal("Other Film", Titles("All")(0))
         Assert.Equal("ProductionYear", mDB.ReadDbInfo("ProfilesSortCategory_All"))
+    End Sub
+
+    <Fact>
+    Public Sub SortingABoxsetWhoseChildSortsFirstEndsAndNestsItAgain()
+        ' The child's sort title comes before its boxset's, so flattening inserts it above the boxset row.
+        mDB.ExecuteSQL("UPDATE Profiles SET SortTitle = ? WHERE ProfileID = ?", "A Part One", "0002")
+        mDB.ReloadDatabase()
+        Dim listAll As ListView = SelectTab("All")
+        Click("cmnuSortByProductionYearAscending_Click")
+        Assert.Equal(1, Titles("All").Where(Function(t) t = "Sample Part One").Count)
+        CallMain("ColList_ColumnClick", listAll, New ColumnClickEventArgs(0))
+        Assert.DoesNotContain("Sample Part One", Titles("All"))
+        Assert.Equal("twisty_closed", listAll.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Sample Box").ImageKey)
     End Sub
 
     <Fact>

@@ -148,6 +148,18 @@ Public Class DatabaseJobTests
     End Sub
 
     <Fact>
+    Public Sub OpenOfAnAccessDatabaseIsReported()
+        Dim strMdb As String = Path.Combine(mFolder, "old.mdb")
+        File.WriteAllText(strMdb, "")
+        Dim lstMessages As New List(Of String)
+        AnswerDialogs(FileAnswer(strMdb), ButtonAnswer("OK", lstMessages))
+        Click("mnuOpenDatabase_Click")
+
+        Assert.Contains("old.mdb", Assert.Single(lstMessages))
+        Assert.False(mDB.IsDBOpen)
+    End Sub
+
+    <Fact>
     Public Sub NewDatabaseReplacesTheShownOne()
         ImportCollection(WriteCollection("collection.xml"))
         Dim strNew As String = Path.Combine(mFolder, "new.db3")

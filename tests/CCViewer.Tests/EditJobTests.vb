@@ -491,6 +491,21 @@ Public Class EditJobTests
     End Sub
 
     <Fact>
+    Public Sub EditCastRemoveDropsTheCredit()
+        ShowProfile(mProfileID)
+        AnswerDialogs(Sub(f)
+                          Dim grid As DataGridView = CType(f.Controls.Find("gridCredits", True)(0), DataGridView)
+                          grid.CurrentCell = grid.Rows(0).Cells(0)
+                          Press("btRemove")(f)
+                          Press("btOK")(f)
+                      End Sub)
+        Click("cmnuEditCast_Click")
+
+        Reopened()
+        Assert.Equal(0, Count("SELECT ProfileID FROM CastCrew WHERE ProfileID = ?", mProfileID))
+    End Sub
+
+    <Fact>
     Public Sub EditAdditionalInfoAddsAnInfo()
         ShowProfile(mProfileID)
         AnswerDialogs(Sub(f)
