@@ -237,6 +237,18 @@ Public Class BrowseJobTests
     End Sub
 
     <Fact>
+    Public Sub SavedFilterScriptListsTheProfilesItChose()
+        Directory.CreateDirectory(Path.Combine(mFolder, "Scripts"))
+        File.WriteAllText(Path.Combine(mFolder, "Scripts", "Before 2000.ccv-s"), "For Each Profile In CCVDB.GetProfiles()" & vbLf &
+                          "    If Profile.ProductionYear < 2000 Then CCVDB.FilteredProfileIDs.Add Profile.ProfileID" & vbLf & "Next")
+        UseDocFolder(mFolder & "\")
+        CallMain("LoadFilters")
+        AnswerDialogs()
+        Field(Of ToolStripMenuItem)("mnuFilterProfiles").DropDownItems.Cast(Of ToolStripItem).First(Function(i) i.Text = "Before 2000").PerformClick()
+        Assert.Equal({"Other Film"}, Titles("Filtered").ToArray)
+    End Sub
+
+    <Fact>
     Public Sub FlagAllAndUnflagAll()
         Dim listAll As ListView = SelectTab("All")
         Click("mnuFlagAllProfiles_Click")

@@ -67,6 +67,25 @@ Public Class ReportJobTests
     End Sub
 
     <Fact>
+    Public Sub ChartOfAScriptBindsTheRowsItAdded()
+        File.WriteAllText(Path.Combine(mFolder, "Docs", "Scripts", "Per year.ccv-s"), "For Each Profile In CCVDB.GetProfiles()" & vbLf &
+                          "    CCVDB.ChartTable.AddValue ""Profiles"", Profile.ProductionYear, 1" & vbLf & "Next")
+        AnswerDialogs()
+        Using frm As New CCViewer.frmStatistics
+            frm.Show()
+            Application.DoEvents()
+            Find(Of ListView)("listScripts", frm).Items(0).Selected = True
+            Find(Of ComboBox)("comboSourceX", frm).SelectedItem = "Label"
+            Find(Of ComboBox)("comboSourceY", frm).SelectedItem = "Profiles"
+
+            Dim chart As DataVisualization.Charting.Chart = Find(Of DataVisualization.Charting.Chart)("chart", frm)
+            Dim oSeries As DataVisualization.Charting.Series = chart.Series(0)
+            Dim lstPoints As List(Of String) = CType(chart.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) r(oSeries.XValueMember).ToString & "=" & r(oSeries.YValueMembers).ToString).ToList
+            Assert.Equal({"2001=2", "1999=1"}, lstPoints.ToArray)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ChartFileShipsAndItsImageIsSaved()
         Using frm As New CCViewer.frmStatistics
             frm.Show()

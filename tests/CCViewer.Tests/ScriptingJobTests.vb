@@ -71,21 +71,29 @@ Public Class ScriptingJobTests
     End Sub
 
     <Fact>
-    Public Sub RunScriptClearsTheResultsAndReportsTheEngineError()
-        mDB.FilteredProfileIDs.Add("1")
-        Dim strTitle As String = Nothing
+    Public Sub RunScriptFillsTheChartTableAndTheFilteredProfiles()
+        Dim oAlien As New clsCCVProfile With {.Title = "Alien", .SortTitle = "Alien", .ProductionYear = 1979}
+        mDB.SaveToDB(oAlien)
+        mDB.SaveToDB(New clsCCVProfile With {.Title = "Heat", .SortTitle = "Heat", .ProductionYear = 1995})
+        mDB.FilteredProfileIDs.Add("99")
+        Dim strError As String = Nothing
         Dim frm As New CCViewer.frmScripting
         frm.Show()
-        ' No VBScript engine here: the run ends in the program's "Scripting Error" message.
+        Find(Of RichTextBox)("textScript", frm).Text = "' films before 1990, profiles per year" & vbLf &
+            "Set Profiles = CCVDB.GetProfiles()" & vbLf & "For Each Profile In Profiles" & vbLf &
+            "    If Profile.ProductionYear < 1990 Then CCVDB.FilteredProfileIDs.Add Profile.ProfileID" & vbLf &
+            "    CCVDB.ChartTable.AddValue ""Profiles"", Profile.ProductionYear, 1" & vbLf & "Next"
+        ' A failing run would end in the program's "Scripting Error" message.
         WithDialog(Of Form)(Sub(dlg)
-                                 strTitle = dlg.Text
+                                 strError = dlg.Text
                                  dlg.Close()
                              End Sub,
                              Sub() Find(Of Button)("btRunScript", frm).PerformClick(), frm)
         frm.Close()
 
-        Assert.Equal("Scripting Error", strTitle)
-        Assert.Empty(mDB.FilteredProfileIDs)
+        Assert.Null(strError)
+        Assert.Equal({oAlien.ProfileID}, mDB.FilteredProfileIDs.ToArray)
+        Assert.Equal({"1979=1", "1995=1"}, mDB.ChartTable.GetDataTable.Rows.Cast(Of DataRow).Select(Function(r) r("Label") & "=" & r("Profiles")).OrderBy(Function(t) t).ToArray)
     End Sub
 
     <Fact>
@@ -132,6 +140,22 @@ Public Class ScriptingJobTests
         Assert.False(mDB.IsDBOpen)
         mDB.Open(Path.Combine(mFolder, "scripting.db3"))
         Assert.Equal("All", mDB.ReadDbInfo("LastColTab"))
+    End Sub
+
+    <Fact>
+    Public Sub EditedEventMacroRunsWhenAProfileIsSelected()
+        Dim oProfile As New clsCCVProfile With {.Title = "Alien", .SortTitle = "Alien"}
+        mDB.SaveToDB(oProfile)
+        ' The user's copy in the Documents macro folder is the one that runs.
+        Directory.CreateDirectory(Path.Combine(mFolder, "Macros"))
+        File.WriteAllText(Path.Combine(mFolder, "Macros", "Events.ccv-m"), "Sub OnProfileSelected(ProfileID)" & vbLf &
+                          "    WriteDbInfo ""SelectedByMacro"", ProfileID" & vbLf & "End Sub")
+        ShowMainForm()
+        Dim listAll As ListView = CType(Find(Of TabControl)("tabColList").TabPages("All").Controls(0), ListView)
+        listAll.FocusedItem = listAll.Items(0)
+        listAll.Items(0).Selected = True
+
+        Assert.Equal(oProfile.ProfileID, mDB.ReadDbInfo("SelectedByMacro"))
     End Sub
 
     <Fact>
