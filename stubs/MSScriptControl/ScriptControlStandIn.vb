@@ -93,6 +93,7 @@ Namespace MSScriptControl
             Dim lstMarks As New List(Of String)
             For Each strCode As String In mCode.Concat({Statements})
                 Dim vLines() As String = strCode.Replace(vbCrLf, vbLf).Split(ChrW(10))
+                Dim Origin As Func(Of Integer, String) = Function(n) "Line " & (n + 1) & " (" & vLines(n).Trim() & ")"
                 Dim blnInProc As Boolean = False
                 Dim i As Integer = 0
                 While i < vLines.Length
@@ -112,10 +113,10 @@ Namespace MSScriptControl
                     ' A statement line first notes its number, for the run-time errors.
                     If Not rxNoMark.IsMatch(strRewritten) Then
                         strRewritten = "ScriptLine_ = " & lstMarks.Count & " : " & strRewritten
-                        lstMarks.Add("Line " & (intFirst + 1) & " (" & vLines(intFirst).Trim() & ")")
+                        lstMarks.Add(Origin(intFirst))
                     End If
                     For Each strPart As String In strRewritten.Split(ChrW(10))
-                        lstTarget.Add(New KeyValuePair(Of String, String)(strPart, "Line " & (intFirst + 1) & " (" & vLines(intFirst).Trim() & ")"))
+                        lstTarget.Add(New KeyValuePair(Of String, String)(strPart, Origin(intFirst)))
                         intFirst += 1
                     Next
                 End While

@@ -141,20 +141,6 @@ Public Class DataJobTests
         CallMain("ProfileClicked", oList, EventArgs.Empty)
         Return oItem.Tag
     End Function
-
-    ''' <summary>Runs Job with the update server stand-in reached through its proxy, as in UpdateServerTests.</summary>
-    Private Sub WithUpdateServer(ByVal Job As Action)
-        Dim oServer As New UpdateServer.clsUpdateServer(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "www"), 0)
-        Dim oOldProxy As Net.IWebProxy = Net.WebRequest.DefaultWebProxy
-        oServer.Start()
-        Net.WebRequest.DefaultWebProxy = New Net.WebProxy(oServer.ProxyAddress)
-        Try
-            Job()
-        Finally
-            Net.WebRequest.DefaultWebProxy = oOldProxy
-            oServer.Stop()
-        End Try
-    End Sub
 #End Region
 
 #Region "Awards"

@@ -100,6 +100,20 @@ Public MustInherit Class MainFormFixture
         CallPrivate(If(Target, mFrm), Handler, Nothing, EventArgs.Empty)
     End Sub
 
+    ''' <summary>Runs Job with the update server stand-in reached through its proxy, as in UpdateServerTests.</summary>
+    Protected Shared Sub WithUpdateServer(ByVal Job As Action)
+        Dim oServer As New UpdateServer.clsUpdateServer(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "www"), 0)
+        Dim oOldProxy As Net.IWebProxy = Net.WebRequest.DefaultWebProxy
+        oServer.Start()
+        Net.WebRequest.DefaultWebProxy = New Net.WebProxy(oServer.ProxyAddress)
+        Try
+            Job()
+        Finally
+            Net.WebRequest.DefaultWebProxy = oOldProxy
+            oServer.Stop()
+        End Try
+    End Sub
+
     ''' <summary>
     ''' Runs Act on each modal dialog as soon as it is shown, in order; a dialog shown again counts again.
     ''' A dialog past the last Act is noted in mUnexpected and cancelled, so the job cannot hang. Mono's

@@ -1,4 +1,3 @@
-Imports System.Net
 Imports CCViewerUI
 
 ''' <summary>
@@ -93,8 +92,6 @@ Public Class ScriptingJobTests
 
     <Fact>
     Public Sub ScriptUpdateCopiesTheScriptIntoTheScriptsFolder()
-        Dim oServer As New UpdateServer.clsUpdateServer(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "www"), 0)
-        Dim oOldProxy As IWebProxy = WebRequest.DefaultWebProxy
         Dim oTools As New clsCCVTools With {.CCVDB = mDB}
         ' The update copies to Documents\CCViewer3\Scripts, the folder the program makes at start.
         Dim strScripts As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\CCViewer3\Scripts\"
@@ -102,18 +99,14 @@ Public Class ScriptingJobTests
         Dim bExisted As Boolean = File.Exists(strTarget)
         Directory.CreateDirectory(strScripts)
         Directory.CreateDirectory(Path.GetTempPath() & "CCViewer3\")
-        oServer.Start()
-        WebRequest.DefaultWebProxy = New WebProxy(oServer.ProxyAddress)
         Try
-            WithDialog(Of frmSelection)(Sub(dlg) Find(Of Button)("btOK", dlg).PerformClick(),
-                                        Sub() oTools.DownloadCCVData("Script"))
+            WithUpdateServer(Sub() WithDialog(Of frmSelection)(Sub(dlg) Find(Of Button)("btOK", dlg).PerformClick(),
+                                                               Sub() oTools.DownloadCCVData("Script")))
 
             Assert.True(File.Exists(strTarget))
             Assert.Contains("CCVDB", File.ReadAllText(strTarget))
             Assert.Equal("20240601", mDB.ReadDbInfo("LastScriptUpdate"))
         Finally
-            WebRequest.DefaultWebProxy = oOldProxy
-            oServer.Stop()
             For Each oProgress As Form In Application.OpenForms.OfType(Of frmProgress)().ToList()
                 oProgress.Dispose()
             Next
