@@ -257,15 +257,14 @@ Module Globals
                 strFeature <> "Multi Angle" And _
                 strFeature <> "Music Videos" And _
                 strFeature <> "Closed Captioned" And _
-                strFeature <> "THX certified" And _
-                Profiler3 = True Then
-                If strFeature <> "Storyboard Comparisons" And _
+                strFeature <> "THX certified" Then
+                If Profiler3 = False OrElse (strFeature <> "Storyboard Comparisons" And _
                     strFeature <> "Outtakes" And _
                     strFeature <> "Interviews" And _
                     strFeature <> "Picture-in-picture" And _
                     strFeature <> "BD-Live" And _
                     strFeature <> "Bonus Trailers" And _
-                    strFeature <> "Digital Copy" Then
+                    strFeature <> "Digital Copy") Then
                     strFeatureList.Add(strFeature)
                 End If
             End If
@@ -446,8 +445,8 @@ Module Globals
         If IsHTML = True Then
             result &= "</tr>" & vbNewLine
         Else
-            ' Drops the divider left after the last caption. This removes exactly one character.
-            result = Left(result, Len(result) - 1) & vbNewLine
+            ' Drops the divider left after the last caption. This removes the whole divider.
+            result = Left(result, Len(result) - Len(divider)) & vbNewLine
         End If
 
         'Data
@@ -686,6 +685,7 @@ Module Globals
 
             If BirthYear = "" Then
                 strName = ReplaceApos(mDB.GetCommonName(CastName, 0))
+                BirthYear = "0"
             Else
                 strName = ReplaceApos(mDB.GetCommonName(CastName, BirthYear))
             End If
@@ -1016,8 +1016,9 @@ Module Globals
             ElseIf formats.Contains("DeviceIndependentBitmap") Then
                 ' A bitmap is re-encoded as JPEG straight onto the cover path. Unlike CopyCover,
                 ' attributes on an existing file are not reset first.
-                Dim img As Image = System.Windows.Forms.Clipboard.GetImage
-                img.Save(GetCoverPath(ProfileID, IsFront), System.Drawing.Imaging.ImageFormat.Jpeg)
+                Using img As Image = System.Windows.Forms.Clipboard.GetImage
+                    img.Save(GetCoverPath(ProfileID, IsFront), System.Drawing.Imaging.ImageFormat.Jpeg)
+                End Using
 
                 Return True
 
