@@ -52,8 +52,8 @@ Partial Public Class clsSkinHandler
 
             Case "COLLNUM"
                 ' If Season contains no digit, nothing is returned here and the tag renders as "".
-                Dim testRegex As New System.Text.RegularExpressions.Regex(".*0?(\d+)")
-                If testRegex.IsMatch(Episode.Season) Then Return testRegex.Match(Episode.Season).Value
+                Dim testRegex As New System.Text.RegularExpressions.Regex(".*?0?(\d+)")
+                If testRegex.IsMatch(Episode.Season) Then Return testRegex.Match(Episode.Season).Groups(1).Value
 
             Case "DIMENSIONS"
                 Return GetDPDimensions(Episode.VideoFormat)
