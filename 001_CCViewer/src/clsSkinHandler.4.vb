@@ -296,7 +296,7 @@ ErrorHandler:
         InGroup = False
         For Each CastMember In CCVCast
             RoleString = ""
-            CastString = CastString & "<NOBREAK>"
+            If Not (Left(CastMember.Role, 4) = "[Div" And ShowNoDividers) Then CastString = CastString & "<NOBREAK>"
             Role = CastMember.Role
             NameString = CastMember.FullName
             If UseCommonName Then
