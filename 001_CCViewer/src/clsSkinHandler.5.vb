@@ -12,6 +12,7 @@ Partial Public Class clsSkinHandler
         sNewTags = ""
 
         Dim sLastFullName As String = ""
+        Dim sLastName As String = ""
 
         Dim oTag As clsCCVTag
 
@@ -30,13 +31,14 @@ Partial Public Class clsSkinHandler
                         If bUseFullName Then
                             sNewTags = Replace(sNewTags, "<NOBR>" & sLastFullName & "</NOBR>" & Divider, "")
                         Else
-                            sNewTags = Replace(sNewTags, "<NOBR>" & sLastFullName & "</NOBR>" & Divider, "")
+                            sNewTags = Replace(sNewTags, "<NOBR>" & sLastName & "</NOBR>" & Divider, "")
                         End If
 
                     End If
                 End If
 
                 sLastFullName = oTag.FullName
+                sLastName = oTag.Name
             End If
 
 
@@ -280,7 +282,7 @@ ErrorHandler:
         ' a date.
         If ReleaseDate = CDate("1899-12-30") Then
             sTemp = Blank
-        ElseIf ReleaseDate.ToString("yyyy-mm-dd") = "1899-12-30" Then
+        ElseIf ReleaseDate.ToString("yyyy-MM-dd") = "1899-12-30" Then
             sTemp = Blank
         ElseIf YearOnly Then
             ' For 2009, 2 digits give "09" and 4 give "2009".
