@@ -327,43 +327,43 @@ ErrHandler:
         For Index = 1 To Int(TotalEntries / 2)
             ' Each full cell counts as one twentieth of the table width in WidthUsed, but it is
             ' written one pixel narrower.
-            ReturnString = ReturnString & "<TD WIDTH=" & Width / 20 - 1 & " BGCOLOR=""#0080FF""</TD>"
+            ReturnString = ReturnString & "<TD WIDTH=" & Width / 20 - 1 & " BGCOLOR=""#0080FF""></TD>"
             ' WidthUsed is an Integer, so a fractional width is rounded to the even neighbour on
             ' assignment. For example, 10 + 2.5 becomes 12.
             WidthUsed = WidthUsed + Width / 20
         Next Index
         If TotalEntries Mod 2 <> 0 Then
-            ReturnString = ReturnString & "<TD WIDTH=" & Width / 20 / 2 - 1 & " BGCOLOR=""#0080FF""</TD>"
+            ReturnString = ReturnString & "<TD WIDTH=" & Width / 20 / 2 - 1 & " BGCOLOR=""#0080FF""></TD>"
             WidthUsed = WidthUsed + Width / 20 / 2
         End If
         TotalEntries = CCVReview.Video
         If TotalEntries <> 0 Then TotalEntries = TotalEntries + 1
         For Index = 1 To Int(TotalEntries / 2)
-            ReturnString = ReturnString & "<TD WIDTH=" & Width / 20 - 1 & " BGCOLOR=""#00FF80""</TD>"
+            ReturnString = ReturnString & "<TD WIDTH=" & Width / 20 - 1 & " BGCOLOR=""#00FF80""></TD>"
             WidthUsed = WidthUsed + Width / 20
         Next Index
         If TotalEntries Mod 2 <> 0 Then
-            ReturnString = ReturnString & "<TD WIDTH=" & Width / 20 / 2 - 1 & " BGCOLOR=""#00FF80""</TD>"
+            ReturnString = ReturnString & "<TD WIDTH=" & Width / 20 / 2 - 1 & " BGCOLOR=""#00FF80""></TD>"
             WidthUsed = WidthUsed + Width / 20 / 2
         End If
         TotalEntries = CCVReview.Audio
         If TotalEntries <> 0 Then TotalEntries = TotalEntries + 1
         For Index = 1 To Int(TotalEntries / 2)
-            ReturnString = ReturnString & "<TD WIDTH=" & Width / 20 - 1 & " BGCOLOR=""#FF8080""</TD>"
+            ReturnString = ReturnString & "<TD WIDTH=" & Width / 20 - 1 & " BGCOLOR=""#FF8080""></TD>"
             WidthUsed = WidthUsed + Width / 20
         Next Index
         If TotalEntries Mod 2 <> 0 Then
-            ReturnString = ReturnString & "<TD WIDTH=" & Width / 20 / 2 - 1 & "  BGCOLOR=""#FF8080""</TD>"
+            ReturnString = ReturnString & "<TD WIDTH=" & Width / 20 / 2 - 1 & "  BGCOLOR=""#FF8080""></TD>"
             WidthUsed = WidthUsed + Width / 20 / 2
         End If
         TotalEntries = CCVReview.Extras
         If TotalEntries <> 0 Then TotalEntries = TotalEntries + 1
         For Index = 1 To Int(TotalEntries / 2)
-            ReturnString = ReturnString & "<TD WIDTH=" & Width / 20 - 1 & " BGCOLOR=""#FFFF80""</TD>"
+            ReturnString = ReturnString & "<TD WIDTH=" & Width / 20 - 1 & " BGCOLOR=""#FFFF80""></TD>"
             WidthUsed = WidthUsed + Width / 20
         Next Index
         If TotalEntries Mod 2 <> 0 Then
-            ReturnString = ReturnString & "<TD WIDTH=" & Width / 20 / 2 - 1 & " BGCOLOR=""#FFFF80""</TD>"
+            ReturnString = ReturnString & "<TD WIDTH=" & Width / 20 / 2 - 1 & " BGCOLOR=""#FFFF80""></TD>"
             WidthUsed = WidthUsed + Width / 20 / 2
         End If
         ' The last cell gets the part of Width that WidthUsed has not counted.
