@@ -217,9 +217,9 @@ GetCCVEpisodesErr:
                 If blnShowType Then strReturn += strSubDivider + GetDPSingleField(TagString, CCVEvent.EventType)
                 strReturn += strSubDivider + CCVEvent.User.Name
             Else 'when grouping on the user take the type of the first event with that day (so do not show the event.type for the others!)
-                ' Grouped mode puts NameDivider, not SubDivider, before the event type.
-                If blnShowType Then strReturn += strNameDivider + GetDPSingleField(TagString, CCVEvent.EventType)
-                strReturn += strSubDivider + CCVEvent.User.Name
+                ' Grouped mode shows the event type only for the first event of a date and puts NameDivider between the names.
+                If blnShowType And strPrevDate <> strEventDate Then strReturn += strSubDivider + GetDPSingleField(TagString, CCVEvent.EventType)
+                If strPrevDate <> strEventDate Then strReturn += strSubDivider + CCVEvent.User.Name Else strReturn += strNameDivider + CCVEvent.User.Name
             End If
             ' In grouped mode the divider is written before each new date instead of after each
             ' event, so there is no trailing divider to trim.
