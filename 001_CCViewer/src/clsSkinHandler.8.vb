@@ -359,7 +359,7 @@ Partial Public Class clsSkinHandler
 
                 For Each oEvent As CCViewerDb.clsCCVEvent In Profile.Events
 
-                    s = s & vbTab & "CCV_Events[" & i & "] = new CCV_Event(""" & ConvertJavaString(oEvent.EventType) & """, """ & ConvertJavaString(oEvent.User.Name) & """, new Date(" & oEvent.Timestamp.Year.ToString & "," & oEvent.Timestamp.Month.ToString & "," & oEvent.Timestamp.Day.ToString & "," & oEvent.Timestamp.Hour.ToString & "," & oEvent.Timestamp.Minute.ToString & "," & oEvent.Timestamp.Second.ToString & "), """ & ConvertJavaString(oEvent.Comment) & """);" + vbCrLf
+                    s = s & vbTab & "CCV_Events[" & i & "] = new CCV_Event(""" & ConvertJavaString(oEvent.EventType) & """, new Date(" & oEvent.Timestamp.Year.ToString & "," & (oEvent.Timestamp.Month - 1).ToString & "," & oEvent.Timestamp.Day.ToString & "," & oEvent.Timestamp.Hour.ToString & "," & oEvent.Timestamp.Minute.ToString & "," & oEvent.Timestamp.Second.ToString & "), """ & ConvertJavaString(oEvent.User.Name) & """, """ & ConvertJavaString(oEvent.Comment) & """);" + vbCrLf
 
                     i += 1
 
