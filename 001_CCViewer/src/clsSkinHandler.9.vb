@@ -299,7 +299,7 @@ Partial Public Class clsSkinHandler
                 Next
                 ' DP_CustomMediaType is declared only for non-episodes. Episode pages do not get
                 ' this variable.
-                tempStr &= vbTab & "var DP_CustomMediaType = " & Chr(34) & CustomMediaType & Chr(34) & ";" & vbCrLf
+                tempStr &= vbTab & "var DP_CustomMediaType = " & Chr(34) & ConvertJavaString(CustomMediaType) & Chr(34) & ";" & vbCrLf
             End If
             If IsEpisode = True Then
                 tempStr &= vbTab & "var DP_ProductionYear = 0;" & vbCrLf
@@ -957,14 +957,14 @@ Partial Public Class clsSkinHandler
                         & "0, " _
                         & Chr(34)
                     ' The dividerType text is paired with the role as follows: [DivGroup] gives
-                    ' "Episode", [DivEnd] gives "Group", and every other divider gives "EndDiv".
+                    ' "Group", [DivEnd] gives "EndDiv", and every other divider gives "Episode".
                     ' Templates that read dividerType depend on these exact pairings.
                     If c.Role = "[DivGroup]" Then
-                        DPStr &= "Episode"
-                    ElseIf c.Role = "[DivEnd]" Then
                         DPStr &= "Group"
-                    Else
+                    ElseIf c.Role = "[DivEnd]" Then
                         DPStr &= "EndDiv"
+                    Else
+                        DPStr &= "Episode"
                     End If
                     DPStr &= Chr(34) & ");" & vbCrLf
                 Else
@@ -1076,13 +1076,13 @@ Partial Public Class clsSkinHandler
                         & "0, " _
                         & Chr(34)
                     ' The dividerType pairing is the same as for cast dividers: [DivGroup] gives
-                    ' "Episode", [DivEnd] gives "Group", anything else gives "EndDiv".
+                    ' "Group", [DivEnd] gives "EndDiv", anything else gives "Episode".
                     If cr.Role = "[DivGroup]" Then
-                        DPStr &= "Episode"
-                    ElseIf cr.Role = "[DivEnd]" Then
                         DPStr &= "Group"
-                    Else
+                    ElseIf cr.Role = "[DivEnd]" Then
                         DPStr &= "EndDiv"
+                    Else
+                        DPStr &= "Episode"
                     End If
                     DPStr &= Chr(34) & ");" & vbCrLf
                 Else
