@@ -120,7 +120,7 @@ Partial Public Class frmEditProfile
         For Each casetype In mDB.CaseTypes
             comboCaseType.Items.Add(GetString(casetype))
         Next
-        comboCaseType.Text = mCCVProfile.CaseType
+        comboCaseType.Text = GetString(mCCVProfile.CaseType)
         chkSlipCover.Checked = mCCVProfile.SlipCover
         textDataSource.Text = mCCVProfile.DataSource
         chkLockTitle.Checked = mCCVProfile.Locks.Contains("Title")
