@@ -444,8 +444,8 @@ Partial Public Class frmEditProfile
         mCCVEpisode.Title = textTitle.Text
         mCCVEpisode.OriginalTitle = textOriginalTitle.Text
         mCCVEpisode.RunningTime = CInt(numRunningTime.Value)
-        ' The season text is written as shown in the combo.
-        mCCVEpisode.Season = comboSeason.Text
+        ' The localized season word is turned back into the stored English form.
+        mCCVEpisode.Season = comboSeason.Text.Replace(GetString("Season"), "Season")
         mCCVEpisode.EpisodeNumber = CInt(numEpisodeNumber.Value)
         mCCVEpisode.Rating.RatingSystem = comboRatingSystem.Text
         mCCVEpisode.Rating.Rating = comboRating.Text
