@@ -491,12 +491,14 @@ Public Class frmHTMLExport
 
             If Not IO.File.Exists(strEpisodeSkinFolder & "Skin.html") Then
                 MsgBox(GetString("Episode Skin {0} does not exist!", comboEpisodeSkin.Text), MsgBoxStyle.Exclamation, GetString("Skin.html missing"))
+                RemoveProgressHandlers(frmProgress)
                 frmProgress.Dispose()
                 Exit Sub
             End If
 
             If comboEpisodeSkin.Text = "" Then
                 MsgBox(GetString("No episode skin given!"), MsgBoxStyle.Exclamation, GetString("No Episode Skin"))
+                RemoveProgressHandlers(frmProgress)
                 frmProgress.Dispose()
                 Exit Sub
             End If
@@ -535,6 +537,7 @@ Public Class frmHTMLExport
             ' OR ColType = 'Ordered')".
             strCollectionTypeList = " (" & strCollectionTypeList.Substring(4, strCollectionTypeList.Length - 4) & ")"
         Else
+            RemoveProgressHandlers(frmProgress)
             frmProgress.Dispose()
             Exit Sub
         End If
@@ -622,6 +625,7 @@ Public Class frmHTMLExport
             Next
 
             ' This writes the file for the last group after the loop.
+            If strLastName <> "" Then lLines.Add("'" & mSkinHandler.GetCrosslinkName(strLastName) & "':[" & Join(lProfiles.ToArray, ", ") & "]")
             strJS = "[{" & Join(lLines.ToArray, ", ") & "}]"
             IO.File.WriteAllText(ExportPath & "crosslink\" & mSkinHandler.GetCrosslinkFileName(strLastName), strJS, Encoding.UTF8)
             lLines.Clear()
@@ -1009,11 +1013,7 @@ Public Class frmHTMLExport
         mDB.RaiseEventSetProgress(100)
         ' All five handlers added before the export are removed, so later database events no
         ' longer reach this progress form.
-        RemoveHandler mDB.EVT_MAX_VALUE_SET, AddressOf frmProgress.ProgressSetMaxValue
-        RemoveHandler mDB.EVT_ITEM_PROCESSED, AddressOf frmProgress.ProgressIncrease
-        RemoveHandler mDB.EVT_INFO, AddressOf frmProgress.AddInfo
-        RemoveHandler mDB.EVT_SUBINFO, AddressOf frmProgress.AddSubInfo
-        RemoveHandler mDB.EVT_SET_PROGRESS, AddressOf frmProgress.ProgressPercentage
+        RemoveProgressHandlers(frmProgress)
 
         ' Checks.xml is saved only here. An export that stops earlier leaves the previous file
         ' unchanged.
@@ -1158,6 +1158,14 @@ Public Class frmHTMLExport
         Return True
     End Function
 
+    Private Sub RemoveProgressHandlers(ByVal Progress As CCViewerUI.frmProgress)
+        RemoveHandler mDB.EVT_MAX_VALUE_SET, AddressOf Progress.ProgressSetMaxValue
+        RemoveHandler mDB.EVT_ITEM_PROCESSED, AddressOf Progress.ProgressIncrease
+        RemoveHandler mDB.EVT_INFO, AddressOf Progress.AddInfo
+        RemoveHandler mDB.EVT_SUBINFO, AddressOf Progress.AddSubInfo
+        RemoveHandler mDB.EVT_SET_PROGRESS, AddressOf Progress.ProgressPercentage
+    End Sub
+
     ''' <summary>
     ''' Appends a nested list of box set children to ListHtml and a mobile submenu to iPhoneBoxsets,
     ''' recursing into nested box sets. Returns False when there are no children, and then changes
@@ -1203,7 +1211,8 @@ Public Class frmHTMLExport
 
             ' The recursive call below returns True when the child has children of its own. Its
             ' mobile entry then links to the child's submenu instead of its page.
-            ListHtml = ListHtml & "<li>" & "<a href='./Profiles/" & Replace(objChild.ProfileID, "Key_", "") & ".html' target='profiles' onclick='return jslink(this);'>" & strTitle & "</a>"
+            Dim strChildExt As String = If(IO.File.Exists(mSkinHandler.ExportPath & "Profiles\" & Replace(objChild.ProfileID, "Key_", "") & ".html"), ".html", ".xml")
+            ListHtml = ListHtml & "<li>" & "<a href='./Profiles/" & Replace(objChild.ProfileID, "Key_", "") & strChildExt & "' target='profiles' onclick='return jslink(this);'>" & strTitle & "</a>"
 
             ' rekrusive Suche!!
             If CreateHTMLListChilds(ListHtml, objChild, OrderBy, CopyCovers, ListSortBy, iPhone, iPhoneBoxsets, strTitle) Then
@@ -1211,7 +1220,7 @@ Public Class frmHTMLExport
                 strBoxSetChildsHTML = strBoxSetChildsHTML & "<li><a href='#" & Replace(Replace(objChild.ProfileID, " ", ""), "Key_", "") & "'>" & strTitle & "</a></li>" & vbNewLine
             Else
                 'iPhone
-                strBoxSetChildsHTML = strBoxSetChildsHTML & "<li><a href='./Profiles/" & Replace(Replace(objChild.ProfileID, " ", ""), "Key_", "") & ".html'>" & strTitle & "</a></li>" & vbNewLine
+                strBoxSetChildsHTML = strBoxSetChildsHTML & "<li><a href='./Profiles/" & Replace(Replace(objChild.ProfileID, " ", ""), "Key_", "") & strChildExt & "'>" & strTitle & "</a></li>" & vbNewLine
             End If
 
             If chkOmitCollectionNumber.Checked = False Then
