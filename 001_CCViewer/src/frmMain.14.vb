@@ -260,6 +260,7 @@ Partial Public Class frmMain
 			AddHandler mDB.EVT_INFO, AddressOf frmTmpProgress.AddInfo
 			AddHandler mDB.EVT_SUBINFO, AddressOf frmTmpProgress.AddSubInfo
 			AddHandler mDB.EVT_SET_PROGRESS, AddressOf frmTmpProgress.ProgressPercentage
+			Try
 
             frmTmpProgress.Text = GetString("Importing IMDb Data...")
             frmTmpProgress.Show(Me)
@@ -267,11 +268,13 @@ Partial Public Class frmMain
             ' the blocking call.
             frmTmpProgress.Refresh()
             mDB.ImportIMDbData(dlgOpenFile.FileName)
+			Finally
 
 			RemoveHandler mDB.EVT_MAX_VALUE_SET, AddressOf frmTmpProgress.ProgressSetMaxValue
 			RemoveHandler mDB.EVT_SET_PROGRESS, AddressOf frmTmpProgress.ProgressPercentage
 			RemoveHandler mDB.EVT_INFO, AddressOf frmTmpProgress.AddInfo
 			RemoveHandler mDB.EVT_SUBINFO, AddressOf frmTmpProgress.AddSubInfo
+			End Try
 
 		End If
 
