@@ -101,6 +101,7 @@ Partial Public Class frmMain
             UpdateCollectionCount()
             tabColList.SelectedTab = tabColList.TabPages.Item("Filtered")
         End If
+        objfrmFilter.Dispose()
     End Sub
 
     ''' <summary>
@@ -332,6 +333,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub cmnuLockEvents_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmnuLockEvents.Click
+        If mLastSelectedProfileOrEpisode Is Nothing Then Exit Sub
         cmnuLockEvents.Checked = Not cmnuLockEvents.Checked
         Dim objInfo As Object = mLastSelectedProfileOrEpisode
         Dim objLocks As clsCCVLocks
@@ -368,7 +370,7 @@ Partial Public Class frmMain
         Else
             Dim strCommonNameExists As String
             strCommonNameExists = mDB.GetCommonName(strCommonName, CCVCredit.BirthYear)
-            If strCommonName.ToLower = strExistingCommonName.ToLower Then
+            If strCommonNameExists.ToLower <> strCommonName.ToLower Then
                 'Common name already exists
                 MsgBox(GetString("{0} is already linked to {1}", strCommonName, strCommonNameExists), MsgBoxStyle.Information, GetString("Inverse Cross-Link available"))
             Else
