@@ -139,6 +139,7 @@ Partial Public Class frmMain
 
   Private Sub cmnuLocksEpisode_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmnuLocksEpisode.DropDownOpening
     ' Expects a focused episode whose Tag is a clsCCVEpisode.
+    If Me.listEpisodes.FocusedItem Is Nothing Then Exit Sub
     Dim Episode As CCViewerDb.clsCCVEpisode = Me.listEpisodes.FocusedItem.Tag
     For Each Item As ToolStripMenuItem In Me.cmnuLocksEpisode.DropDownItems
       Dim Tag As String = Item.Tag
@@ -152,6 +153,7 @@ Partial Public Class frmMain
     Dim TabPage As TabPage = Me.tabColList.SelectedTab
     ' The first control of each collection tab is its ListView, with profiles in the item Tags.
     Dim ListControl As ListView = TabPage.Controls(0)
+    If ListControl.FocusedItem Is Nothing Then Exit Sub
     Dim Profile As CCViewerDb.clsCCVProfile = ListControl.FocusedItem.Tag
     For Each Item As ToolStripMenuItem In Me.cmnuLocksProfile.DropDownItems
       Dim Tag As String = Item.Tag
@@ -339,6 +341,7 @@ Partial Public Class frmMain
   End Sub
 
   Private Sub cmnuLockCrew_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmnuLockCrew.Click
+    If Me.mLastSelectedProfileOrEpisode Is Nothing Then Exit Sub
     cmnuLockCrew.Checked = Not cmnuLockCrew.Checked
 
     Dim Profileorepisode As Object = Me.mLastSelectedProfileOrEpisode
@@ -355,6 +358,7 @@ Partial Public Class frmMain
   End Sub
 
   Private Sub cmnuLockCast_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmnuLockCast.Click
+    If Me.mLastSelectedProfileOrEpisode Is Nothing Then Exit Sub
     cmnuLockCast.Checked = Not cmnuLockCast.Checked
 
     Dim Profileorepisode As Object = Me.mLastSelectedProfileOrEpisode
@@ -401,6 +405,7 @@ Partial Public Class frmMain
     Dim TabPage As TabPage = Me.tabColList.SelectedTab
     Dim ColListControl As ListView = TabPage.Controls(0)
 
+    If ColListControl.Items.Count = 0 Then Exit Sub
     Dim RND As New Random()
     ' Next(Count) yields an index from 0 to Count - 1.
     Dim RandomNumber As Integer = RND.Next(ColListControl.Items.Count)
@@ -412,7 +417,7 @@ Partial Public Class frmMain
     If TabPage.Name <> "TV_Shows" And TabPage.Name <> "FilteredTV" Then Me.ProfileClicked(ColListControl, EventArgs.Empty)
 
     ' For TV shows a random episode is also selected from listEpisodes.
-    If TabPage.Name = "TV_Shows" Then
+    If TabPage.Name = "TV_Shows" AndAlso Me.listEpisodes.Items.Count > 0 Then
       RandomNumber = RND.Next(Me.listEpisodes.Items.Count)
       SelectItem = Me.listEpisodes.Items(RandomNumber)
       SelectItem.EnsureVisible()
@@ -524,6 +529,7 @@ Partial Public Class frmMain
   Private Sub mnuManageHeadshots_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuManageHeadshots.Click
     Dim frmManageHeadshots As New frmManageHeadshots
     frmManageHeadshots.ShowDialog(Me)
+    frmManageHeadshots.Dispose()
   End Sub
 
   Private Sub mnuExportProfiler2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExportProfiler2.Click
