@@ -247,15 +247,17 @@ Partial Public Class frmMain
             frmProg.Show(Me)
             frmProg.Refresh()
 
-            mDB.ImportMyMoviesXML(openMyMovies.FileName)
-            ReloadDatabase()
+            Try
+                mDB.ImportMyMoviesXML(openMyMovies.FileName)
+                ReloadDatabase()
 
-            mDB.RaiseEventInfo(GetString("Finished"))
-
-            RemoveHandler mDB.EVT_MAX_VALUE_SET, AddressOf frmProg.ProgressSetMaxValue
-            RemoveHandler mDB.EVT_ITEM_PROCESSED, AddressOf frmProg.ProgressIncrease
-            RemoveHandler mDB.EVT_INFO, AddressOf frmProg.AddInfo
-            RemoveHandler mDB.EVT_SUBINFO, AddressOf frmProg.AddSubInfo
+                mDB.RaiseEventInfo(GetString("Finished"))
+            Finally
+                RemoveHandler mDB.EVT_MAX_VALUE_SET, AddressOf frmProg.ProgressSetMaxValue
+                RemoveHandler mDB.EVT_ITEM_PROCESSED, AddressOf frmProg.ProgressIncrease
+                RemoveHandler mDB.EVT_INFO, AddressOf frmProg.AddInfo
+                RemoveHandler mDB.EVT_SUBINFO, AddressOf frmProg.AddSubInfo
+            End Try
 
             ' The path is remembered only after the import has run, so a cancelled dialog keeps
             ' the previous file.
