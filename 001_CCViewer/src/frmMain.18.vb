@@ -7,11 +7,10 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
     Private Sub GalleryPic_Click(sender As Object, e As EventArgs)
-        Dim objImage As Image
-
         ' Reloads the full file so the size passed on is the original's, not the thumbnail's.
-        objImage = Drawing.Image.FromFile(sender.Tag)
-        ShowPicAsForm(sender.Tag, objImage.Size)
+        Using objImage As Image = Drawing.Image.FromFile(sender.Tag)
+            ShowPicAsForm(sender.Tag, objImage.Size)
+        End Using
 
     End Sub
 
@@ -215,6 +214,7 @@ Partial Public Class frmMain
             AddHandler mDB.EVT_SUBINFO, AddressOf frmProgress.AddSubInfo
             AddHandler mDB.EVT_INFO, AddressOf frmProgress.AddInfo
 
+            Try
             frmProgress.Text = Globals.GetString("Backup Viewer database...")
             frmProgress.Show(Me)
             ' BackupDatabase runs on the UI thread, so the progress form is painted first.
@@ -223,10 +223,12 @@ Partial Public Class frmMain
 
             Globals.mDB.BackupDatabase(frmSave.FileName)
 
+            Finally
             ' Detaching the handlers keeps later database events from reaching this progress form.
             RemoveHandler mDB.EVT_SET_PROGRESS, AddressOf frmProgress.ProgressPercentage
             RemoveHandler mDB.EVT_SUBINFO, AddressOf frmProgress.AddSubInfo
             RemoveHandler mDB.EVT_INFO, AddressOf frmProgress.AddInfo
+            End Try
 
         End If
 
@@ -295,6 +297,7 @@ Partial Public Class frmMain
             ' after it apply to that episode until the next id. Unknown keys, lines that don't
             ' match and lines before any known id are ignored.
             With New StreamReader(frmOpen.FileName)
+                Try
 
                 ep = Nothing
 
@@ -352,7 +355,9 @@ Partial Public Class frmMain
 
                 End While
 
+                Finally
                 .Close()
+                End Try
 
             End With
 
