@@ -104,7 +104,7 @@ Partial Public Class frmMain
                 oEpisode.EpisodeNumber = 1
             Else
                 oEpisode.Season = listEpisodes.Groups(listEpisodes.Groups.Count - 1).Name
-                oEpisode.EpisodeNumber = listEpisodes.Groups(listEpisodes.Groups.Count - 1).Items(listEpisodes.Groups(listEpisodes.Groups.Count - 1).Items.Count - 1).Tag.EpisodeNumber
+                oEpisode.EpisodeNumber = listEpisodes.Groups(listEpisodes.Groups.Count - 1).Items(listEpisodes.Groups(listEpisodes.Groups.Count - 1).Items.Count - 1).Tag.EpisodeNumber + 1
             End If
         End If
 
@@ -205,7 +205,13 @@ Partial Public Class frmMain
         Return oUri.Scheme = Uri.UriSchemeHttp OrElse oUri.Scheme = Uri.UriSchemeHttps
     End Function
 
+    Private ReadOnly mLinkToolTip As New ToolTip()
+
     Private Sub ShowLinks(ByRef Infos As clsCCVInfos)
+        mLinkToolTip.RemoveAll()
+        Do While panelLinks.Controls.Count > 0
+            panelLinks.Controls(0).Dispose()
+        Loop
         panelLinks.Controls.Clear()
 
         Dim oInfo As clsCCVInfo
@@ -227,8 +233,7 @@ Partial Public Class frmMain
                 End If
                 oLink.Links(0).LinkData = sUrl
                 AddHandler oLink.LinkClicked, AddressOf LinkLabel_Clicked
-                Dim toolTip1 As New ToolTip()
-                toolTip1.SetToolTip(oLink, sUrl)
+                mLinkToolTip.SetToolTip(oLink, sUrl)
                 oLink.ContextMenuStrip = contextLinkLabel
             End If
         Next
