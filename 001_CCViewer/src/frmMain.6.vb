@@ -7,8 +7,11 @@ Imports CCViewerDb
 Partial Public Class frmMain
     Inherits Form
 
+    Private mGeneralInfoToolTip As New ToolTip
+
 #Region "Global Routines (Big Ones In Main File)"
     Private Sub ShowGeneralInfo(ByRef CCVProfile As clsCCVProfile)
+        mGeneralInfoToolTip.RemoveAll()
         panelGeneralInfo.Controls.Clear()
         panelGeneralInfo.RowStyles.Clear()
         frameGeneralInfo.Height = 20
@@ -60,7 +63,7 @@ Partial Public Class frmMain
                 pic.Image = mDicImagesFromDisc(FileName)
                 pic.Parent = mProductionYear
                 pic.Left = mLeft
-                Dim tTip As New ToolTip
+                Dim tTip As ToolTip = mGeneralInfoToolTip
                 tTip.SetToolTip(pic, GetString(CountryOfOrigin))
                 mLeft = mLeft + 20
             End If
@@ -116,7 +119,7 @@ Partial Public Class frmMain
                 pic.SizeMode = PictureBoxSizeMode.Zoom
                 pic.Image = mDicImagesFromDisc(mCountryFileName)
                 pic.Parent = mLocalityControls
-                Dim tTip As New ToolTip
+                Dim tTip As ToolTip = mGeneralInfoToolTip
                 tTip.SetToolTip(pic, GetString(CCVProfile.Locality))
                 pic.Left = 3
             End If
@@ -260,7 +263,7 @@ Partial Public Class frmMain
             ' The row is the tallest image plus 10 px.
             mMaxHeight = picRating.Height + 10
             picRating.Parent = panelDetails
-            Dim tTip As New ToolTip
+            Dim tTip As ToolTip = mGeneralInfoToolTip
             Dim Tooltip As String = GetString(CCVProfile.Rating.RatingDescription)
             If Tooltip <> "" Then Tooltip = Tooltip & vbCrLf
             Tooltip = Tooltip & GetString(CCVProfile.Rating.RatingDetails)
