@@ -221,6 +221,13 @@ Partial Public Class frmMain
         If tabSkins.Parent Is Nothing Then Return
         If Not mUpdateSkins Then Return
         ' Cleared before the Nothing check, so passing Nothing leaves the panel empty.
+        For lIndex As Integer = layoutSkins.Controls.Count - 1 To 0 Step -1
+            Dim lOldBrowser As WebBrowser = TryCast(layoutSkins.Controls(lIndex), WebBrowser)
+            If lOldBrowser IsNot Nothing Then
+                RemoveHandler lOldBrowser.Navigating, AddressOf webSkin_Navigating
+                lOldBrowser.Dispose()
+            End If
+        Next
         layoutSkins.Controls.Clear()
         If CCVProfileEpisode Is Nothing Then Return
         ' Layout by count: 1 is 1x1 and 2 is stacked in 2 rows. Three or more use a two-column
