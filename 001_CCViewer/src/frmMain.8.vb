@@ -113,7 +113,7 @@ Partial Public Class frmMain
 
                 iRunner = lItem.Index + 1
                 Dim lContinue As Boolean = True
-                If Not iRunner <= sender.Items.Count Then lContinue = False
+                If Not iRunner < sender.Items.Count Then lContinue = False
 
                 While lContinue AndAlso sender.Items(iRunner).IndentCount > lItem.IndentCount
                     sender.Items.RemoveAt(iRunner)
