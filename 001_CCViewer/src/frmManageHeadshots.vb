@@ -162,6 +162,7 @@ Public Class frmManageHeadshots
                 Else
                     System.IO.File.Delete(IO.Path.Combine(mImportFolder, listFiles.SelectedItem & ".jpg"))
                     listFiles.Items.Remove(listFiles.SelectedItem)
+                    btReplaceImage.Enabled = False
                     lblImageCount.Text = GetString("{0} Image(s)", listFiles.Items.Count)
                 End If
             End If
@@ -432,6 +433,7 @@ Public Class frmManageHeadshots
 
     Private Sub btCopyImage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btCopyImage.Click
 
+        If (picHeadshotLeft.ImageLocation = "") Then Exit Sub
         Dim objMatch As System.Text.RegularExpressions.Match = mRegExpFileName.Match(IO.Path.GetFileNameWithoutExtension(picHeadshotLeft.ImageLocation))
         ' An empty right box means no primary existed for this person when selected, so the file
         ' becomes the primary. Otherwise it is added at the first free "_n", starting at 1.
