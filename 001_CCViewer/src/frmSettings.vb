@@ -216,7 +216,7 @@ Public Class frmSettings
         Dim objBrowse As New System.Windows.Forms.FolderBrowserDialog
         Dim mPath As String
 
-        objBrowse.SelectedPath = mDB.GalleryPath
+        objBrowse.SelectedPath = textGalleryPath.Text
         objBrowse.Description = GetString("Select new gallery path:")
         If objBrowse.ShowDialog = Windows.Forms.DialogResult.OK Then
             mPath = objBrowse.SelectedPath
