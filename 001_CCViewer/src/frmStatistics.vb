@@ -85,6 +85,7 @@ Public Class frmStatistics
         Next col
 
         Me.ShowChartItem(ChartItem)
+        Me.UpdateChart(ChartItem)
         Cursor = Cursors.Default
     End Sub
 
@@ -173,7 +174,7 @@ Public Class frmStatistics
 
     ''' <summary>
     ''' Each assignment below can raise a change handler that writes the value back and calls
-    ''' UpdateChart, so the chart redraw after InitChartItem depends on these events.
+    ''' UpdateChart.
     ''' </summary>
     Public Sub ShowChartItem(ByRef ChartItem As clsChartItem)
         If mChartItem Is Nothing Then Exit Sub
@@ -240,8 +241,8 @@ Public Class frmStatistics
         saveDialog.DefaultExt = ".png"
         saveDialog.OverwritePrompt = True
         If saveDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
-            ' Only these three lowercase extensions produce a file.
-            Select Case GetExtension(saveDialog.FileName)
+            ' Only these three extensions, in any letter case, produce a file.
+            Select Case GetExtension(saveDialog.FileName).ToLower
                 Case ".png"
                     chart.SaveImage(saveDialog.FileName, System.Drawing.Imaging.ImageFormat.Png)
                 Case ".jpg"
@@ -355,7 +356,7 @@ Public Class frmStatistics
     End Sub
 
     Private Sub btRemoveSeries_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btRemoveSeries.Click
-        If mChartItem Is Nothing Then Exit Sub
+        If mChartItem Is Nothing OrElse mChartItem.Series.Count <= 1 Then Exit Sub
         Dim oldSeriesNumber As Integer = Me.numSeries.Value
         mChartItem.Series.RemoveAt(Me.numSeries.Value - 1)
         Me.ShowChartItem(mChartItem)
