@@ -205,6 +205,8 @@ Public Class clsCCVTools
         Catch ex As Exception
             MessageBox.Show(GetString("Error downloading from {0}", Address) & vbCrLf + ex.Message)
             Return False
+        Finally
+            objClient.Dispose()
         End Try
         Return True
     End Function
@@ -220,6 +222,8 @@ Public Class clsCCVTools
         Catch ex As Exception
             MessageBox.Show(GetString("Error downloading from {0}", Address) & vbCrLf + ex.Message)
             Return ""
+        Finally
+            objClient.Dispose()
         End Try
         Return sContent
     End Function
@@ -794,7 +798,7 @@ Public Class clsCCVTools
                     li = dlg.AddItem(val(2), val(0))
                     If Integer.Parse(val(3)) <= lastupdate Then li.Checked = False
                 ElseIf val(1) = "Program" And VersionString <> "" Then
-                    If VersionString < val(2).Replace("Version ", "") Then
+                    If IsNewerVersion(VersionString, val(2).Replace("Version ", "")) Then
                         doupdate = MsgBox(GetString("There is a new program version available ({0}).", val(2).Replace("Version ", "")) & vbCrLf & GetString("Download now?"), MsgBoxStyle.YesNo, GetString("Progam Update available"))
                         If doupdate = MsgBoxResult.Yes Then
                             filepath = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\CCViewer3\"
@@ -910,5 +914,12 @@ Public Class clsCCVTools
     Public Sub New()
         System.IO.Directory.CreateDirectory(Globals.TempFolder)
     End Sub
+
+    Private Function IsNewerVersion(Current As String, Offered As String) As Boolean
+        Dim vCur As Version = Nothing
+        Dim vNew As Version = Nothing
+        If Version.TryParse(Current, vCur) AndAlso Version.TryParse(Offered, vNew) Then Return vCur < vNew
+        Return Current < Offered
+    End Function
 
 End Class
