@@ -219,7 +219,7 @@ Public Class ctlEditCredits
 			' A group runs from a [DivGroup] row to the next divider of any kind. The group name
 			' is in that divider's name cell, and member roles equal to it are blanked. The reset
 			' comes first so the [DivGroup] row starts a fresh group.
-			If row.Cells(1).Value.ToString.StartsWith("[Div") Then 'Is a version of a divider
+			If Convert.ToString(row.Cells(1).Value).StartsWith("[Div") Then 'Is a version of a divider
 				GroupRole = "" 'Reset GroupRole
 			End If
 			If row.Cells(1).Value = "[DivGroup]" Then 'The first value of the group
