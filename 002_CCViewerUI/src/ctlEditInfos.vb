@@ -18,9 +18,9 @@ Public Class ctlEditInfos
             Return mAdditionalInfos
         End Get
         Set(ByVal Value As clsCCVInfos)
-            mAdditionalInfos = Value
             ' Assigning Nothing keeps the rows already shown.
-            If mAdditionalInfos Is Nothing Then Return
+            If Value Is Nothing Then Return
+            mAdditionalInfos = Value
             listInfoNames.Items.Clear()
             Dim CCVInfo As clsCCVInfo
             Dim new_item As ListViewItem
@@ -135,6 +135,7 @@ Public Class ctlEditInfos
         ' Hiding on focus loss does not save anything; typed text is kept only by Enter or by
         ' picking an entry.
         cbox.Hide()
+        mCurrentCellType = ""
     End Sub
 
     ''' <summary>
