@@ -363,6 +363,14 @@ Public Class EditJobTests
         Assert.Equal("Ann Actor", oNew.Cast(0).FullName)
         Assert.Equal("Dan Director", oNew.Crew(0).FullName)
         Assert.Contains("Drama", oNew.Genres)
+
+        ' With no episode focused the new one follows the last episode of the last season.
+        ShowSeries()
+        Find(Of ListView)("listEpisodes").FocusedItem.Focused = False
+        AnswerDialogs(Press("btOK"))
+        Click("cmnuAddEpisode_Click")
+        Reopened()
+        Assert.Equal({1, 2, 3}, mDB.GetTVShows.ItemByID(mSeriesID).Episodes.Select(Function(ep) ep.EpisodeNumber).OrderBy(Function(n) n).ToArray)
     End Sub
 
     <Fact>
@@ -445,6 +453,18 @@ Public Class EditJobTests
 
         Reopened()
         Assert.Equal("Susan Weaver", mDB.GetCommonName("Sigourney Weaver", 0))
+
+        ' A name that is itself linked to another is refused as a common name.
+        Dim oProfile As clsCCVProfile = ShowProfile(mProfileID)
+        oProfile.Cast.AddCredit(New clsCCVCredit("S. Weaver", "Ripley"))
+        mDB.SaveToDB(oProfile)
+        ShowProfile(mProfileID)
+        oList.FocusedItem = oList.Items(1)
+        Dim lstMessages As New List(Of String)
+        AnswerDialogs(TypeIn("Sigourney Weaver"), ButtonAnswer("OK", lstMessages))
+        Click("cmnuEditCommonNameCast_Click")
+        Assert.Equal({"Sigourney Weaver is already linked to Susan Weaver"}, lstMessages.ToArray)
+        Assert.Equal("S. Weaver", Reopened().GetCommonName("S. Weaver", 0))
     End Sub
 
     <Fact>

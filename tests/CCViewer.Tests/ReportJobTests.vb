@@ -63,6 +63,10 @@ Public Class ReportJobTests
             Assert.Equal("N", oSeries.YValueMembers)
             Dim lstPoints As List(Of String) = CType(chart.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) r(oSeries.XValueMember).ToString & "=" & r(oSeries.YValueMembers).ToString).ToList
             Assert.Equal({"Owned=2", "WishList=1"}, lstPoints.ToArray)
+
+            ' The only series stays.
+            CallPrivate(frm, "btRemoveSeries_Click", Nothing, EventArgs.Empty)
+            Assert.Equal("N", chart.Series(0).YValueMembers)
         End Using
     End Sub
 
@@ -126,6 +130,7 @@ Public Class ReportJobTests
         ' Crosslinks list people, not the cast dividers ([DivGroup] "Main Cast").
         Assert.Contains("'john_q._public':[""0002""]", File.ReadAllText(Path.Combine(strExport, "crosslink", "people-jo.js")))
         Assert.DoesNotContain("main_cast", File.ReadAllText(Path.Combine(strExport, "crosslink", "people-ma.js")))
+        Assert.Contains("'max_maker':[", File.ReadAllText(Path.Combine(strExport, "crosslink", "people-ma.js")))
     End Sub
 
     <Fact>
