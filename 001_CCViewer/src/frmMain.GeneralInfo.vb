@@ -63,8 +63,7 @@ Partial Public Class frmMain
                 pic.Image = mDicImagesFromDisc(FileName)
                 pic.Parent = mProductionYear
                 pic.Left = mLeft
-                Dim tTip As ToolTip = mGeneralInfoToolTip
-                tTip.SetToolTip(pic, GetString(CountryOfOrigin))
+                mGeneralInfoToolTip.SetToolTip(pic, GetString(CountryOfOrigin))
                 mLeft = mLeft + 20
             End If
         Next
@@ -119,8 +118,7 @@ Partial Public Class frmMain
                 pic.SizeMode = PictureBoxSizeMode.Zoom
                 pic.Image = mDicImagesFromDisc(mCountryFileName)
                 pic.Parent = mLocalityControls
-                Dim tTip As ToolTip = mGeneralInfoToolTip
-                tTip.SetToolTip(pic, GetString(CCVProfile.Locality))
+                mGeneralInfoToolTip.SetToolTip(pic, GetString(CCVProfile.Locality))
                 pic.Left = 3
             End If
         Else
@@ -263,11 +261,10 @@ Partial Public Class frmMain
             ' The row is the tallest image plus 10 px.
             mMaxHeight = picRating.Height + 10
             picRating.Parent = panelDetails
-            Dim tTip As ToolTip = mGeneralInfoToolTip
             Dim Tooltip As String = GetString(CCVProfile.Rating.RatingDescription)
             If Tooltip <> "" Then Tooltip = Tooltip & vbCrLf
             Tooltip = Tooltip & GetString(CCVProfile.Rating.RatingDetails)
-            tTip.SetToolTip(picRating, Tooltip)
+            mGeneralInfoToolTip.SetToolTip(picRating, Tooltip)
             picRating.Left = 2
         End If
         ' The details panel spans both columns so the rating image can sit at the left and the
