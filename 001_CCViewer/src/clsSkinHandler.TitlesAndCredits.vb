@@ -280,9 +280,9 @@ ErrorHandler:
         HeadshotWidth = GetAttribute(TagString, "HeadshotWidth", "30")
         HeadshotRight = CBool(GetAttribute(TagString, "HeadshotRight", "NO"))
         UseCommonName = CBool(GetAttribute(TagString, "UseCommonName", "NO"))
-        Dim None = CBool(GetAttribute(TagString, "AsCredited", "YES"))
+        Dim AsCredited = CBool(GetAttribute(TagString, "AsCredited", "YES"))
         ' AsCredited=NO has the same effect as UseCommonName=YES.
-        UseCommonName = UseCommonName Or Not None
+        UseCommonName = UseCommonName Or Not AsCredited
         ShowNoDividers = CBool(GetAttribute(TagString, "ShowNoDividers", "NO"))
 
         NameClass = GetAttribute(TagString, "NameClass", "")
@@ -503,8 +503,8 @@ ErrorHandler:
         SuffixString = GetAttribute(TagString, "Suffix", "")
 
         UseCommonName = CBool(GetAttribute(TagString, "UseCommonName", "NO"))
-        Dim None = CBool(GetAttribute(TagString, "AsCredited", "YES"))
-        UseCommonName = UseCommonName Or Not None
+        Dim AsCredited = CBool(GetAttribute(TagString, "AsCredited", "YES"))
+        UseCommonName = UseCommonName Or Not AsCredited
         ShowNoDividers = CBool(GetAttribute(TagString, "ShowNoDividers", "NO"))
 
         NameClass = GetAttribute(TagString, "NameClass", "")

@@ -323,7 +323,7 @@ Partial Public Class frmMain
         Dim DataSet As New DataSet
         ' The object returned here is handed back to SaveDataSet, so the same one must be kept for
         ' the save.
-        Dim temp2 As Object = mDB.OpenDataSet(DataSet, "SELECT * FROM Users ORDER BY UserID", "Users")
+        Dim dbTransaction As Object = mDB.OpenDataSet(DataSet, "SELECT * FROM Users ORDER BY UserID", "Users")
         ' The loaded table replaces the empty DataTable created above.
         Table = DataSet.Tables("Users")
         frmEditProfiles.Text = GetString("Edit Users")
@@ -332,7 +332,7 @@ Partial Public Class frmMain
         ' Show the form
         If frmEditProfiles.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Try
-                mDB.SaveDataSet(temp2, DataSet, "Users")
+                mDB.SaveDataSet(dbTransaction, DataSet, "Users")
                 mDB.RereadUsers()
             Catch ex As Exception
                 ' A failed save is reported here and not rethrown, so the menu handler returns
@@ -349,7 +349,7 @@ Partial Public Class frmMain
         'Variables for data shown in the datagridview
         Dim Table As New DataTable
         Dim DataSet As New DataSet
-        Dim temp2 As Object = mDB.OpenDataSet(DataSet, "SELECT * FROM Retailers ORDER BY Name", "Retailers")
+        Dim dbTransaction As Object = mDB.OpenDataSet(DataSet, "SELECT * FROM Retailers ORDER BY Name", "Retailers")
         Table = DataSet.Tables("Retailers")
         frmEditProfiles.Text = GetString("Edit Retailers")
         frmEditProfiles.Table = Table
@@ -357,7 +357,7 @@ Partial Public Class frmMain
         ' Show the form
         If frmEditProfiles.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Try
-                mDB.SaveDataSet(temp2, DataSet, "Retailers")
+                mDB.SaveDataSet(dbTransaction, DataSet, "Retailers")
                 mDB.RereadRetailers()
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
@@ -372,7 +372,7 @@ Partial Public Class frmMain
         'Variables for data shown in the datagridview
         Dim Table As New DataTable
         Dim DataSet As New DataSet
-        Dim temp2 As Object = mDB.OpenDataSet(DataSet, "SELECT * FROM Currencies ORDER BY CurrencyID", "Currencies")
+        Dim dbTransaction As Object = mDB.OpenDataSet(DataSet, "SELECT * FROM Currencies ORDER BY CurrencyID", "Currencies")
         Table = DataSet.Tables("Currencies")
         frmEditProfiles.Text = "Edit Currencies"
         frmEditProfiles.Table = Table
@@ -380,7 +380,7 @@ Partial Public Class frmMain
         ' Show the form
         If frmEditProfiles.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Try
-                mDB.SaveDataSet(temp2, DataSet, "Currencies")
+                mDB.SaveDataSet(dbTransaction, DataSet, "Currencies")
                 mDB.RereadCurrencies()
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
