@@ -9,8 +9,7 @@ Public Class clsCCVBoxset
     ''' <summary>Children of BoxSetID; the cached profiles are used, an ID not in Profiles gives a profile with IsInDatabase False.</summary>
     Friend Shared Function Load(ByVal BoxSetID As String) As clsCCVBoxset
         Dim oChilds As New clsCCVBoxset
-        Dim dt As DataTable = ModelQuery("SELECT ChildID FROM BoxSet WHERE BoxSetID = ?", BoxSetID)
-        For Each row As DataRow In dt.Rows
+        For Each row As DataRow In ModelQuery("SELECT ChildID FROM BoxSet WHERE BoxSetID = ?", BoxSetID).Rows
             Dim strID As String = ModelStr(row, "ChildID")
             Dim oChild As clsCCVProfile = CurrentDB.GetProfiles.ItemByID(strID)
             If oChild Is Nothing Then oChild = New clsCCVProfile(strID)

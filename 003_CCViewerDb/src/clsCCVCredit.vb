@@ -93,8 +93,7 @@ Public Class clsCCVCredit
         Dim lstNames As New List(Of String)
         If CurrentDB Is Nothing OrElse Not CurrentDB.IsDBOpen Then Return lstNames
         Dim strCommonName As String = CommonName
-        Dim dt As DataTable = CurrentDB.OpenRecordSet("SELECT DISTINCT AliasName FROM Alias WHERE CommonName = ? ORDER BY AliasName", strCommonName)
-        For Each row As DataRow In dt.Rows
+        For Each row As DataRow In CurrentDB.OpenRecordSet("SELECT DISTINCT AliasName FROM Alias WHERE CommonName = ? ORDER BY AliasName", strCommonName).Rows
             Dim strAlias As String = ModelStr(row, "AliasName")
             If strAlias <> "" And strAlias <> strCommonName And Not lstNames.Contains(strAlias) Then lstNames.Add(strAlias)
         Next

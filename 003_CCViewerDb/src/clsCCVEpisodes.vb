@@ -18,8 +18,7 @@ Public Class clsCCVEpisodes
     ''' <summary>Episodes assigned to ProfileID; the cached series episodes are used where present.</summary>
     Friend Shared Function LoadAssigned(ByVal ProfileID As String) As clsCCVEpisodes
         Dim oEpisodes As New clsCCVEpisodes
-        Dim dt As DataTable = ModelQuery("SELECT EpisodeID FROM Profile2Episodes WHERE ProfileID = ?", ProfileID)
-        For Each row As DataRow In dt.Rows
+        For Each row As DataRow In ModelQuery("SELECT EpisodeID FROM Profile2Episodes WHERE ProfileID = ?", ProfileID).Rows
             Dim strID As String = ModelStr(row, "EpisodeID")
             Dim oEpisode As clsCCVEpisode = CurrentDB.GetTVShows.GetEpisodeByID(strID)
             If oEpisode Is Nothing Then oEpisode = New clsCCVEpisode(strID)

@@ -123,7 +123,7 @@ Public Class EditJobTests
     End Function
 
     Private Function Count(ByVal SQL As String, ByVal ParamArray Values() As Object) As Integer
-        Return CInt(mDB.OpenRecordSet(SQL, Values).Rows.Count)
+        Return mDB.OpenRecordSet(SQL, Values).Rows.Count
     End Function
 #End Region
 
