@@ -172,7 +172,7 @@ Friend Class clsCCVArchive
     Friend Shared Function ParseDate(ByVal Text As String) As Date
         Dim dt As Date
         If Date.TryParse(Text, CultureInfo.InvariantCulture, DateTimeStyles.None, dt) Then Return dt
-        Return New Date(1899, 12, 30)
+        Return ModelNoDate
     End Function
 
     Friend Shared Function ParseBool(ByVal Text As String) As Boolean

@@ -335,12 +335,12 @@ Partial Public Class clsCCVProfile
     ''' yyyy-MM-dd; the empty date (12/30/1899 or earlier) gives "".
     ''' </summary>
     Friend Shared Function XmlDate(ByVal Value As Date) As String
-        If Value <= New Date(1899, 12, 30) Then Return ""
+        If Value <= ModelNoDate Then Return ""
         Return Value.ToString("yyyy-MM-dd", CultureInfo.InvariantCulture)
     End Function
 
     Friend Shared Function XmlDateTime(ByVal Value As Date) As String
-        If Value <= New Date(1899, 12, 30) Then Return ""
+        If Value <= ModelNoDate Then Return ""
         Return Value.ToString("yyyy-MM-ddTHH:mm:ss", CultureInfo.InvariantCulture)
     End Function
 
