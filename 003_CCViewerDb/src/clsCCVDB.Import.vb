@@ -239,7 +239,7 @@ Partial Public Class clsCCVDB
                     ImportDVD(oNode)
                     ProgressItem(clsCCVArchive.NodeText(oNode, "Title"))
                 Next
-                WriteDbInfo("Profiler3", CStr(True))
+                WriteDbInfo("Profiler3", "True")
                 CommitTransaction()
                 ImportImages(If(strFolder = "", Path.GetDirectoryName(Path.GetFullPath(strFile)), Path.GetDirectoryName(strFile)), "Images", CoverPath)
             End Sub)
@@ -706,9 +706,9 @@ Partial Public Class clsCCVDB
         ' "Title (1999/I) (V) {Episode}" -> "title (1999)"; "Matrix, The (1999)" also as "the matrix (1999)"
         Dim oMatch As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(Title, "^""?(.+?)""? \((\d{4})(/[IVX]+)?\)")
         If Not oMatch.Success Then Return 0
-        Dim strName2 As String = oMatch.Groups(1).Value
-        Dim lstKeys As New List(Of String) From {LCase(strName2 & " (" & oMatch.Groups(2).Value & ")")}
-        Dim oArticle As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(strName2, "^(.+), (The|A|An)$")
+        Dim strBareTitle As String = oMatch.Groups(1).Value
+        Dim lstKeys As New List(Of String) From {LCase(strBareTitle & " (" & oMatch.Groups(2).Value & ")")}
+        Dim oArticle As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(strBareTitle, "^(.+), (The|A|An)$")
         If oArticle.Success Then lstKeys.Add(LCase(oArticle.Groups(2).Value & " " & oArticle.Groups(1).Value & " (" & oMatch.Groups(2).Value & ")"))
         For Each strKey As String In lstKeys
             If Not Profiles.ContainsKey(strKey) Then Continue For

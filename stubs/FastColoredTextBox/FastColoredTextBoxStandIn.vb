@@ -124,8 +124,8 @@ Namespace FastColoredTextBoxNS
                 intEndOld -= 1
             End While
             mLastText = strText
-            If intStart > 0 Then intStart = strText.LastIndexOf(ChrW(10), intStart - 1) + 1
-            Dim intLineEnd As Integer = If(intEndNew < strText.Length, strText.IndexOf(ChrW(10), intEndNew), -1)
+            If intStart > 0 Then intStart = strText.LastIndexOf(ControlChars.Lf, intStart - 1) + 1
+            Dim intLineEnd As Integer = If(intEndNew < strText.Length, strText.IndexOf(ControlChars.Lf, intEndNew), -1)
             If intLineEnd < 0 Then intLineEnd = strText.Length
             ' The changed lines start unstyled (typed text would otherwise take on the colour of the
             ' word before it); the handler then styles its matches again.

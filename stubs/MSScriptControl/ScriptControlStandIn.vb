@@ -65,9 +65,9 @@ Namespace MSScriptControl
 
         Public Sub AddCode(ByVal Code As String)
             mCode.Add(Code)
-            For Each strLine As String In Code.Split(ChrW(10))
-                Dim mStart As Match = rxProcStart.Match(strLine)
-                If mStart.Success Then mProcedures.Add(mStart.Groups(1).Value)
+            For Each strLine As String In Code.Split(ControlChars.Lf)
+                Dim oStart As Match = rxProcStart.Match(strLine)
+                If oStart.Success Then mProcedures.Add(oStart.Groups(1).Value)
             Next
             mModule = Nothing
         End Sub
@@ -86,13 +86,13 @@ Namespace MSScriptControl
         ''' <summary>Compiles the added code and Statements into the module Script and sets its object variables.</summary>
         Private Function Compile(ByVal Statements As String) As Type
             ' Each piece of the module with the script line it comes from ("Line n (text)"), or Nothing.
-            Dim lstHead As New List(Of KeyValuePair(Of String, String)) From {New KeyValuePair(Of String, String)("Public Module Script", Nothing)}
+            Dim lstModule As New List(Of KeyValuePair(Of String, String)) From {New KeyValuePair(Of String, String)("Public Module Script", Nothing)}
             Dim lstProcs As New List(Of KeyValuePair(Of String, String))
             Dim lstMain As New List(Of KeyValuePair(Of String, String))
             Dim lstNames As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
             Dim lstMarks As New List(Of String)
             For Each strCode As String In mCode.Concat({Statements})
-                Dim vLines() As String = strCode.Replace(vbCrLf, vbLf).Split(ChrW(10))
+                Dim vLines() As String = strCode.Replace(vbCrLf, vbLf).Split(ControlChars.Lf)
                 Dim Origin As Func(Of Integer, String) = Function(n) "Line " & (n + 1) & " (" & vLines(n).Trim() & ")"
                 Dim blnInProc As Boolean = False
                 Dim i As Integer = 0
@@ -105,8 +105,8 @@ Namespace MSScriptControl
                         strLine &= vbLf & vLines(i)
                     End While
                     i += 1
-                    Dim mStart As Match = rxProcStart.Match(strLine)
-                    If mStart.Success Then blnInProc = True : lstNames.Add(mStart.Groups(1).Value)
+                    Dim oStart As Match = rxProcStart.Match(strLine)
+                    If oStart.Success Then blnInProc = True : lstNames.Add(oStart.Groups(1).Value)
                     Dim lstTarget As List(Of KeyValuePair(Of String, String)) = If(blnInProc, lstProcs, lstMain)
                     If rxProcEnd.IsMatch(strLine) Then blnInProc = False
                     Dim strRewritten As String = RewriteLine(strLine)
@@ -115,16 +115,16 @@ Namespace MSScriptControl
                         strRewritten = "ScriptLine_ = " & lstMarks.Count & " : " & strRewritten
                         lstMarks.Add(Origin(intFirst))
                     End If
-                    For Each strPart As String In strRewritten.Split(ChrW(10))
+                    For Each strPart As String In strRewritten.Split(ControlChars.Lf)
                         lstTarget.Add(New KeyValuePair(Of String, String)(strPart, Origin(intFirst)))
                         intFirst += 1
                     Next
                 End While
             Next
 
-            lstHead.Add(New KeyValuePair(Of String, String)("Public ScriptLine_ As Integer", Nothing))
+            lstModule.Add(New KeyValuePair(Of String, String)("Public ScriptLine_ As Integer", Nothing))
             For Each strName As String In mObjects.Keys
-                lstHead.Add(New KeyValuePair(Of String, String)("Public [" & strName & "] As Object", Nothing))
+                lstModule.Add(New KeyValuePair(Of String, String)("Public [" & strName & "] As Object", Nothing))
             Next
             ' The public members of the objects added with AddMembers, unless the code defines the name.
             For Each strObject As String In mMemberObjects
@@ -133,28 +133,28 @@ Namespace MSScriptControl
                     If oMember.DeclaringType Is GetType(Object) OrElse lstNames.Contains(oMember.Name) Then
                     ElseIf TypeOf oMember Is MethodInfo AndAlso Not CType(oMember, MethodInfo).IsSpecialName Then
                         lstNames.Add(oMember.Name)
-                        lstHead.Add(New KeyValuePair(Of String, String)("Public Function [" & oMember.Name & "](ParamArray Args() As Object) As Object" & vbLf & "Return " & strCall & "Method, Args)" & vbLf & "End Function", Nothing))
+                        lstModule.Add(New KeyValuePair(Of String, String)("Public Function [" & oMember.Name & "](ParamArray Args() As Object) As Object" & vbLf & "Return " & strCall & "Method, Args)" & vbLf & "End Function", Nothing))
                     ElseIf TypeOf oMember Is PropertyInfo Then
                         lstNames.Add(oMember.Name)
-                        lstHead.Add(New KeyValuePair(Of String, String)("Public Property [" & oMember.Name & "] As Object" & vbLf & "Get" & vbLf & "Return " & strCall & "Get)" & vbLf & "End Get" & vbLf & "Set(v As Object)" & vbLf & strCall & "Let, v)" & vbLf & "End Set" & vbLf & "End Property", Nothing))
+                        lstModule.Add(New KeyValuePair(Of String, String)("Public Property [" & oMember.Name & "] As Object" & vbLf & "Get" & vbLf & "Return " & strCall & "Get)" & vbLf & "End Get" & vbLf & "Set(v As Object)" & vbLf & strCall & "Let, v)" & vbLf & "End Set" & vbLf & "End Property", Nothing))
                     End If
                 Next
             Next
-            lstHead.AddRange(lstProcs)
-            lstHead.Add(New KeyValuePair(Of String, String)("Public Sub " & MAIN_SUB & "()", Nothing))
-            lstHead.AddRange(lstMain)
-            lstHead.Add(New KeyValuePair(Of String, String)("End Sub" & vbLf & "End Module", Nothing))
+            lstModule.AddRange(lstProcs)
+            lstModule.Add(New KeyValuePair(Of String, String)("Public Sub " & MAIN_SUB & "()", Nothing))
+            lstModule.AddRange(lstMain)
+            lstModule.Add(New KeyValuePair(Of String, String)("End Sub" & vbLf & "End Module", Nothing))
             Dim lstOrigins As New List(Of String)
-            For Each oPiece As KeyValuePair(Of String, String) In lstHead
-                lstOrigins.AddRange(Enumerable.Repeat(oPiece.Value, oPiece.Key.Split(ChrW(10)).Length))
+            For Each oPiece As KeyValuePair(Of String, String) In lstModule
+                lstOrigins.AddRange(Enumerable.Repeat(oPiece.Value, oPiece.Key.Split(ControlChars.Lf).Length))
             Next
 
             Dim oReferences As IEnumerable(Of MetadataReference) = AppDomain.CurrentDomain.GetAssemblies() _
                 .Where(Function(a) Not a.IsDynamic AndAlso a.Location <> "") _
-                .Select(Function(a) CType(MetadataReference.CreateFromFile(a.Location), MetadataReference))
+                .Select(Function(a) MetadataReference.CreateFromFile(a.Location))
             Dim oOptions As New VisualBasicCompilationOptions(OutputKind.DynamicallyLinkedLibrary,
                 globalImports:=GlobalImport.Parse("System", "Microsoft.VisualBasic"), optionStrict:=OptionStrict.Off, optionExplicit:=False)
-            Dim oSource As Text.SourceText = Text.SourceText.From(String.Join(vbLf, lstHead.Select(Function(p) p.Key)), System.Text.Encoding.UTF8)
+            Dim oSource As Text.SourceText = Text.SourceText.From(String.Join(vbLf, lstModule.Select(Function(p) p.Key)), System.Text.Encoding.UTF8)
             Dim oCompilation As VisualBasicCompilation = VisualBasicCompilation.Create("Script" & Guid.NewGuid().ToString("N"),
                 {VisualBasicSyntaxTree.ParseText(oSource, path:="script.vb")}, oReferences, oOptions)
             Using stmPE As New IO.MemoryStream
@@ -208,17 +208,17 @@ Namespace MSScriptControl
 
         Private Shared Function RewriteStatement(ByVal Statement As String) As String
             ' A single-line If: its Then and Else parts.
-            Dim mIf As Match = rxIf.Match(Statement)
-            If mIf.Success Then
-                Dim vParts() As String = Regex.Split(mIf.Groups(2).Value, "(\sElse\s+)", RegexOptions.IgnoreCase)
+            Dim oIf As Match = rxIf.Match(Statement)
+            If oIf.Success Then
+                Dim vParts() As String = Regex.Split(oIf.Groups(2).Value, "(\sElse\s+)", RegexOptions.IgnoreCase)
                 For i As Integer = 0 To vParts.Length - 1 Step 2
                     vParts(i) = RewriteStatement(vParts(i))
                 Next
-                Return mIf.Groups(1).Value & String.Join("", vParts)
+                Return oIf.Groups(1).Value & String.Join("", vParts)
             End If
             Statement = rxWend.Replace(rxSet.Replace(Statement, "$1"), "$1End While")
-            Dim mCall As Match = rxCall.Match(Statement)
-            If mCall.Success Then Statement = mCall.Groups(1).Value & mCall.Groups(2).Value & "(" & mCall.Groups(3).Value & ")"
+            Dim oCall As Match = rxCall.Match(Statement)
+            If oCall.Success Then Statement = oCall.Groups(1).Value & oCall.Groups(2).Value & "(" & oCall.Groups(3).Value & ")"
             Return Statement
         End Function
 
