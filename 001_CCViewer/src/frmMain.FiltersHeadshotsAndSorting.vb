@@ -134,7 +134,7 @@ Partial Public Class frmMain
             ' next number is tried.
             strLocation = picHeadshot.ImageLocation.Replace(".jpg", "")
             If iHeadshotCounter > 0 Then
-                strLocation = strLocation.Replace("_" & CStr(iHeadshotCounter), "")
+                strLocation = picHeadshot.ImageLocation.Replace("_" & CStr(iHeadshotCounter) & ".jpg", "")
             End If
             iHeadshotCounter += 1
             If System.IO.File.Exists(strLocation & "_" & CStr(iHeadshotCounter) & ".jpg") Then
@@ -160,7 +160,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub cmnuMakePrimaryHeadshot_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmnuMakePrimaryHeadshot.Click
         Dim strMainHeadshot As String
-        strMainHeadshot = picHeadshot.ImageLocation.Replace("_" & CStr(iHeadshotCounter), "")
+        strMainHeadshot = picHeadshot.ImageLocation.Replace("_" & CStr(iHeadshotCounter) & ".jpg", ".jpg")
         Dim strMainHeadshotCounter As String
         strMainHeadshotCounter = picHeadshot.ImageLocation
         System.IO.File.Move(strMainHeadshot, strMainHeadshot & "_temp")

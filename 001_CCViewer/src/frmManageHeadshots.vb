@@ -410,7 +410,7 @@ Public Class frmManageHeadshots
         If (picHeadshotRight.ImageLocation <> "") Then
             Dim strPicName As String = picHeadshotRight.ImageLocation.Replace(".jpg", "")
             If (m_iAlternateIndex > 0) Then
-                strPicName = strPicName.Replace("_" & m_iAlternateIndex, "")
+                strPicName = picHeadshotRight.ImageLocation.Replace("_" & m_iAlternateIndex & ".jpg", "")
             End If
             m_iAlternateIndex += 1
             If (System.IO.File.Exists(strPicName & "_" & m_iAlternateIndex & ".jpg")) Then
@@ -456,7 +456,7 @@ Public Class frmManageHeadshots
 
     Private Sub cmnuMakePrimary_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmnuMakePrimary.Click
 
-        Dim strFilePathRight1 As String = picHeadshotRight.ImageLocation.Replace("_" & m_iAlternateIndex, "")
+        Dim strFilePathRight1 As String = picHeadshotRight.ImageLocation.Replace("_" & m_iAlternateIndex & ".jpg", ".jpg")
         Dim strFilePathRight2 As String = picHeadshotRight.ImageLocation
 
         ' File.Move cannot overwrite, so the two files are swapped through a temporary name. All

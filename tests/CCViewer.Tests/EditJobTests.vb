@@ -725,9 +725,9 @@ Public Class EditJobTests
         End Using
     End Function
 
-    ''' <summary>Points the headshot folder at "heads" in the test folder and writes Name.jpg there, 10 pixels high.</summary>
+    ''' <summary>Points the headshot folder at "heads_1" (a folder name like an alternate's suffix) in the test folder and writes Name.jpg there, 10 pixels high.</summary>
     Private Function HeadshotFile(ByVal Name As String) As String
-        mDB.HeadshotFolderPath = Path.Combine(mFolder, "heads")
+        mDB.HeadshotFolderPath = Path.Combine(mFolder, "heads_1")
         Directory.CreateDirectory(mDB.HeadshotFolderPath)
         Dim strBase As String = Path.Combine(mDB.HeadshotFolderPath, Name & ".jpg")
         Call New Bitmap(10, 10).Save(strBase, Imaging.ImageFormat.Jpeg)
