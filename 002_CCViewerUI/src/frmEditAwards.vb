@@ -429,6 +429,8 @@ Public Class frmEditAwards
         ' This deletes the award's rows in the database immediately, without waiting for Save.
         ' Doubling single quotes keeps the name a valid SQL string literal.
         mDB.ExecuteSQL("DELETE FROM Awards WHERE Award = '" + comboAwards.Text.Replace("'", "''") + "'")
+        ' Pending edits of the deleted award are dropped, as in btRemoveYear_Click.
+        mSaved = True
         ID = comboAwards.SelectedIndex
 
         comboAwards.Items.RemoveAt(ID)
@@ -488,6 +490,9 @@ Public Class frmEditAwards
         ' The year is added to the SQL without quotes, so it must be numeric, as btAddYear_Click
         ' requires.
         mDB.ExecuteSQL("DELETE FROM Awards WHERE Award = '" + comboAwards.Text.Replace("'", "''") + "' AND Year = " + comboYear.Text)
+        ' Pending edits of the deleted year are dropped, so the change of year below does not
+        ' offer to save them back.
+        mSaved = True
         ID = comboYear.SelectedIndex
         comboYear.Items.RemoveAt(ID)
 
@@ -589,6 +594,11 @@ Public Class frmEditAwards
     End Sub
 
     Private Sub treeAwards_NodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles treeAwards.NodeMouseClick
+        UpdateButtons(e.Node)
+    End Sub
+
+    Private Sub treeAwards_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles treeAwards.AfterSelect
+        ' A selection made with the keyboard or in code updates the buttons as a click does.
         UpdateButtons(e.Node)
     End Sub
     Private Sub DisableAllButtons()
@@ -796,11 +806,14 @@ Public Class frmEditAwards
         End If
 
         'drag song title under movie title
+        ' Save reads a song only as a movie's first and only child, so a movie that already
+        ' holds a song or persons rejects it.
         If (dragNode.Tag = "Song") Then
-            If (targetNode.Tag.ToString.StartsWith("Movie")) Then
+            If (targetNode.Tag.ToString.StartsWith("Movie") AndAlso targetNode.Nodes.Count = 0) Then
                 e.Effect = DragDropEffects.Move
                 Exit Sub
             End If
+            e.Effect = DragDropEffects.None
         Else
             e.Effect = DragDropEffects.None
             Exit Sub

@@ -131,6 +131,12 @@ Public Class DataJobTests
         CallMain("treeAwards_NodeMouseClick", Tree, New TreeNodeMouseClickEventArgs(Node, MouseButtons.Left, 1, 0, 0))
     End Sub
 
+    ''' <summary>Clicks Node of the awards editor's tree as the mouse does: it is selected, then NodeMouseClick.</summary>
+    Private Shared Sub ClickEditorNode(ByVal Editor As CCViewerUI.frmEditAwards, ByVal Node As TreeNode)
+        Node.TreeView.SelectedNode = Node
+        CallPrivate(Editor, "treeAwards_NodeMouseClick", Node.TreeView, New TreeNodeMouseClickEventArgs(Node, MouseButtons.Left, 1, 0, 0))
+    End Sub
+
     Private Function ShowProfile(ByVal ID As String) As clsCCVProfile
         Dim tabs As TabControl = Find(Of TabControl)("tabColList")
         tabs.SelectedTab = tabs.TabPages("All")
@@ -307,6 +313,62 @@ Public Class DataJobTests
         AnswerDialogs(Answer(DialogResult.Cancel))
         Click("btAddYear_Click", frm)
         Assert.Equal({"1980"}, Find(Of ComboBox)("comboYear", frm).Items.Cast(Of String).ToArray)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AwardsEditorRemovedYearIsNotSavedBack()
+        AddAward("Oscar", 1980, "Best Effects", "Alien", "H. R. Giger")
+        AddAward("Oscar", 1981, "Best Picture", "Ordinary People", "Ronald L. Schwary")
+        Dim frm As CCViewerUI.frmEditAwards = OpenAwardsEditor()
+        Dim tree As TreeView = Find(Of TreeView)("treeAwards", frm)
+        Find(Of ComboBox)("comboYear", frm).SelectedItem = "1981"
+        Dim oMovie As TreeNode = AllNodes(tree).First(Function(n) n.Text = "Ordinary People")
+        ClickEditorNode(frm, oMovie)
+        Find(Of NumericUpDown)("numMovieYear", frm).Value = 1980
+        ' Yes to the delete, and Yes to a save prompt should one come.
+        AnswerDialogs(Answer(DialogResult.Yes), Answer(DialogResult.Yes))
+        Click("btRemoveYear_Click", frm)
+        Assert.Equal(0, Count("SELECT * FROM Awards WHERE Award = ? AND [Year] = ?", "Oscar", 1981))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AwardsEditorKeyboardSelectionUpdatesTheButtons()
+        AddAward("Oscar", 1980, "Best Effects", "Alien", "H. R. Giger")
+        Dim frm As CCViewerUI.frmEditAwards = OpenAwardsEditor()
+        Dim tree As TreeView = Find(Of TreeView)("treeAwards", frm)
+        Dim oMovie As TreeNode = AllNodes(tree).First(Function(n) n.Text = "Alien")
+        ClickEditorNode(frm, oMovie)
+        ' The arrow keys move the selection up to the Won group.
+        tree.SelectedNode = oMovie.Parent
+        Assert.False(Find(Of NumericUpDown)("numMovieYear", frm).Enabled)
+        Assert.False(Find(Of Button)("btRemoveEntry", frm).Enabled)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AwardsEditorTakesADraggedSongOnlyOnAMovieWithoutChildren()
+        AddAward("Oscar", 1980, "Best Song", "Alien", "H. R. Giger")
+        Dim frm As CCViewerUI.frmEditAwards = OpenAwardsEditor()
+        Dim tree As TreeView = Find(Of TreeView)("treeAwards", frm)
+        Dim oWon As TreeNode = AllNodes(tree).First(Function(n) n.Text = "Alien").Parent
+        For Each strMovie As String In {"Prometheus", "Aliens"}
+            ClickEditorNode(frm, oWon)
+            AnswerDialogs(Enter(strMovie))
+            Click("btAddMovieTitle_Click", frm)
+        Next
+        AnswerDialogs(Enter("Theme"))
+        Click("btAddSongTitle_Click", frm)
+        Dim oSong As TreeNode = tree.SelectedNode
+        For Each oTarget As TreeNode In {oWon, AllNodes(tree).First(Function(n) n.Text = "Alien"), AllNodes(tree).First(Function(n) n.Text = "Prometheus")}
+            Dim ptTarget As Drawing.Point = tree.PointToScreen(New Drawing.Point(oTarget.Bounds.X + 2, oTarget.Bounds.Y + 2))
+            ' The effect left from the last node the song was dragged over.
+            Dim e As New DragEventArgs(New DataObject(oSong), 0, ptTarget.X, ptTarget.Y, DragDropEffects.Move, DragDropEffects.Move)
+            CallPrivate(frm, "treeAwards_DragOver", tree, e)
+            Assert.Equal(If(oTarget.Text = "Prometheus", DragDropEffects.Move, DragDropEffects.None), e.Effect)
+        Next
+        AnswerDialogs(Answer(DialogResult.No))
         frm.Close()
     End Sub
 
