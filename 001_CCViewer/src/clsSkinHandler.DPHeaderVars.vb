@@ -362,12 +362,10 @@ Partial Public Class clsSkinHandler
             Else
                 D1 = Profile.ReleaseDate
             End If
-            ' The .NET month (1 to 12) is passed straight to the JavaScript Date constructor,
-            ' whose month argument is zero-based. For 15 March 2010 the emitted text is new
-            ' Date(2010,3,15), and getMonth() in the page returns 3. Every date variable below
-            ' follows the same rule, so templates must treat the month the same way for all of
-            ' them.
-            tempStr &= vbTab & "var DP_ReleaseDate = new Date(" & D1.Year.ToString & "," & D1.Month.ToString & "," & D1.Day.ToString & ");" & vbCrLf
+            ' The JavaScript Date constructor takes a zero-based month, so the .NET month (1 to 12)
+            ' is passed less one: 15 March 2010 becomes new Date(2010,2,15). Every date variable
+            ' below follows the same rule.
+            tempStr &= vbTab & "var DP_ReleaseDate = new Date(" & D1.Year.ToString & "," & (D1.Month - 1).ToString & "," & D1.Day.ToString & ");" & vbCrLf
             If IsEpisode = False Then
                 If Profile.SRPInfo.Currency Is Nothing Then
                     ' The default price text takes the current decimal separator. With
@@ -545,8 +543,8 @@ Partial Public Class clsSkinHandler
             tempStr &= vbTab & "var DP_WishPriority_Translated = " & Chr(34) & ConvertJavaString(GetString(Priority)) & Chr(34) & ";" & vbCrLf
             If IsEpisode = True Then
                 ' This date stands for "no date". It uses the same 1899-12-30 value as the
-                ' LastWatched default, written with the .NET month number like the real dates.
-                tempStr &= vbTab & "var DP_PurchaseDate = new Date(1899,12,30);" & vbCrLf
+                ' LastWatched default, written with the zero-based month like the real dates.
+                tempStr &= vbTab & "var DP_PurchaseDate = new Date(1899,11,30);" & vbCrLf
                 tempStr &= vbTab & "var DP_PurchasePlace = " & Chr(34) & Chr(34) & ";" & vbCrLf
                 tempStr &= vbTab & "var DP_PurchasePrice = " & Chr(34) & Replace("$0.00", ".", DecSeperator) & Chr(34) & ";" & vbCrLf
                 tempStr &= vbTab & "var DP_ReceivedAsGift = false;" & vbCrLf
@@ -556,12 +554,12 @@ Partial Public Class clsSkinHandler
                 ' even if a purchase date is stored. The gift fields below are decided
                 ' independently.
                 If Profile.PurchaseInfo.Currency Is Nothing Then
-                    tempStr &= vbTab & "var DP_PurchaseDate = new Date(1899,12,30);" & vbCrLf
+                    tempStr &= vbTab & "var DP_PurchaseDate = new Date(1899,11,30);" & vbCrLf
                     tempStr &= vbTab & "var DP_PurchasePlace = " & Chr(34) & Chr(34) & ";" & vbCrLf
                     tempStr &= vbTab & "var DP_PurchasePrice = " & Chr(34) & Replace("$0.00", ".", DecSeperator) & Chr(34) & ";" & vbCrLf
                 Else
                     Dim PI As clsCCVPurchaseInfo = Profile.PurchaseInfo
-                    tempStr &= vbTab & "var DP_PurchaseDate = new Date(" & PI.PurchaseDate.Year.ToString & "," & PI.PurchaseDate.Month.ToString & "," & PI.PurchaseDate.Day.ToString & ");" & vbCrLf
+                    tempStr &= vbTab & "var DP_PurchaseDate = new Date(" & PI.PurchaseDate.Year.ToString & "," & (PI.PurchaseDate.Month - 1).ToString & "," & PI.PurchaseDate.Day.ToString & ");" & vbCrLf
                     tempStr &= vbTab & "var DP_PurchasePlace = " & Chr(34) & ConvertJavaString(PI.PurchasePlace.Name) & Chr(34) & ";" & vbCrLf
                     tempStr &= vbTab & "var DP_PurchasePrice = " & Chr(34) & ConvertJavaString(PI.Currency.Symbol) & PI.Price & Chr(34) & ";" & vbCrLf
                 End If
@@ -574,14 +572,14 @@ Partial Public Class clsSkinHandler
                 End If
             End If
             If IsEpisode = True Then
-                tempStr &= vbTab & "var DP_LastEdited = new Date(1899,12,30);" & vbCrLf
+                tempStr &= vbTab & "var DP_LastEdited = new Date(1899,11,30);" & vbCrLf
             Else
                 ' Unlike the other dates, LastEdited keeps the time of day down to the second.
-                tempStr &= vbTab & "var DP_LastEdited = new Date(" & Profile.LastEdited.Year.ToString & "," & Profile.LastEdited.Month.ToString & "," & Profile.LastEdited.Day.ToString & "," & Profile.LastEdited.Hour.ToString & "," & Profile.LastEdited.Minute.ToString & "," & Profile.LastEdited.Second.ToString & ");" & vbCrLf
+                tempStr &= vbTab & "var DP_LastEdited = new Date(" & Profile.LastEdited.Year.ToString & "," & (Profile.LastEdited.Month - 1).ToString & "," & Profile.LastEdited.Day.ToString & "," & Profile.LastEdited.Hour.ToString & "," & Profile.LastEdited.Minute.ToString & "," & Profile.LastEdited.Second.ToString & ");" & vbCrLf
             End If
             Dim EventCollection As clsCCVEvents = Profile.Events
             If EventCollection.Count = 0 Then
-                tempStr &= vbTab & "var DP_LastWatched = new Date(1899,12,30);" & vbCrLf
+                tempStr &= vbTab & "var DP_LastWatched = new Date(1899,11,30);" & vbCrLf
             Else
                 ' If events exist but none is of type "Watched", this default survives and is
                 ' emitted as the empty date.
@@ -592,13 +590,10 @@ Partial Public Class clsSkinHandler
                 For Each E In EventCollection
                     If E.EventType = "Watched" Then D = E.Timestamp
                 Next
-                tempStr &= vbTab & "var DP_LastWatched = new Date(" & D.Year.ToString & "," & D.Month.ToString & "," & D.Day.ToString & ");" & vbCrLf
+                tempStr &= vbTab & "var DP_LastWatched = new Date(" & D.Year.ToString & "," & (D.Month - 1).ToString & "," & D.Day.ToString & ");" & vbCrLf
             End If
             If IsEpisode = True Then
                 tempStr &= vbTab & "var DP_LoanedTo = " & Chr(34) & Chr(34) & ";" & vbCrLf
-                ' The no-loan marker is written with month 11, not the 12 used for the other empty
-                ' dates. Templates comparing against an empty-date value must check this variable
-                ' separately.
                 tempStr &= vbTab & "var DP_LoanDue = new Date(1899,11,30);" & vbCrLf
             ElseIf Profile.LoanInfo.User Is Nothing Then
                 tempStr &= vbTab & "var DP_LoanedTo = " & Chr(34) & Chr(34) & ";" & vbCrLf
@@ -606,7 +601,7 @@ Partial Public Class clsSkinHandler
             Else
                 Dim LI As clsCCVLoanInfo = Profile.LoanInfo
                 tempStr &= vbTab & "var DP_LoanedTo = " & Chr(34) & ConvertJavaString(LI.User.Name) & Chr(34) & ";" & vbCrLf
-                tempStr &= vbTab & "var DP_LoanDue = new Date(" & LI.LoanDue.Year.ToString & "," & LI.LoanDue.Month.ToString & "," & LI.LoanDue.Day.ToString & ");" & vbCrLf
+                tempStr &= vbTab & "var DP_LoanDue = new Date(" & LI.LoanDue.Year.ToString & "," & (LI.LoanDue.Month - 1).ToString & "," & LI.LoanDue.Day.ToString & ");" & vbCrLf
             End If
         End If
 

@@ -323,7 +323,7 @@ ErrorHandler:
                     CastString = CastString & CastSeperator
                 End If
             Else
-                NameString = CreateNameString(CastMember, ColorNames, ShowHeadshot, HeadshotWidth, HeadshotRight, OfflineHTML, ShowBirthYears)
+                NameString = CreateNameString(CastMember, ColorNames, ShowHeadshot, HeadshotWidth, HeadshotRight, OfflineHTML, ShowBirthYears, NameString)
                 If Not NameClass = "" Then
                     NameString = "<SPAN CLASS=""" & NameClass & """>" & NameString & "</SPAN>"
                 End If
@@ -394,7 +394,7 @@ ErrorHandler:
         Return CastString
     End Function
 
-    Private Function CreateNameString(ByRef CastMember As clsCCVCredit, ByVal ColorNames As Boolean, ByVal ShowHeadshot As Boolean, ByVal HeadshotWidth As String, ByVal RightSide As Boolean, OfflineHTML As Boolean, ShowBirthYear As Boolean)
+    Private Function CreateNameString(ByRef CastMember As clsCCVCredit, ByVal ColorNames As Boolean, ByVal ShowHeadshot As Boolean, ByVal HeadshotWidth As String, ByVal RightSide As Boolean, OfflineHTML As Boolean, ShowBirthYear As Boolean, Optional ByVal CommonName As String = "")
         Dim NameString As Object
         Dim NameBirthYear As Integer
         NameBirthYear = CastMember.BirthYear
@@ -434,6 +434,8 @@ ErrorHandler:
                 NameString = NameString & "</FONT>"
             End If
         End If
+        ' A common name other than the credited one is shown whole, in place of the name parts.
+        If CommonName <> "" And CommonName <> CastMember.FullName Then NameString = CommonName
         ' A birth year of 0 is treated as unknown and not shown. The link below still passes it,
         ' as "Name|0".
         If ShowBirthYear And Not NameBirthYear = 0 Then
@@ -554,7 +556,7 @@ ErrorHandler:
                     If UseCommonName Then
                         NameHold = mDB.GetCommonName(CrewMember.FullName, CrewMember.BirthYear.ToString)
                     End If
-                    NameString = CreateNameString(CrewMember, ColorNames, ShowHeadshot, HeadshotWidth, HeadshotRight, OfflineHTML, ShowBirthYears)
+                    NameString = CreateNameString(CrewMember, ColorNames, ShowHeadshot, HeadshotWidth, HeadshotRight, OfflineHTML, ShowBirthYears, NameHold)
                     If Not NameClass = "" Then
                         NameString = "<SPAN CLASS=""" & NameClass & """>" & NameString & "</SPAN>"
                     End If

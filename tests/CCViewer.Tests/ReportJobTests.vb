@@ -105,11 +105,11 @@ Public Class ReportJobTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub HtmlExportWritesIndexListAndProfilePagesWithCast()
+    ''' <summary>Runs the HTML export with Skin into the Export folder and returns that folder.</summary>
+    Private Function ExportHtml(ByVal Skin As String) As String
         Dim strExport As String = Path.Combine(mFolder, "Export")
         mDB.WriteDbInfo("HTML_ExportPath", strExport)
-        mDB.WriteDbInfo("HTML_Skin", "Plain")
+        mDB.WriteDbInfo("HTML_Skin", Skin)
         Using frm As New CCViewer.frmHTMLExport With {.CCVDB = mDB}
             frm.Show()
             CallPrivate(frm, "btStart_Click", Nothing, EventArgs.Empty)
@@ -117,6 +117,12 @@ Public Class ReportJobTests
                 frmOpen.Dispose()
             Next
         End Using
+        Return strExport
+    End Function
+
+    <Fact>
+    Public Sub HtmlExportWritesIndexListAndProfilePagesWithCast()
+        Dim strExport As String = ExportHtml("Plain")
 
         Assert.True(File.Exists(Path.Combine(strExport, "index.html")))
         Assert.Contains("Sample Part One", File.ReadAllText(Path.Combine(strExport, "list.html")))
@@ -131,6 +137,23 @@ Public Class ReportJobTests
         Assert.Contains("'john_q._public':[""0002""]", File.ReadAllText(Path.Combine(strExport, "crosslink", "people-jo.js")))
         Assert.DoesNotContain("main_cast", File.ReadAllText(Path.Combine(strExport, "crosslink", "people-ma.js")))
         Assert.Contains("'max_maker':[", File.ReadAllText(Path.Combine(strExport, "crosslink", "people-ma.js")))
+    End Sub
+
+    <Fact>
+    Public Sub HtmlExportSkinGetsCommonNamesAndZeroBasedDates()
+        Dim strSkin As String = Path.Combine(mFolder, "Docs", "Skins", "Credits")
+        Directory.CreateDirectory(strSkin)
+        File.WriteAllText(Path.Combine(strSkin, "Skin.html"), "<DP NAME=""HEADER_VARS""><DP NAME=""CAST"" UseCommonName=""Yes""><DP NAME=""CREW"" AsCredited=""No"">")
+        mDB.ExecuteSQL("INSERT INTO Alias (AliasName, CommonName, BirthYear) VALUES (?, ?, ?)", "John Q. Public", "Johnny Public", 1950)
+        mDB.ExecuteSQL("INSERT INTO Alias (AliasName, CommonName, BirthYear) VALUES (?, ?, ?)", "Max Maker", "M. Maker", 1960)
+        Dim oProfile As New clsCCVProfile("0002") With {.ReleaseDate = New Date(2001, 12, 24)}
+        mDB.SaveToDB(oProfile)
+        Dim strExport As String = ExportHtml("Credits")
+
+        Dim strPage As String = File.ReadAllText(Path.Combine(strExport, "Profiles", "0002.html"))
+        Assert.Contains("var DP_ReleaseDate = new Date(2001,11,24);", strPage)
+        Assert.Contains("Johnny Public", strPage)
+        Assert.Contains("M. Maker", strPage)
     End Sub
 
     <Fact>
