@@ -159,8 +159,6 @@ Partial Public Class frmMain
 
     Private Sub AddTVShow()
         Dim oView As ListView = DirectCast(tabColList.SelectedTab.Controls(0), ListView)
-        ' A show can only be added while an item in the current list is focused.
-        If oView.FocusedItem Is Nothing Then Exit Sub
         Dim oTVShow As New clsCCVTVShow
         If EditTVShow(oTVShow) Then
             mDB.GetTVShows.AddTVShow(oTVShow)

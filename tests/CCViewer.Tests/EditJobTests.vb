@@ -414,6 +414,13 @@ Public Class EditJobTests
 
     <Fact>
     Public Sub EditAddAndRemoveTVSeries()
+        ' With no series focused, as in an empty list, a series is still added.
+        Dim oTVList As ListView = SelectTab("TV_Shows")
+        If oTVList.FocusedItem IsNot Nothing Then oTVList.FocusedItem.Focused = False
+        AnswerDialogs(EnterTitle("First Show"))
+        Click("cmnuAddTVShow_Click")
+        Assert.Equal(1, Count("SELECT SeriesID FROM TVSeries WHERE Title = ?", "First Show"))
+
         ShowSeries()
         AnswerDialogs(EnterTitle("Space Show II"))
         Click("cmnuEditTVShow_Click")
