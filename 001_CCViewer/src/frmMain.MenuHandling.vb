@@ -156,10 +156,14 @@ Partial Public Class frmMain
                 Next
             Next
 
-            ' Parent stays Nothing only when the profile has no parent, so nothing was expanded;
-            ' returning here stops the recursive call from repeating the same failed search.
+            ' Parent stays Nothing only when the profile has no parent, so nothing was expanded.
             If Parent Is Nothing Then Return False
-            Return DisplayColItem(ProfileID)
+            ' The lookup runs again only when the expansion brought the profile into the list;
+            ' otherwise it would repeat the same failed search forever.
+            For Each theItem In curList.Items
+                If theItem.Tag Is MyProfile Then Return DisplayColItem(ProfileID)
+            Next
+            Return False
 
         Else
             If curItem Is Nothing Then Return False
